@@ -1,0 +1,2 @@
+Partial Public Class ds_Antrieb
+End Class

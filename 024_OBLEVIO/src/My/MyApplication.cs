@@ -1,0 +1,9 @@
+using Microsoft.VisualBasic.ApplicationServices;
+
+namespace OBLEVIO.My
+{
+	partial class MyApplication
+	{
+	}
+
+}

@@ -1,0 +1,94 @@
+using OBLEVIO.CommonDefinitions;
+using OBLEVIO.Tools;
+using DBAccess.SQLite;
+using System;
+using System.Data;
+using System.Text;
+using def = OBLEVIO.CommonDefinitions.Definitions;
+
+namespace OBLEVIO.DBConnector
+{
+    /// <summary>
+    /// Stores and loads course over ground per log entry.
+    /// </summary>
+    public class DBCVCourseOverGround : DatabaseConnectorBase
+    {
+        public DBCVCourseOverGround(string fn_Database) : base(fn_Database) { }
+        public DBCVCourseOverGround(DatabaseQuery query) : base(null)
+        {
+            _query = query;
+        }
+
+        /// <summary>
+        /// Returns false on null input or a failed insert; LogID is set on the object only after
+        /// success.
+        /// </summary>
+        public bool Insert(int LogID, def.DC_VCourse obj)
+        {
+            if (obj != null)
+            {
+                DatabaseQuery query = Query;
+                StringBuilder sb = new StringBuilder();
+                try
+                {
+                    sb.AppendLine("INSERT INTO VCourseOverGround");
+                    sb.AppendLine("(LogID, Value, AutoRecord)");
+                    // Written as a double, but read back with AsInteger, so fractions do not come
+                    // back.
+                    sb.AppendLine(string.Format("select {0}, {1}, {2}"
+                        , LogID, tools.DblToStr(obj.Value), Convert.ToInt32(obj.AutoRecord)));
+                    query.ExecuteIdentityUsingTransaction(sb.ToString());
+                    obj.LogID = LogID;
+                    return true;
+                }
+                catch (Exception ex)
+                {
+                    Console.WriteLine("Insert");
+                    Console.WriteLine(ex.Message);
+                    Console.WriteLine(sb.ToString());
+                }
+            }
+            return false;
+        }
+        /// <summary>
+        /// Returns null for a logid of 0 or less, no row or an error; only the first row is used.
+        /// </summary>
+        public def.DC_VCourse GetCourseOverGround(int logid)
+        {
+            def.DC_VCourse obj = null;
+            if (logid > 0)
+            {
+                DatabaseQuery query = Query;
+                StringBuilder sb = new StringBuilder();
+                try
+                {
+                    sb.AppendLine("SELECT * FROM VCourseOverGround");
+                    sb.AppendLine(string.Format("WHERE LogID={0}", logid));
+                    OBLEVIODatabaseReader oReader = query.getReader(sb.ToString());
+                    if (oReader.getNext())
+                    {
+                        obj = GetCourseOverGround(oReader);
+                    }
+                }
+                catch (Exception ex)
+                {
+                    Console.WriteLine("GetCourseOverGround");
+                    Console.WriteLine(ex.Message);
+                    Console.WriteLine(sb.ToString());
+                }
+            }
+            return obj;
+        }
+        private def.DC_VCourse GetCourseOverGround(OBLEVIODatabaseReader q)
+        {
+            return new def.DC_VCourse()
+            {
+                LogID = q.Field("LogID").AsInteger
+                ,
+                Value = q.Field("Value").AsInteger
+                ,
+                AutoRecord = q.Field("AutoRecord").AsInteger == 1
+            };
+        }
+    }
+}
