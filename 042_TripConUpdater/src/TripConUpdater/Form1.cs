@@ -212,7 +212,7 @@ namespace TripConUpdater
 						global::Tools.registry.GetRegistryValue(global::Tools.registry.eRootKey.HKEY_LOCAL_MACHINE, ref KeyPath, "ForceUpgrade", ref Value);
 						if (Value.Equals(AktVersion.Major.ToString(), StringComparison.InvariantCultureIgnoreCase))
 						{
-							Microsoft.Win32.RegistryKey registryKey = global::Tools.registry.GetRegistryKey(global::Tools.registry.eRootKey.HKEY_LOCAL_MACHINE, ref KeyPath, bEditMode: true);
+							Microsoft.Win32.RegistryKey registryKey = global::Tools.registry.GetRegistryKey(global::Tools.registry.eRootKey.HKEY_LOCAL_MACHINE, ref KeyPath, writable: true);
 							if (registryKey.GetValue("ForceUpgrade") != null)
 							{
 								registryKey.DeleteValue("ForceUpgrade");
