@@ -6,9 +6,6 @@ Imports TripconConsole
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Friend Property TripIsOpen As Boolean
-    Friend Property SelectedCamera As OBLEVIO.DBConnector.def.DC_Camera
-
 #Region "Private Properties / Variablen"
 
 

@@ -7,11 +7,6 @@ Partial Public Class frmMain
 
     ' Objekte für Nachrichtendialoge
 
-    ''' <summary>
-    ''' Hier wird gespeichert, ob momentan eine Reise geöffnet ist
-    ''' </summary>
-    Friend Property TripIsOpen As Boolean
-
 #Region "Contextmenu für Funktionen der Rechten Maustaste"
 
     'DK_Trips

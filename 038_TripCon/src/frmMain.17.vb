@@ -23,12 +23,6 @@ Partial Public Class frmMain
         GoFreeRTSP
     End Enum
 
-    Private Enum eMultimediaStyle
-        Capture
-        StopCapture
-        Play
-    End Enum
-
     ''' <summary>
     ''' My own data structure, uses ToString() to get it's information
     ''' </summary>
