@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Text;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 
 namespace OBLEVIO.DBConnector

@@ -2,11 +2,10 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.Collections.Generic;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System.Text;
 
 using OBLEVIO.Tools;
-using OBLEVIO.Interfaces;
 
 namespace OBLEVIO.DBConnector
 {

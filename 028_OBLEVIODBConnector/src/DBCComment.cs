@@ -1,5 +1,5 @@
 using System;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System.Text;
 
 namespace OBLEVIO.DBConnector

@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System.Text;
 using OBLEVIO.Tools;
 

@@ -3,10 +3,10 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Text;
 
-using OBLEVIO.DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 
-using def;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {

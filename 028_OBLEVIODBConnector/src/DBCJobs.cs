@@ -2,10 +2,10 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-using OBLEVIO.DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 
-using def;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {

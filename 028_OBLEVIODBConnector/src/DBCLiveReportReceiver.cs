@@ -3,8 +3,8 @@ using System.Collections.Generic;
 using System.Text;
 using System.Data.SqlClient;
 using System.Windows.Forms;
-using def;
-using DBAccess.SQLite;
+using static OBLEVIO.DBConnector.def;
+using static DBAccess.SQLite;
 using System.Data.SQLite;
 
 namespace OBLEVIO.DBConnector

@@ -2,8 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 using static OBLEVIO.Tools.tools;
-using DBAccess.SQLite;
-using OBLEVIO.Common.CommDef;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {

@@ -2,8 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Data.SQLite;
 using System.Text;
-using def;
-using DBAccess.SQLite;
+using static OBLEVIO.DBConnector.def;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {

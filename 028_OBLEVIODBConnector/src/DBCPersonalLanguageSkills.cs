@@ -1,4 +1,4 @@
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 using System;
 using System.Collections.Generic;

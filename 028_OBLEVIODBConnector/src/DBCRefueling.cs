@@ -2,9 +2,9 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-using def;
+using static OBLEVIO.DBConnector.def;
 
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 
 using OBLEVIO.Tools;
 

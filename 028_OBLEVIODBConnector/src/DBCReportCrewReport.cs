@@ -2,10 +2,10 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-using OBLEVIO.DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 
-using def;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {
@@ -29,7 +29,7 @@ namespace OBLEVIO.DBConnector
 		public DV_CrewReportShipInfo getCrewReportShipInfo()
 		{
 			DV_CrewReportShipInfo returnValue = new DV_CrewReportShipInfo();
-			string strLanguage = getLanguage;
+			int strLanguage = getLanguage;
 
 			DatabaseQuery query = this.Query;
 			StringBuilder sqlQuery = new StringBuilder();
@@ -40,7 +40,7 @@ namespace OBLEVIO.DBConnector
 				sqlQuery.AppendLine(
 					string.Format(
 					  "SELECT CASE TypeOfDrive WHEN {0} THEN '{1}  ' || Shipname",
-					  e_TypeOfDrive.motoryacht.GetHashCode().ToString(),
+					  eDriveType.Motor.GetHashCode().ToString(),
 					  getLabelMotorYacht));
 				sqlQuery.AppendLine(String.Format(
 					"ELSE '{0}  ' || Shipname END Shipname",

@@ -1,10 +1,9 @@
 using System;
 using System.Data;
 using System.Text;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 
-using def = OBLEVIO.CommonDefinitions.Definitions;
 
 namespace OBLEVIO.DBConnector
 {

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
-using DBAccess.SQLite;
-using def = OBLEVIO.CommonDefinitions.Definitions;
+using static DBAccess.SQLite;
 using System.Text;
 using System.Data;
 

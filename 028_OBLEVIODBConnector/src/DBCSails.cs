@@ -1,8 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Text;
-using DBAccess.SQLite;
-using def;
+using static DBAccess.SQLite;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {
@@ -131,7 +131,7 @@ namespace OBLEVIO.DBConnector
                 {
                     var detailsParam = new List<DatabaseQuery.TParamDetails>();
 
-                    test.AppendLine(string.Format("UPDATE S008_Sails SET Active={0}, EditDZ=@EditDZ WHERE ID={1}", (int)eActive.Inactive, id));
+                    test.AppendLine(string.Format("UPDATE S008_Sails SET Active={0}, EditDZ=@EditDZ WHERE ID={1}", (int)eActive.inactive, id));
                     detailsParam.Add(this.getParam("@EditDZ", System.DateTime.UtcNow));
 
                     int erg = qdb.ExecuteUsingTransaction(test.ToString(), detailsParam);
@@ -215,7 +215,7 @@ namespace OBLEVIO.DBConnector
                 test.AppendLine(string.Format("JOIN S000_Translation tSailType ON (tSailType.LabelID=pvSailType.LabelID AND (tSailType.LangID={0} OR tSailType.LabelID >= 100000))", langID));
                 test.AppendLine("JOIN S005_ParamValue pvReefType ON (pvReefType.ID = s.ReefType)");
                 test.AppendLine(string.Format("JOIN S000_Translation tReefType ON (tReefType.LabelID=pvReefType.LabelID AND (tReefType.LangID={0} OR tReefType.LabelID >= 100000))", langID));
-                test.AppendLine(string.Format("WHERE ((s.Active = {0}) And (pvSailType.Active = {0}))", (int)DatabaseConnectorBase.eActive.Active));
+                test.AppendLine(string.Format("WHERE ((s.Active = {0}) And (pvSailType.Active = {0}))", (int)eActive.active));
                 test.AppendLine("ORDER BY pvSailType.Sort, s.Sort");
 
 

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System.Text;
 using System.Windows.Forms;
-using def;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {
@@ -105,7 +105,7 @@ namespace OBLEVIO.DBConnector
             {
                 test.AppendLine(string.Format(
                     "UPDATE B004_ShipConfig SET Active={0}, EditDZ=@EditDZ WHERE Ship={1} AND Equipment={2}"
-                    , (int)eActive.Inactive, obj.ShipID, obj.Equipment.ID));
+                    , (int)eActive.inactive, obj.ShipID, obj.Equipment.ID));
                 var detailsParam = new List<DatabaseQuery.TParamDetails>();
                 detailsParam.Add(this.getParam("@EditDZ", System.DateTime.UtcNow));
 
@@ -146,7 +146,7 @@ namespace OBLEVIO.DBConnector
                     // the list.
                     test.AppendLine("JOIN S005_ParamValue pv2 ON (pv2.ID=pv.MasterID)");
                     test.AppendLine(string.Format(
-                        "WHERE (sc.Ship={0}) AND (sc.Active={1})", shipId, (int)eActive.Active));
+                        "WHERE (sc.Ship={0}) AND (sc.Active={1})", shipId, (int)eActive.active));
 
                     var q = qdb.getReader(test.ToString());
                     while (q.getNext())

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Text;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System.Windows.Forms;
-using def;
+using static OBLEVIO.DBConnector.def;
 
 namespace OBLEVIO.DBConnector
 {
@@ -80,7 +80,7 @@ namespace OBLEVIO.DBConnector
                 {
                     test.AppendLine(string.Format(
                         "UPDATE B011_ShipEngine SET Active={0}, EditDZ=@EditDZ WHERE ID={1}"
-                        , (int)eActive.Inactive, id));
+                        , (int)eActive.inactive, id));
                     var detailsParam = new List<DatabaseQuery.TParamDetails>();
                     detailsParam.Add(this.getParam("@EditDZ", System.DateTime.UtcNow));
 
@@ -122,7 +122,7 @@ namespace OBLEVIO.DBConnector
                     if (tripId == 0)
                     {
                         test.AppendLine(string.Format(
-                            "WHERE (se.Ship={0}) AND (se.Active={1})", shipId, (int)eActive.Active));
+                            "WHERE (se.Ship={0}) AND (se.Active={1})", shipId, (int)eActive.active));
                     }
                     else
                     {
@@ -176,7 +176,7 @@ namespace OBLEVIO.DBConnector
                 {
                     test.AppendLine("SELECT Engine FROM B011_ShipEngine");
                     test.AppendLine(string.Format(
-                        "WHERE Ship={0} AND Engine={1} AND Active={2}", shipId, engineId, (int)eActive.Active));
+                        "WHERE Ship={0} AND Engine={1} AND Active={2}", shipId, engineId, (int)eActive.active));
                     var q = qdb.getReader(test.ToString());
                     while (q.getNext())
                     {
@@ -211,7 +211,7 @@ namespace OBLEVIO.DBConnector
                 test.AppendLine(string.Format(
                     "SELECT Ship, {0}, Engine, {1}, '{2}' FROM B011_ShipEngine", TripID, (int)eActive.Running, getUTCTimeString(System.DateTime.UtcNow, eTimeAccuracy.exact)));
                 test.AppendLine(string.Format(
-                    "WHERE Ship={0} AND Active={1}", ShipID, (int)eActive.Active));
+                    "WHERE Ship={0} AND Active={1}", ShipID, (int)eActive.active));
                 return qdb.ExecuteUsingTransaction(test.ToString());
             }
             catch (Exception ex)

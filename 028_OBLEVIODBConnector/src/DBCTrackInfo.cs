@@ -4,10 +4,9 @@ using System.Collections.Generic;
 using System.Diagnostics;
 using System.Globalization;
 using System.Text;
-using def;
+using static OBLEVIO.DBConnector.def;
 using OBLEVIO.Tools;
-using DBAccess.SQLite;
-using errlog;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {

@@ -2,8 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 
-using DBAccess.SQLite;
-using def = OBLEVIO.CommonDefinitions.CommonDBOperations;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {

@@ -2,10 +2,10 @@ using System;
 using System.Data;
 using System.Collections.Generic;
 using System.Text;
-using def;
+using static OBLEVIO.DBConnector.def;
 using OBLEVIO.Tools;
-using DBAccess.SQLite;
-using errlog;
+using static OBLEVIO.Tools.tools;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {

@@ -1,10 +1,8 @@
-using OBLEVIO.CommonDefinitions;
 using OBLEVIO.Tools;
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System;
 using System.Data;
 using System.Text;
-using def = OBLEVIO.CommonDefinitions.Definitions;
 
 namespace OBLEVIO.DBConnector
 {

@@ -1,8 +1,7 @@
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 using System;
 using System.Text;
-using def = OBLEVIODefinitions.Data;
 
 namespace OBLEVIO.DBConnector
 {

@@ -3,9 +3,9 @@ using System.Collections.Generic;
 using System.IO;
 using System.Text;
 
-using def;
+using static OBLEVIO.DBConnector.def;
 
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 
 using OBLEVIO.Tools;
 

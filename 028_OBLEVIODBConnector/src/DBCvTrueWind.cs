@@ -1,9 +1,8 @@
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 using System;
 using System.Collections.Generic;
 using System.Text;
-using def = OBLEVIODefinitions.Data;
 
 namespace OBLEVIO.DBConnector
 {

@@ -7,7 +7,7 @@ using System.Text;
 using System.Collections.Generic;
 using System.Threading;
 
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {
@@ -214,6 +214,11 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
         #endregion
 
         // CONSTRUCTOR ///////////////////////////////////////////////////////////////////////////
+        public DatabaseConnectorBase()
+            : this(null)
+        {
+        }
+
         public DatabaseConnectorBase(String fn_Database)
         {
             if (!String.IsNullOrEmpty(fn_Database))
@@ -778,6 +783,11 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
             return rValue;
         }
 
+        protected String getUTCTimeString(DateTime value)
+        {
+            return getUTCTimeString(value, eTimeAccuracy.exact);
+        }
+
         protected String getUTCTimeString(DateTime value, eTimeAccuracy accuracy)
         {
             // The value is converted to UTC first. A DateTime with Kind Unspecified is treated as
@@ -1221,22 +1231,22 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                             // when the value was inserted in this run.
                             switch (parameter.getLabelID())
                             {
-                                case (int)def.eLabelID.Segelart_Grosssegelart_Lateinersegel:
+                                case (int)def.eLabelID.Label_Antrieb_Gros:
                                     queries.TemplateSails.idSailTypeGros = id;
                                     break;
-                                case (int)def.eLabelID.Segelart_Vorsegelart_Fock:
+                                case (int)def.eLabelID.Label_Antrieb_Vor:
                                     queries.TemplateSails.idSailTypeVor = id;
                                     break;
-                                case (int)def.eLabelID.Segelart_Motor:
+                                case (int)def.eLabelID.Label_Antrieb_Motor:
                                     queries.TemplateSails.idSailTypeMotor = id;
                                     break;
-                                case (int)def.eLabelID.Reffart_Reffart_keineReffanlage:
+                                case (int)def.eLabelID.Label_Reff_None:
                                     queries.TemplateSails.idReefTypeNone = id;
                                     break;
-                                case (int)def.eLabelID.Reffart_Reffart_Bindereffanlage:
+                                case (int)def.eLabelID.Label_Reff_Binde:
                                     queries.TemplateSails.idReefTypeBinde = id;
                                     break;
-                                case (int)def.eLabelID.Reffart_Reffart_Rollreffanlage:
+                                case (int)def.eLabelID.Label_Reff_Roll:
                                     queries.TemplateSails.idReefTypeRoll = id;
                                     break;
                                 default:
@@ -2178,7 +2188,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
             try
             {
                 // Type 4 entries keep their value in column S. This entry has no existence check.
-                String cName = def.TConfig.ShortTorrotixUrl;
+                String cName = def.TConfig.ShortTripconUrl;
                 sql = String.Format(@"
             insert into S001_Config (Name, Comment, Type, S, CreateDZ, EditDZ)
             select '{0}', 'ShortTorrotixUrl', 4, 'https://www.logportal.example/', @UTC, @UTC"
@@ -2227,7 +2237,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                 onBeforeSqlExec(sql);
                 query.ExecuteUsingTransaction(sql);
 
-                cName = def.TConfig.LiveReportSendToTorroTixFTP;
+                cName = def.TConfig.LiveReportSendToTripConFTP;
                 sql = String.Format(@"
             insert into S001_Config (Name, Comment, Type, I, CreateDZ, EditDZ)
             select '{0}', 'Legt fest, ob der Versand an TorroTix-FTP (Kundentörns) aktiviert ist. Default 0 (Nein)', 1, 0, @UTC, @UTC"
@@ -2245,7 +2255,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                 onBeforeSqlExec(sql);
                 query.ExecuteUsingTransaction(sql);
 
-                cName = def.TConfig.LiveReportSendToTorroTixEmail;
+                cName = def.TConfig.LiveReportSendToTripConEmail;
                 sql = String.Format(@"
             insert into S001_Config (Name, Comment, Type, I, CreateDZ, EditDZ)
             select '{0}', 'Legt fest, ob der Versand an den TorroTix-CRawler per Email aktiviert ist. Default 0 (Nein)', 1, 0, @UTC, @UTC"
@@ -2358,9 +2368,9 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                 // means empty: volume = capacity * (4 - level) / 4. For example, capacity 80 and
                 // level 1 give 80 * 3 / 4 = 60. This is not idempotent, so running it on values
                 // already converted gives wrong volumes.
-                sql = @"UPDATE B007_ResTorroTixf SET 
-[VolStart] = (SELECT [Capacity] FROM [B006_Reservoir] WHERE ID = B007_ResTorroTixf.Reservoir) * (CAST((4-[VolStart]) AS FLOAT) / 4.0)
-, [VolEnd] = (SELECT [Capacity] FROM [B006_Reservoir] WHERE ID = B007_ResTorroTixf.Reservoir) * (CAST((4-[VolEnd]) AS FLOAT) / 4.0);";
+                sql = @"UPDATE B007_ResTripConf SET 
+[VolStart] = (SELECT [Capacity] FROM [B006_Reservoir] WHERE ID = B007_ResTripConf.Reservoir) * (CAST((4-[VolStart]) AS FLOAT) / 4.0)
+, [VolEnd] = (SELECT [Capacity] FROM [B006_Reservoir] WHERE ID = B007_ResTripConf.Reservoir) * (CAST((4-[VolEnd]) AS FLOAT) / 4.0);";
                 onBeforeSqlExec(sql);
                 query.ExecuteUsingTransaction(sql);
                 return true;
@@ -2514,7 +2524,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
     DELETE FROM VWaterDepth WHERE NOT LogID IN (SELECT ID FROM B100_Log);
     DELETE FROM VWaterTemperature WHERE NOT LogID IN (SELECT ID FROM B100_Log);
 
-    DELETE FROM B007_ResTorroTixf
+    DELETE FROM B007_ResTripConf
     WHERE Trip IN 
         (SELECT ID FROM B105_Trips WHERE Active = 0);
 

@@ -1,4 +1,4 @@
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using OBLEVIO.Tools;
 using System;
 using System.Collections.Generic;
@@ -30,6 +30,10 @@ namespace OBLEVIO.DBConnector
         #endregion
      
         #region Ctor
+
+        public DatabaseConnectorReportBase() : base()
+        {
+        }
 
         public DatabaseConnectorReportBase(string fn_Database) : base(fn_Database)
         {

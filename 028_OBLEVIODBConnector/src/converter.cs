@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
-using DBAccess.SQLite;
-using def = OBLEVIO.CommonDefinitions.Definitions;
+using static DBAccess.SQLite;
 
 namespace OBLEVIO.DBConnector
 {
@@ -14,7 +13,21 @@ namespace OBLEVIO.DBConnector
         public const string TimeFormat = "yyyyMMddHHmmss";
         private static Dictionary<def.eLabelID, string> ht_Translation = new Dictionary<def.eLabelID, string>();
         
-        public static TimeZoneInfo defaultTimeZone = TimeZoneInfo.FindSystemTimeZoneById("W. Europe Standard Time");
+        public static TimeZoneInfo defaultTimeZone = findTimeZone("W. Europe Standard Time", "Europe/Berlin");
+
+        /// <summary>
+        /// The zone by its Windows ID, else by its IANA ID (Mono, Linux), else the local zone.
+        /// </summary>
+        private static TimeZoneInfo findTimeZone(params string[] ids)
+        {
+            foreach (string id in ids)
+            {
+                try { return TimeZoneInfo.FindSystemTimeZoneById(id); }
+                catch (TimeZoneNotFoundException) { }
+                catch (InvalidTimeZoneException) { }
+            }
+            return TimeZoneInfo.Local;
+        }
 
         /// <summary>
         /// Returns an empty string for _Invalid or for a label that has no entry, so callers never

@@ -218,7 +218,7 @@ namespace OBLEVIO.DBConnector
         }
 
 
-        public  class DC_NMEA_SerialConnections : DBConnector.ISerialConnection
+        public  class DC_NMEA_SerialConnections : OBLEVIO.ISerialConnection
         {
             public int ID { get; set; }
             public string Portname { get; set; }
@@ -253,7 +253,7 @@ namespace OBLEVIO.DBConnector
             }
         }
 
-        public class DC_NMEA_TCPConnections : DBConnector.ITCPConnection
+        public class DC_NMEA_TCPConnections : OBLEVIO.ITCPConnection
         {
             public int ID { get; set; }
             public string IPAddress { get; set; }
@@ -285,7 +285,7 @@ namespace OBLEVIO.DBConnector
 
         }
 
-        public class DC_NMEA_UDPConnections : DBConnector.IUDPConnection
+        public class DC_NMEA_UDPConnections : OBLEVIO.IUDPConnection
         {
             public int ID { get; set; }
             public int Port { get; set; }
@@ -333,7 +333,15 @@ namespace OBLEVIO.DBConnector
             /// <summary>
             /// userhide
             /// </summary>
-            userhide
+            userhide,
+            /// <summary>
+            /// unused parameter value (as deleted)
+            /// </summary>
+            Unused = deleted,
+            /// <summary>
+            /// copy of a ship's engine for a running trip
+            /// </summary>
+            Running = 5
         }
 
        
