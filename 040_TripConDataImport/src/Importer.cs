@@ -1,4 +1,4 @@
-using DBAccess.SQLite;
+using static DBAccess.SQLite;
 using System;
 using System.Collections.Generic;
 using System.Text;
@@ -134,7 +134,7 @@ namespace TripConDataImport {
         }
 
         private bool createDatabase(string filename) {
-            if (DatabaseQuery.CreateDatabase(filename)) {
+            if (DBAccess.SQLite.CreateDatabase(filename)) {
                 q = new DatabaseQuery(getConnectionStringSQLite(filename));
             }
             return (q != null);
