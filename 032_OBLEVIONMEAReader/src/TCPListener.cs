@@ -84,9 +84,10 @@ namespace OBLEVIO.NMEAReader
 			try
 			{
 				Socket sock = (Socket)ar.AsyncState;
-				// EndReceive returns 0 when the peer closes. In that case an empty array is passed
-				// on and a new receive is started.
+				// EndReceive returns 0 when the peer closes: the socket is closed, so that
+				// ReopenIfNeeded connects anew.
 				int bytesRead = sock.EndReceive(ar);
+				if (bytesRead == 0) { Close(); return; }
 				byte[] buffcp = new byte[bytesRead];
 				Array.Copy(buff, buffcp, bytesRead);
 				// call to interested parties

@@ -1,0 +1,38 @@
+using System.Collections.Generic;
+using System.IO;
+using DBAccess;
+using Xunit;
+using static DBAccess.SQLite;
+
+namespace OBLEVIO.Tests
+{
+    public class DBAccessTests
+    {
+        [Fact]
+        public void CreatesDatabaseWritesInOneTransactionAndReadsBack()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "dbaccess-" + Path.GetRandomFileName() + ".tcdb");
+            Assert.True(SQLite.CreateDatabase(file));
+            string err = string.Empty;
+            using (DatabaseQuery q = new SQLite(string.Format("Data Source='{0}';", file), ref err).DBQuery())
+            {
+                q.ExecuteAndCommit("CREATE TABLE T (ID INTEGER PRIMARY KEY AUTOINCREMENT, Name TEXT, F REAL)");
+                int id1 = q.ExecuteIdentityUsingTransaction("INSERT INTO T (Name, F) VALUES (@n, @f)",
+                    new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Anna"), new DatabaseQuery.TParamDetails("@f", 1.5) });
+                int id2 = q.ExecuteIdentityUsingTransaction("INSERT INTO T (Name, F) VALUES (@n, @f)",
+                    new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Bert"), new DatabaseQuery.TParamDetails("@f", 2.5) });
+                q.Commit();
+                Assert.Equal(id1 + 1, id2);
+
+                OBLEVIODatabaseReader r = q.getReader("SELECT Name, F FROM T ORDER BY ID");
+                Assert.True(r.getNext());
+                Assert.Equal("Anna", r.Field("Name").AsString);
+                Assert.True(r.getNext());
+                Assert.Equal("Bert", r.Field("Name").AsString);
+                Assert.Equal(2.5, r.Field("F").AsDouble);
+                Assert.False(r.getNext());
+            }
+            File.Delete(file);
+        }
+    }
+}

@@ -1,0 +1,66 @@
+using System;
+using System.Collections.Concurrent;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+using OBLEVIO.NMEAReader;
+using Xunit;
+
+namespace OBLEVIO.Tests
+{
+    public class NMEAReaderTests
+    {
+        const string Rmc = "$GPRMC,123519,A,4807.038,N,01131.000,E,022.4,084.4,230394,003.1,W*6A\r\n";
+
+        static string Collect(INMEAReader reader, Action send, BlockingCollection<byte[]> got)
+        {
+            send();
+            StringBuilder sb = new StringBuilder();
+            while (sb.Length < Rmc.Length && got.TryTake(out byte[] data, 5000))
+                sb.Append(Encoding.ASCII.GetString(data));
+            return sb.ToString();
+        }
+
+        [Fact]
+        public void UdpListenerReceivesSentencesFromAPeer()
+        {
+            int port = 41000 + new Random().Next(1000);
+            var got = new BlockingCollection<byte[]>();
+            using (var reader = new UDPListener(port, "NMEA UDP"))
+            {
+                reader.OnDataArrival += (s, d) => got.Add(d);
+                Assert.True(reader.Open());
+                using (var peer = new UdpClient())
+                {
+                    byte[] b = Encoding.ASCII.GetBytes(Rmc);
+                    Assert.Equal(Rmc, Collect(reader, () => peer.Send(b, b.Length, "127.0.0.1", port), got));
+                }
+            }
+        }
+
+        [Fact]
+        public void TcpListenerReceivesSentencesAndStopsWhenThePeerCloses()
+        {
+            var server = new TcpListener(IPAddress.Loopback, 0);
+            server.Start();
+            int port = ((IPEndPoint)server.LocalEndpoint).Port;
+            var got = new BlockingCollection<byte[]>();
+            using (var reader = new TCPListener(IPAddress.Loopback, port, "NMEA TCP"))
+            {
+                reader.OnDataArrival += (s, d) => got.Add(d);
+                Assert.True(reader.Open());
+                using (TcpClient peer = server.AcceptTcpClient())
+                {
+                    byte[] b = Encoding.ASCII.GetBytes(Rmc);
+                    Assert.Equal(Rmc, Collect(reader, () => peer.GetStream().Write(b, 0, b.Length), got));
+                }
+                // the peer has closed: the listener hands on no empty data and no longer counts as open
+                Thread.Sleep(500);
+                Assert.False(got.TryTake(out byte[] _, 200));
+                Assert.False(reader.IsOpen);
+            }
+            server.Stop();
+        }
+    }
+}
