@@ -20,8 +20,8 @@ namespace OBLEVIO.DBConnector
         }
 
         /// <summary>
-        /// Adds the sail to the ship as active and writes the new ID back into obj. Returns the ID,
-        /// or -1.
+        /// Adds the sail to the ship in the state obj gives and writes the new ID back into obj.
+        /// Returns the ID, or -1.
         /// </summary>
         public int Insert(ref DV_ShipSail obj, bool commit)
         {
@@ -32,11 +32,10 @@ namespace OBLEVIO.DBConnector
                 List<DatabaseQuery.TParamDetails> param = new List<DatabaseQuery.TParamDetails>();
                 param.Add(getParam("@Ship", obj.ShipID));
                 param.Add(getParam("@SailName", obj.SailNameReduced.SailID));
-                param.Add(getParam("@Active", (int)eActive.active));
+                param.Add(getParam("@Active", (int)obj.Active));
                 param.Add(getParam("@CreateDZ", getUTCTimeString(DateTime.UtcNow)));
                 onBeforeSqlExec(sql);
                 obj.ID = query.ExecuteIdentityUsingTransaction(sql, param);
-                obj.Active = eActive.active;
                 if (commit)
                 {
                     query.Commit();

@@ -24,7 +24,8 @@ namespace OBLEVIO.DBConnector
         #region Insert / Update / Delete
 
         /// <summary>
-        /// Inserts the ship as active and writes the new ID back into obj. Returns the ID, or -1.
+        /// Inserts the ship in the state obj gives and writes the new ID back into obj. Returns the
+        /// ID, or -1.
         /// </summary>
         public int Insert(ref DC_Ship obj, bool commit)
         {
@@ -37,10 +38,9 @@ namespace OBLEVIO.DBConnector
                 sql.AppendLine("SELECT @ShipName, @Number, @ShipType, @FlagOf, @PortOfRegistry, @CallSign, @MMSI, @LoA, @WoA, @PassHeight,");
                 sql.AppendLine("@Keeltype, @Draft_Max, @Displace, @TransInstDepth, @CorrFactLog, @TypeOfDrive, @Active, @DZ");
                 List<DatabaseQuery.TParamDetails> param = getShipParams(obj);
-                param.Add(getParam("@Active", (int)eActive.active));
+                param.Add(getParam("@Active", (int)obj.Active));
                 onBeforeSqlExec(sql.ToString());
                 obj.ID = query.ExecuteIdentityUsingTransaction(sql.ToString(), param);
-                obj.Active = eActive.active;
                 if (commit)
                 {
                     query.Commit();
