@@ -20,7 +20,6 @@ namespace OBLEVIO.Tests
 
         public TripConDatabase()
         {
-            var dbgw = new StreamWriter("/tmp/dbg.txt") { AutoFlush = true }; Console.SetOut(dbgw); //DBG
             Db = new DatabaseConnectorBase(File);
             Created = Db.CreateEmptyDatabase(File) && Db.createTables() && Db.insertDefaults() && Db.insertTranslations();
             Db.ExecuteUpdateScripts();
@@ -151,6 +150,75 @@ namespace OBLEVIO.Tests
             Assert.Contains(db.Trips.GetListeTrips(from.AddDays(-1), from.AddDays(1)), t => t.ID == trip.ID);
             Assert.Equal(1, db.Ships.GetShipCount(from.AddDays(-1), from.AddDays(1)));
             Assert.Equal(trip.ID, db.Trips.GetLastTrip().ID);
+        }
+    
+        [Fact]
+        public void LogEntryIsWrittenReadListedEditedAndDeleted()
+        {
+            DateTime from = new DateTime(2024, 7, 1, 8, 0, 0, DateTimeKind.Utc);
+            DC_Ship ship = NewShip("L-1");
+            DV_Trip trip = NewTrip(ship, from);
+            DV_Log log = new DV_Log() { Trip = trip, TripDZ = from.AddHours(1), LogWriter = trip.Skipper, MotorStatus = eMotorStatus.on,
+                LogEvent = db.ParamValue.GetListeParamValue(eActive.active, TParameter.LogEvent)[0],
+                TripLog = new DC_VTriplog() { Value = 12.5 }, WaterTemp = new DC_VTemperature() { Value = 18 },
+                EngineState = new List<DC_EngineState>() { new DC_EngineState() { Engine = ship.Engines[0].Engine, Power = eMotorStatus.on, RevCount = 1800, OilPressure = 3.5 } } };
+            Assert.True(db.Logentries.Insert(ref log, false, true) > 0);
+            DV_SetSail sail = new DV_SetSail() { LogID = log.ID, Sail = db.ShipSails.GetListeShipSails(ship.ID)[0],
+                SailPosID = db.ParamValue.GetListeParamValue(eActive.active, TParameter.SegelPos)[1], SailPosPercent = 80 };
+            db.LogentrySails.Insert(ref sail, false);
+            DV_Comment comment = new DV_Comment() { LogID = log.ID, Comment = "Ablegen" };
+            db.Comment.Insert(ref comment, true);
+
+            DV_Log back = db.Logentries.GetLogentry(log.ID);
+            Assert.Equal(eStatus.Manuell, back.Status);
+            Assert.Equal(12.5, back.TripLog.Value);
+            Assert.Equal(18, back.WaterTemp.Value);
+            Assert.Null(back.Position);
+            Assert.Equal(eMotorStatus.on, back.MotorStatus);
+            Assert.Equal(1800, back.EngineState.Single().RevCount);
+            Assert.Equal(sail.Sail.ID, back.Sails.Single().Sail.ID);
+            Assert.Equal("Meier", back.LogWriter.LastName);
+            Assert.Equal(ship.ID, back.Trip.Ship.ID);
+
+            DC_LogDetails row = db.Logentries.GetListeLogdetails(trip.ID.ToString()).Single();
+            Assert.Equal("Ablegen", row.Comment);
+            Assert.True(row.FirstTripEntry);
+            Assert.Equal(2, db.Logentries.getAntriebByTripId(trip.ID)[log.ID].Count);
+
+            // An edit is a new entry naming the old one, which is then deleted.
+            DV_Log edit = back;
+            edit.ParentID = back.ID;
+            edit.TripLog = new DC_VTriplog() { Value = 13 };
+            db.Logentries.Insert(ref edit, false, false);
+            db.Logentries.Delete(back.ID, true);
+            Assert.Equal(edit.ID, db.Logentries.getLegacyEntryId(back.ID));
+            Assert.Equal(edit.ID, db.Logentries.LC_GetLogDetailsByTripId(trip.ID, true, eLCLogentryFilter.Current).Single().LogID);
+            Assert.Equal(back.ID, db.Logentries.LC_GetLogDetailsByTripId(trip.ID, true, eLCLogentryFilter.Changed).Single().LogID);
+            Assert.Single(db.Logentries.LC_GetLogDetailsByFromTo(from.AddHours(-1), from.AddHours(1), true, eLCLogentryFilter.Current));
+            Assert.Equal(edit.ID.ToString(), db.Logentries.getLogIdsByTripId(trip.ID));
+
+            db.Logentries.setUploaded(edit.ID, true);
+            Assert.True(db.Logentries.GetListeLogdetails(trip.ID.ToString()).Single().Uploaded);
+            db.Logentries.Delete(edit.ID, true);
+            Assert.Empty(db.Logentries.GetListeLogentry(trip.ID));
+            Assert.Single(db.Logentries.LC_GetLogDetailsByTripId(trip.ID, true, eLCLogentryFilter.Deleted));
+        }
+
+        [Fact]
+        public void LanguageIsSwitchedForLabelsAndLists()
+        {
+            int english = db.setLanguage(eAKInstallerLanguage.English);
+            try
+            {
+                Assert.Equal(english, db.getLanguage);
+                Assert.Equal(english, db.Config.GetConfig(TConfig.Sprache).I);
+                Assert.Equal("Antrieb Gros", converter.GetText(eLabelID.Label_Antrieb_Gros));
+                Assert.NotEmpty(db.ParamValue.GetListeParamValue(eActive.active, TParameter.Seerevier));
+            }
+            finally
+            {
+                db.setLanguage(eAKInstallerLanguage.German);
+            }
         }
     }
 }
