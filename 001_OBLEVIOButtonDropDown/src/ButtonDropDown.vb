@@ -207,6 +207,10 @@ Public Class ShapeCreator
         Rect = New Rectangle(Rect.Left, Rect.Top, Rect.Width - 1, Rect.Height - 1)
         Dim path As New System.Drawing.Drawing2D.GraphicsPath()
         path.AddLine(Rect.Left, Rect.Bottom, Rect.Left, Rect.Top)
+        ' Straight on the left, the two right corners rounded with arcs of the Allowance size.
+        path.AddArc(Rect.Right - Allowance.Width, Rect.Top, Allowance.Width, Allowance.Height, 270, 90)
+        path.AddArc(Rect.Right - Allowance.Width, Rect.Bottom - Allowance.Height, Allowance.Width, Allowance.Height, 0, 90)
+        path.CloseFigure()
         Return path
 
     End Function

@@ -32,6 +32,8 @@ Public Class InputLabel
         [Default] = 0
         Latitude = 7
         Longitude = 8
+        ' A plain number (litres, hours), as TripCon's refuelling form sets it.
+        tva_Litre = [Default]
     End Enum
 
     Public Sub New()

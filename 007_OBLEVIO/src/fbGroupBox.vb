@@ -432,6 +432,42 @@ Public Class fbGroupBox
         clDefault
         clHighlight
         clError
+        ' Further names of the three styles, as TripCon's forms set them: the progress fill
+        ' (highlight colour), the unprogressed header (button gradient) and the warning (red).
+        Gradient = clHighlight
+        DefaultColor = clHighlight
+        marine_style = clHighlight
+        ecs_colors = clHighlight
+        Vista = clHighlight
+        BackgroundGradient = clHighlight
+        GradientColors = clHighlight
+        GradientMiddleStandard = clHighlight
+        IntensiveBlue = clHighlight
+        Focus = clHighlight
+        ecsMaxColor = clHighlight
+        CornFlowerBlue = clHighlight
+        ListColor2 = clHighlight
+        Progress = clHighlight
+        cs_Gradient_HV = clHighlight
+        Selected = clHighlight
+        Flat = clDefault
+        Normal = clDefault
+        AlternateColor = clDefault
+        home_style_new = clDefault
+        ecs_system = clDefault
+        LunaORBlue = clDefault
+        BackgroundStandard = clDefault
+        Plain = clDefault
+        Standard = clDefault
+        TransPerenz = clDefault
+        ecsZero_MaxColor = clDefault
+        Blue = clDefault
+        SolidColor = clDefault
+        UnProgress = clDefault
+        cs_Solid = clDefault
+        Strong = clError
+        SolidColorAlert = clError
+        Invalid = clError
     End Enum
 
 #Region "Headerklick"

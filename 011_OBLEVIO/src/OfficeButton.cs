@@ -48,6 +48,7 @@ namespace OBLEVIO
 
 		public OfficeButton()
 		{
+			OB_Pressed += CheckPressed;
 		}
 
 		private System.ComponentModel.IContainer components;
@@ -83,7 +84,12 @@ namespace OBLEVIO
 		{
 			PushButton = 0,
 			ToggleButton = 1,
-			RadioButton = 2
+			RadioButton = 2,
+			// Further names, as TripCon's forms set them: the buttons of an OfficeButtonList
+			// (which makes every button a radio button) and the free add/remove buttons.
+			Rectangle = RadioButton,
+			MultiStateButton = RadioButton,
+			OfficeXP = PushButton
 		}
 
 		public enum eTextTemplate
@@ -96,7 +102,16 @@ namespace OBLEVIO
 			NextDown = 5,
 			NextRight = 6,
 			LastDown = 7,
-			LastRight = 8
+			LastRight = 8,
+			// Further names, as TripCon's forms set them: the arrows of a vertical list and the
+			// text templates (the add and remove buttons get their caption as Text).
+			Erstes = FirstUp,
+			Vorheriges = PrevUp,
+			Nächstes = NextDown,
+			Letztes = LastDown,
+			standard = Custom,
+			Come = Custom,
+			Minus = Custom
 		}
 
 		eStyle pStyle;

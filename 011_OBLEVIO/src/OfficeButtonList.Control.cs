@@ -18,7 +18,8 @@ namespace OBLEVIO {
 
         public enum eListLayout {
             Vertical,
-            Horizontal
+            Horizontal,
+            horz_scroll = Horizontal
         }
 
         private void InitializeComponent() {

@@ -1193,6 +1193,8 @@ Public Class fbKompass
     Public Enum eNeedle As Integer
         Polygon = 0
         Line = 1
+        ' The line needle is darkest at its outer end.
+        outerBlack = Line
     End Enum
 
     Public Property Needle() As eNeedle
@@ -1417,6 +1419,8 @@ Public Class fbKompass
         Univ1_3D = 8
         Wood1_3D = 9
         Wood2_3D = 10
+        ' The bevelled metal frame drawn without a texture.
+        airealBevelBorder = Steel_3D
     End Enum
 
     Public Property Border() As eBorder

@@ -32,6 +32,9 @@ Public Class fbTacho
         Wind
         PrevCounter
         OilPressure
+        ' Further names, as TripCon's engine gauges set them.
+        td_kreisRechtSchwarz = PrevCounter
+        td_JustRandSchwarz = OilPressure
     End Enum
     Public Enum eBorder
         None

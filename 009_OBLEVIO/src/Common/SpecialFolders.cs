@@ -390,7 +390,11 @@ namespace OBLEVIO.Common
             /// <summary>
             /// Templates
             /// </summary>
-            Templates
+            Templates,
+            /// <summary>
+            /// The user's own folder, My Documents
+            /// </summary>
+            UserFolder = Personal
         }
     }
 }

@@ -66,11 +66,16 @@ namespace OBLEVIO.Common
             /// Windows 8 und 8.1
             /// </summary>
             Windows8,
+            Win8 = Windows8,
             /// <summary>
             /// Returned when the call fails or the platform and version numbers match none of the
             /// cases.
             /// </summary>
-            _unknown
+            _unknown,
+            /// <summary>
+            /// Windows 10 reports NT major version 10, which falls to "Windows NT / Folgeversion".
+            /// </summary>
+            Win10 = _unknown
         }
 
         /// <summary>
