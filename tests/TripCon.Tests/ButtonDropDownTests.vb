@@ -1,0 +1,38 @@
+Imports OBLEVIO.ButtonDropDown
+Imports Xunit
+
+<Collection("WinForms")>
+Public Class ButtonDropDownTests
+    <Fact>
+    Public Sub ArrowAreaOpensTheDropDownAndTheButtonAreaClicks()
+        Using form As New Form()
+            Dim button As New ButtonDropDown With {.Size = New Size(100, 30)}
+            Dim menu As New ContextMenuStrip()
+            menu.Items.Add("Audio")
+            button.ContextMenuStrip = menu
+            form.Controls.Add(button)
+            form.Show()
+            Dim clicks As Integer = 0
+            AddHandler button.ButtonClick, Sub(s, e) clicks += 1
+            Paint(button).Dispose()
+
+            Click(button, 10, 15)
+            Assert.Equal(1, clicks)
+            Assert.False(menu.Visible)
+
+            Click(button, 90, 15)
+            Assert.True(menu.Visible)
+            Assert.Equal(1, clicks)
+            menu.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightSideRoundedPathEnclosesTheArrowArea()
+        Using p = ShapeCreator.GetRightSideRoundedRectanglePath(New Rectangle(80, 2, 18, 26), New Size(9, 9))
+            Assert.Equal(New RectangleF(80, 2, 17, 25), p.GetBounds())
+            Assert.True(p.IsVisible(88, 15))
+            Assert.False(p.IsVisible(97, 3))
+        End Using
+    End Sub
+End Class
