@@ -1,7 +1,5 @@
 using System.Collections.Generic;
 
-using OBLEVIO.CommonDefinitions.Classes;
-
 namespace OBLEVIO.NMEA0183
 {
 	/// <summary>

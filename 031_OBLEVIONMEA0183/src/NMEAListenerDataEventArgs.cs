@@ -96,19 +96,33 @@ namespace OBLEVIO.NMEA0183
 
         //AIS
         VDM = 25,
-        VDO = 26
+        VDO = 26,
+
+        //Own
+        PINCON = 27,
+
+        // The names TripCon uses for the same values.
+        ndtUnknown = unknown,
+        ndtRMC = RMC,
+        ndtVLW = VLW,
+        ndtMTW = MTW,
+        ndtVTG = VTG,
+        ndtVHW = VHW,
+        ndtMWV = MWV,
+        ndtVWR = VWR,
+        ndtMTA = MTA,
+        ndtMMB = MMB,
+        ndtDBT = DBT,
+        ndtDPT = DPT,
+        ndtMDA = MDA,
+        ndtXDR = XDR,
+        PAIS = VDM
     }
     public delegate void NMEAListenerStringHandler(object o, NMEAListenerStringEventArgs e);
 
     public delegate void NMEAListenerHandler(object o, NMEAListenerEventArgs e);
 
     public delegate void NMEAListenerDataHandler(object o, NMEAListenerDataEventArgs e);
-
-    public delegate void TLLReceivedHandler(object o, TLLReceivedEventArgs e);
-
-    public delegate void TTMReceivedHandler(object o, TTMReceivedEventArgs e);
-
-    public delegate void TargetEventHandler(object o, TargetEventArgs e);
 
 
 

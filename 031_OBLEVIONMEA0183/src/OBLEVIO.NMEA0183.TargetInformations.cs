@@ -146,8 +146,8 @@ namespace OBLEVIO.NMEA0183
 				changes = true;
 				this.Name = tll.TargetName;
 			}
-			// unknown means not reported, so the stored state stays.
-			if(!this.State.Equals(tll.TargetState) && tll.TargetState != eTargetState.unknown)
+			// invalid means not reported, so the stored state stays.
+			if(!this.State.Equals(tll.TargetState) && tll.TargetState != eTargetState.invalid)
 			{
 				changes = true;
 				this.State = tll.TargetState;

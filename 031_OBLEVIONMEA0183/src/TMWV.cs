@@ -1,5 +1,3 @@
-using OBLEVIO.CommonDefinitions.Classes;
-
 namespace OBLEVIO.NMEA0183
 {
 	public class TMWV : AbstractNMEAData

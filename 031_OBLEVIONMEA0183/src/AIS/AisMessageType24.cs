@@ -6,7 +6,7 @@ namespace OBLEVIO.NMEA0183.AIS
     /// Static data report in two parts. Which fields are filled depends on the part number, and
     /// fields of the other part stay null or 0.
     /// </summary>
-    public class AisMessageType24 : AbstractAISData, IAisUniversal
+    public partial class AisMessageType24 : AbstractAISData, IAisUniversal
     {
         #region AisMessageType1_3 members
         private uint partNumber;             // Part number = 0 for mmsi/name; 1 for CS, Shiptype, Vendorid, Patnumber
@@ -19,7 +19,6 @@ namespace OBLEVIO.NMEA0183.AIS
             : base(24)
         { }
 
-        private uint vendorId;                 // 18 x 6 bit ASCII characters, Add vendor ID for possible parts A and B
         private string callsign;            // 7 x 6 bit ASCII characters, @@@@@@@ (0x400000000000) not available = default; see A.36.6.2 for encoding rules 
         private uint spare;                  //  Spare or as required by manufacturer; Default “00” binary…“00” 
 
@@ -30,22 +29,24 @@ namespace OBLEVIO.NMEA0183.AIS
         private uint dimStarboard;             //  Protruding starboard in meters, 63 = ≥ 63 m, 0 = not available = default 
         
         /// <summary>
-        /// Unlike the other message types, rawdata is not copied here. The 2-bit part number is
-        /// read first because it selects the layout that follows.
+        /// The 2-bit part number is read first because it selects the layout that follows.
         /// </summary>
         public AisMessageType24(AbstractAISData uni)
             : base(24)
         {
             mmsi = uni.MMSI;
+            rawdata = uni.getRawdata();
             partNumber = uni.extractUintValue(2);
             if (partNumber == 0)
                 vesselname = uni.extractStringValue(120).Trim().TrimEnd('@');
             else
             {
-                // Part 1 layout: ship type 8 bits, vendor 54, call sign 42 (7 characters),
-                // dimensions 30, spare 6.
+                // Part 1 layout: ship type 8 bits, vendor 18 (3 characters), model 4, serial 20,
+                // call sign 42 (7 characters), dimensions 30, spare 6.
                 shiptype = (eShiptype) uni.extractUintValue(8);
-                vendorId =  uni.extractUintValue(54);
+                vendorid = uni.extractStringValue(18).Trim().TrimEnd('@');
+                model = uni.extractUintValue(4);
+                serial = uni.extractUintValue(20);
                 callsign = uni.extractStringValue(42).Trim().TrimEnd('@');
                 dimBow = uni.extractUintValue(9);
                 dimStern = uni.extractUintValue(9);

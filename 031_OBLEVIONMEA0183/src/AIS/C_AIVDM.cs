@@ -7,7 +7,6 @@ using OBLEVIO.NMEA0183.SOLROTOR;
 
 namespace OBLEVIO.NMEA0183.AIS
 {
-    using Device.Location;
     /// <summary>
     /// Collects the AIVDM sentences from other vessels, reassembles multi-part messages, and hands
     /// the results off to background work.

@@ -4,7 +4,6 @@ using System.Linq;
 
 namespace OBLEVIO.NMEA0183.AIS
 {
-    using Device.Location;
     /// <summary>
     /// Collects the own-vessel sentences, reassembles multi-part messages, and keeps per-vessel
     /// records up to date.
