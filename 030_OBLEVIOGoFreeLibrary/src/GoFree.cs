@@ -142,8 +142,6 @@ namespace OBLEVIO.GoFreeLibrary
 			byte[] localMacAddressData = tConnectionParameters.getLocalMacAddressData();
 			List<MFD> Devices = null;
 			bool flag = false;
-			// Connect always returns false, so isConnected() on the result is false even when
-			// displays were found.
 			flag = Connect(localIP, localMacAddressData, timeout, lookingForMFD, out Devices);
 			conResult = new TConnectionResult(flag, Devices);
 			// Wakes scanAdapter; the result is stored before this so the waiting caller never sees
@@ -375,6 +373,7 @@ namespace OBLEVIO.GoFreeLibrary
 								continue;
 							}
 							Devices.Add(mfd);
+							result = true;
 							mfd.openJsonConnection();
 							mfd.InitializeScreenMirrorProtocol();
 							mfd.MirrorConnectionStatusChanged += Handle_MirrorConnectionStatusChanged;
