@@ -21,7 +21,15 @@ namespace WIBReaderDll
             wib3,
             wibe,
             wib3s,
-            wib4s
+            wib4s,
+
+            // The names TripCon uses for the same devices.
+            WIBold = wib1,
+            WIBstore = wib2,
+            WIBMinus = wib2b,
+            WIB = wib3,
+            WIBPlus1 = wib3s,
+            WIBPlus2 = wib4s
         }
 
         public enum eTypeOfMessage
@@ -37,7 +45,14 @@ namespace WIBReaderDll
             BOSTON_FAX,
             HALIFAX_FAX,
             TEMPERATURE,
-            PRESSURE
+            PRESSURE,
+
+            // The names TripCon uses for the same kinds of message.
+            Wetter = DWD_GERMAN,
+            Sonstiges = NAVTEX490,
+            Message = NAVTEX518,
+            MSLP = DWD_FAX,
+            Luftdruck = BAROGRAPH
         }
 
         /// <summary>
