@@ -33,8 +33,9 @@ namespace OBLEVIO
                     Image img = setData(Image.FromStream(memImage));
 
                     MemoryStream memnew = new MemoryStream();
-                    // Re-encodes in the decoded image's own format so a JPEG input stays JPEG.
-                    img.Save(memnew, img.RawFormat);
+                    // Re-encodes in the decoded image's own format so a JPEG input stays JPEG,
+                    // with the properties written as EXIF segment.
+                    Exif.save(img, memnew);
                     memnew.Seek(0, SeekOrigin.Begin);
                     return memnew;
                 }
