@@ -14,8 +14,8 @@ namespace OBLEVIO.NMEA0183
 		}
 
 		/// <summary>
-		/// Fields 3, 5 and 7 hold pressure, water and air temperature; any parse failure leaves the
-		/// fields already set and the rest null.
+		/// Fields 3, 5 and 7 hold pressure in bar, air and water temperature; any parse failure
+		/// leaves the fields already set and the rest null.
 		/// </summary>
 		protected override void parse()
 		{
@@ -23,13 +23,12 @@ namespace OBLEVIO.NMEA0183
 			try
 			{
 				Luftdruck = getParamAsDouble(param, 3);
-				Wassertemperatur = getParamAsDouble(param, 5);
-				Lufttemperatur = getParamAsDouble(param, 7);
+				Lufttemperatur = getParamAsDouble(param, 5);
+				Wassertemperatur = getParamAsDouble(param, 7);
 				if (Luftdruck.HasValue)
 				{
-					// The divided value is stored as-is; field 3 is read as 1013.0 and becomes
-					// 1.013.
-					Luftdruck = Luftdruck / 1000;
+					// Bar to hPa, like XDR and MMB: 1.013 becomes 1013.
+					Luftdruck = Luftdruck * BarTohPa;
 				}
 			}
 			catch

@@ -71,6 +71,8 @@ namespace OBLEVIO.NMEA0183.AIS
                     switch (data.MessageType)
                     {
                         case 1:
+                        case 2:
+                        case 3:
                         case 4:
                         case 5:
                         case 9:

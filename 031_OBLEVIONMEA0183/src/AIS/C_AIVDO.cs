@@ -44,7 +44,7 @@ namespace OBLEVIO.NMEA0183.AIS
         public event AisListenerHandler DataReceived;
 
         /// <summary>
-        /// Only message types 1, 5, 9, 18, 19 and 24 are stored and forwarded. Any other merged
+        /// Only message types 1 to 3, 5, 9, 18, 19 and 24 are stored and forwarded. Any other merged
         /// message is dropped silently.
         /// </summary>
         public void add(AIVDO VDO)
@@ -56,6 +56,8 @@ namespace OBLEVIO.NMEA0183.AIS
                 switch (data.MessageType)
                 {
                     case 1:
+                    case 2:
+                    case 3:
                     case 5:
                     case 9:
                     case 18:
