@@ -747,6 +747,10 @@ Public Class ds_LogDetails
             MyBase.Columns.Add(Me.columnStatus)
             Me.columnComment = New Global.System.Data.DataColumn("Comment", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnComment)
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("WaterTemp", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("TypeOfDrive", GetType(Integer)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("Title", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("SoG_kn", GetType(Double)))
             Me.columnLogID.AutoIncrement = true
             Me.columnLogID.AllowDBNull = false
             Me.columnView_Triplog.MaxLength = 2011

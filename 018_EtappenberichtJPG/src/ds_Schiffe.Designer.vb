@@ -513,6 +513,9 @@ Public Class ds_Schiffe
             MyBase.Columns.Add(Me.columnPassHeight)
             Me.columnPicture = New Global.System.Data.DataColumn("Picture", GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnPicture)
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("ShipCount", GetType(Integer)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("VonDZ", GetType(Date)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("BisDZ", GetType(Date)))
             Me.columnShipID.ReadOnly = True
             Me.columnTypeOfDrive.ReadOnly = True
             Me.columnTypeOfDrive.MaxLength = 10

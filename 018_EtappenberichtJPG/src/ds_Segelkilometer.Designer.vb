@@ -500,6 +500,14 @@ Public Class ds_Segelkilometer
             MyBase.Columns.Add(Me.columnToern_Segel_NM)
             Me.columnToern_Motor_NM = New Global.System.Data.DataColumn("Toern_Motor_NM", GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnToern_Motor_NM)
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("distGesamt", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("distSegel", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("distMotor", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("Gesamt", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("Segel", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("Motor", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("GesMotor", GetType(String)))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("GesSegel", GetType(String)))
             Me.columnGesamtVon.ReadOnly = true
             Me.columnGesamtBis.ReadOnly = true
             Me.columnGesamt_NM.ReadOnly = true
