@@ -6,7 +6,7 @@ using Microsoft.Reporting.WinForms;
 using System.Reflection;
 using System.Xml;
 using OBLEVIO.DBConnector;
-using OBLEVIO.DBConnector.def;
+using static OBLEVIO.DBConnector.def;
 using System.Runtime.InteropServices;
 
 namespace FuelReport
@@ -105,7 +105,7 @@ namespace FuelReport
             //shipinfo zusammenbauen
             DC_FuelReportShipInfo d = db.ReportFuelReport.getShipinfo(_ShipID);
             string shipinfo = getTranslation(75702) + " ";
-            shipinfo += (d.getTypeOfDrive() == eDriveType.dtElectric ? getTranslation(10600) : getTranslation(10601));//Elektroantrieb, Verbrennungsmotor
+            shipinfo += (d.getTypeOfDrive() == eDriveType.Motor ? getTranslation(10600) : getTranslation(10601));//Elektroantrieb, Verbrennungsmotor
             shipinfo += (" " + d.getShipname() + " - " + d.getEngine());
 
             List<ReportParameter> parameter = new List<ReportParameter>();
