@@ -867,9 +867,8 @@ public static void OpenVirtualKeyboard()
     // Nothing is launched when the keyboard is disabled or when the helper executable is missing
     // from the application folder.
     if (OnScreenKeyboardIsEnabled) {
-        // CodeBase is a file URI, so it is turned into a local path through Uri before the
-        // directory is combined.
-        string ApplicationPath = new Uri(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase)).LocalPath;
+        // The helper lies in the application folder.
+        string ApplicationPath = AppDomain.CurrentDomain.BaseDirectory;
         string FullPath = System.IO.Path.Combine(ApplicationPath, "EnableTabTipAnyCpu.exe");
         if (System.IO.File.Exists(FullPath)) {
             ProcessStartInfo info = new ProcessStartInfo(ApplicationPath);
