@@ -264,7 +264,8 @@ namespace OBLEVIO.VideoCaptureLib
 				{
 					// The builder is needed only while building; the graph keeps the filters added
 					// to it.
-					Marshal.ReleaseComObject(captureGraphBuilder); captureGraphBuilder = null;
+					// Only DirectShow's own COM objects are released; managed filters need no release.
+					if (Marshal.IsComObject(captureGraphBuilder)) Marshal.ReleaseComObject(captureGraphBuilder); captureGraphBuilder = null;
 				}
 			}
 		}
@@ -363,11 +364,11 @@ namespace OBLEVIO.VideoCaptureLib
 
 				if (m_sampGrabber != null)
 				{
-					Marshal.ReleaseComObject(m_sampGrabber); m_sampGrabber = null;
+					if (Marshal.IsComObject(m_sampGrabber)) Marshal.ReleaseComObject(m_sampGrabber); m_sampGrabber = null;
 				}
 				if (m_FilterGraph != null)
 				{
-					Marshal.ReleaseComObject(m_FilterGraph); m_FilterGraph = null;
+					if (Marshal.IsComObject(m_FilterGraph)) Marshal.ReleaseComObject(m_FilterGraph); m_FilterGraph = null;
 				}
 
 			}

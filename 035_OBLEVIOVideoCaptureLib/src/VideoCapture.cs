@@ -201,10 +201,10 @@ namespace OBLEVIO.VideoCaptureLib
 				DsError.ThrowExceptionForHR(videoWindow.put_Visible(OABool.True));
 
 				// The graph keeps its own references to the mux and writer, so releasing these
-				// local ones leaves the filters in place.
-				Marshal.ReleaseComObject(muxFilter);
-				Marshal.ReleaseComObject(sink);
-				Marshal.ReleaseComObject(capGraph);
+				// local ones leaves the filters in place. Managed filters are no COM objects and need no release.
+				if (Marshal.IsComObject(muxFilter)) Marshal.ReleaseComObject(muxFilter);
+				if (Marshal.IsComObject(sink)) Marshal.ReleaseComObject(sink);
+				if (Marshal.IsComObject(capGraph)) Marshal.ReleaseComObject(capGraph);
 			}
 		}
 
@@ -251,7 +251,7 @@ namespace OBLEVIO.VideoCaptureLib
 
 					if (graphBuilder != null)
 					{
-						Marshal.ReleaseComObject(graphBuilder); graphBuilder = null;
+						if (Marshal.IsComObject(graphBuilder)) Marshal.ReleaseComObject(graphBuilder); graphBuilder = null;
 					}
 				}
 			}
