@@ -50,7 +50,7 @@ Namespace SeaCon
         Dim rtspReconnectIfFrameTooOldTimer As New Timers.Timer(500.0)
 
         Private _GoFreeReconnectAction As eGoFreeReconnectAction = eGoFreeReconnectAction.none
-        Public Sub init()
+        Public Sub init() Implements OBLEVIO.IGoFree.init
             ' Runs uninit first, so calling init again, as the reconnect worker does, drops the
             ' old ID 0 listeners and detaches the old instance's info and search handlers.
             uninit()
@@ -135,7 +135,7 @@ Namespace SeaCon
             End If
         End Sub
 
-        Public Sub uninit()
+        Public Sub uninit() Implements OBLEVIO.IGoFree.uninit
             If gofree IsNot Nothing Then
                 RemoveHandler gofree.AddInfo, AddressOf Handle_AddInfoReceived
                 RemoveHandler gofree.EventSearchCompleted, AddressOf Handle_GoFreeSearchCompleted
@@ -185,7 +185,7 @@ Namespace SeaCon
 
         Private gofreeTimer As System.Threading.Timer
         Private lastCheck As Boolean = False
-        Public Event GoFreeDeviceAdded As EventHandler
+        Public Event GoFreeDeviceAdded As EventHandler Implements OBLEVIO.IGoFree.GoFreeDeviceAdded
 
         Private Sub Handle_GoFreeDeviceAdded(ByVal sender As Object, ByVal e As EventArgs)
             ' The library raises this event with the device itself as sender.
