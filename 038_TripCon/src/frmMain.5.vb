@@ -52,9 +52,9 @@ Partial Public Class frmMain
         mnu_Kurs = New AnimatedContextMenuStrip
         mnu_Kurs.Renderer = New OBLEVIO.Common.RadioCheckRenderer 'liegt in OBLEVIO.Common
 
-        it_MissKurs = New ToolStripMenuItem(m_Translation.GetText(eLabelID.KursMissweisenderKurs), Nothing, AddressOf Me.it_MissKurs_Click)
+        it_MissKurs = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.KursMissweisenderKurs), Nothing, AddressOf Me.it_MissKurs_Click)
         mnu_Kurs.Items.Add(it_MissKurs)
-        it_RechtKurs = New ToolStripMenuItem(m_Translation.GetText(eLabelID.KursRechtweisenderKurs), Nothing, AddressOf Me.it_RechtKurs_Click)
+        it_RechtKurs = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.KursRechtweisenderKurs), Nothing, AddressOf Me.it_RechtKurs_Click)
         mnu_Kurs.Items.Add(it_RechtKurs)
 
         CheckLastKurs()
@@ -93,11 +93,11 @@ Partial Public Class frmMain
         If Latitude >= 0 Then
             it_PosLat_N.CheckState = Windows.Forms.CheckState.Checked
             it_PosLat_S.CheckState = Windows.Forms.CheckState.Unchecked
-            clive.ILLatitude.Unit = m_Translation.GetText(eLabelID.Breite_N)
+            clive.ILLatitude.Unit = m_Translation.TT.GetText(eLabelID.Breite_N)
         Else
             it_PosLat_N.CheckState = Windows.Forms.CheckState.Unchecked
             it_PosLat_S.CheckState = Windows.Forms.CheckState.Checked
-            clive.ILLatitude.Unit = m_Translation.GetText(eLabelID.Breite_S)
+            clive.ILLatitude.Unit = m_Translation.TT.GetText(eLabelID.Breite_S)
         End If
     End Sub
 
@@ -106,11 +106,11 @@ Partial Public Class frmMain
         If Longitude >= 0 Then
             it_PosLon_E.CheckState = Windows.Forms.CheckState.Checked
             it_PosLon_W.CheckState = Windows.Forms.CheckState.Unchecked
-            clive.ILLongitude.Unit = m_Translation.GetText(eLabelID.Laenge_E)
+            clive.ILLongitude.Unit = m_Translation.TT.GetText(eLabelID.Laenge_E)
         Else
             it_PosLon_E.CheckState = Windows.Forms.CheckState.Unchecked
             it_PosLon_W.CheckState = Windows.Forms.CheckState.Checked
-            clive.ILLongitude.Unit = m_Translation.GetText(eLabelID.Laenge_W)
+            clive.ILLongitude.Unit = m_Translation.TT.GetText(eLabelID.Laenge_W)
         End If
     End Sub
 
@@ -120,16 +120,16 @@ Partial Public Class frmMain
         mnu_Position = New AnimatedContextMenuStrip
         mnu_Position.Renderer = New OBLEVIO.Common.RadioCheckRenderer 'liegt in OBLEVIO.Common
 
-        it_PosLat_N = New ToolStripMenuItem(m_Translation.GetText(eLabelID.breite_N), Nothing, AddressOf Me.it_PosLat_N_Click)
+        it_PosLat_N = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.breite_N), Nothing, AddressOf Me.it_PosLat_N_Click)
         mnu_Position.Items.Add(it_PosLat_N)
-        it_PosLat_S = New ToolStripMenuItem(m_Translation.GetText(eLabelID.Breite_S), Nothing, AddressOf Me.it_PosLat_S_Click)
+        it_PosLat_S = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.Breite_S), Nothing, AddressOf Me.it_PosLat_S_Click)
         mnu_Position.Items.Add(it_PosLat_S)
 
         mnu_Position.Items.Add("-")
 
-        it_PosLon_E = New ToolStripMenuItem(m_Translation.GetText(eLabelID.Laenge_E), Nothing, AddressOf Me.it_PosLon_E_Click)
+        it_PosLon_E = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.Laenge_E), Nothing, AddressOf Me.it_PosLon_E_Click)
         mnu_Position.Items.Add(it_PosLon_E)
-        it_PosLon_W = New ToolStripMenuItem(m_Translation.GetText(eLabelID.Laenge_W), Nothing, AddressOf Me.it_PosLon_W_Click)
+        it_PosLon_W = New ToolStripMenuItem(m_Translation.TT.GetText(eLabelID.Laenge_W), Nothing, AddressOf Me.it_PosLon_W_Click)
         mnu_Position.Items.Add(it_PosLon_W)
 
         clive.gbx_Position.ContextMenuStrip = mnu_Position
@@ -198,7 +198,7 @@ Partial Public Class frmMain
         dlgStyle_UeberschrabBr.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         dlgStyle_UeberschrabBr.RightImage = My.Resources.achtung
         dlgStyle_UeberschrabBr.RightImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_UeberschrabBr.Buttons = {m_Translation.GetText(eLabelID.UEberschreiben), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_UeberschrabBr.Buttons = {m_Translation.TT.GetText(eLabelID.UEberschreiben), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_UeberschrabBr
     End Function
 
@@ -215,7 +215,7 @@ Partial Public Class frmMain
         dlgStyle_UeberschrabBr.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         dlgStyle_UeberschrabBr.RightImage = My.Resources.achtung
         dlgStyle_UeberschrabBr.RightImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_UeberschrabBr.Buttons = {m_Translation.GetText(eLabelID.WiederherstellungGrafikbeschreibung), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_UeberschrabBr.Buttons = {m_Translation.TT.GetText(eLabelID.WiederherstellungGrafikbeschreibung), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_UeberschrabBr
     End Function
 
@@ -232,7 +232,7 @@ Partial Public Class frmMain
         dlgStyle_UeberschrabBr.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         dlgStyle_UeberschrabBr.RightImage = My.Resources.achtung
         dlgStyle_UeberschrabBr.RightImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_UeberschrabBr.Buttons = {m_Translation.GetText(eLabelID.FaraBackupErstellen), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_UeberschrabBr.Buttons = {m_Translation.TT.GetText(eLabelID.FaraBackupErstellen), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_UeberschrabBr
     End Function
 
@@ -248,7 +248,7 @@ Partial Public Class frmMain
         dlgStyle_DelorNot.ButtonImages = ailItemsImages
         dlgStyle_DelorNot.LeftImage = GetImageFromStream(Ass.GetManifestResourceStream(Me.GetType.Namespace & ".Frage.bmp"))
         dlgStyle_DelorNot.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_DelorNot.Buttons = {m_Translation.GetText(eLabelID.DlgDelYes), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_DelorNot.Buttons = {m_Translation.TT.GetText(eLabelID.DlgDelYes), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_DelorNot
     End Function
 
@@ -266,7 +266,7 @@ Partial Public Class frmMain
         dlgStyle_DelorNot.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         dlgStyle_DelorNot.RightImage = My.Resources.achtung
         dlgStyle_DelorNot.RightImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_DelorNot.Buttons = {m_Translation.GetText(eLabelID.ClearEreignis), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_DelorNot.Buttons = {m_Translation.TT.GetText(eLabelID.ClearEreignis), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_DelorNot
     End Function
 
@@ -283,7 +283,7 @@ Partial Public Class frmMain
         dlgStyle_SaveorNotOrAbort.ButtonImages = ailItemsImages
         dlgStyle_SaveorNotOrAbort.LeftImage = GetImageFromStream(Ass.GetManifestResourceStream(Me.GetType.Namespace & ".Frage.bmp"))
         dlgStyle_SaveorNotOrAbort.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
-        dlgStyle_SaveorNotOrAbort.Buttons = {m_Translation.GetText(eLabelID.DlgSaveYes), m_Translation.GetText(eLabelID.DlgSaveNo), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_SaveorNotOrAbort.Buttons = {m_Translation.TT.GetText(eLabelID.DlgSaveYes), m_Translation.TT.GetText(eLabelID.DlgSaveNo), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_SaveorNotOrAbort
     End Function
 
@@ -302,7 +302,7 @@ Partial Public Class frmMain
         dlgStyle_SegelMotorOrAbort.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         ' Left and right share one bitmap object here, unlike in the error style.
         dlgStyle_SegelMotorOrAbort.RightImage = dlgStyle_SegelMotorOrAbort.LeftImage
-        dlgStyle_SegelMotorOrAbort.Buttons = {m_Translation.GetText(eLabelID.DlgSegelboot), m_Translation.GetText(eLabelID.DlgMotorboot), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_SegelMotorOrAbort.Buttons = {m_Translation.TT.GetText(eLabelID.DlgSegelboot), m_Translation.TT.GetText(eLabelID.DlgMotorboot), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_SegelMotorOrAbort
     End Function
 
@@ -319,7 +319,7 @@ Partial Public Class frmMain
         dlgStyle_BeendenOrNot.LeftImage = GetImageFromStream(Ass.GetManifestResourceStream(Me.GetType.Namespace & ".Frage.bmp"))
         dlgStyle_BeendenOrNot.LeftImage.MakeTransparent(Color.FromKnownColor(KnownColor.Fuchsia))
         dlgStyle_BeendenOrNot.RightImage = dlgStyle_BeendenOrNot.LeftImage
-        dlgStyle_BeendenOrNot.Buttons = {m_Translation.GetText(eLabelID.DlgYesEnde), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_BeendenOrNot.Buttons = {m_Translation.TT.GetText(eLabelID.DlgYesEnde), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_BeendenOrNot
     End Function
     Friend Function Get_DlgStyle_StarttripAbbrechen(pOwner As Form) As DialogStyle
@@ -332,7 +332,7 @@ Partial Public Class frmMain
         ailItemsImages.TransparentColor = Color.FromKnownColor(KnownColor.Fuchsia)
         dlgStyle_StarttripOrNot.ButtonImages = ailItemsImages
         ' This style sets no side images.
-        dlgStyle_StarttripOrNot.Buttons = {m_Translation.GetText(eLabelID.DlgStarttripYes), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_StarttripOrNot.Buttons = {m_Translation.TT.GetText(eLabelID.DlgStarttripYes), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_StarttripOrNot
     End Function
 
@@ -345,7 +345,7 @@ Partial Public Class frmMain
         ailItemsImages.Images.Add(My.Resources.close)
         ailItemsImages.TransparentColor = Color.FromKnownColor(KnownColor.Fuchsia)
         dlgStyle_QuickinfoAbbrechen.ButtonImages = ailItemsImages
-        dlgStyle_QuickinfoAbbrechen.Buttons = {m_Translation.GetText(eLabelID.DlgQuickInfo), m_Translation.GetText(eLabelID.Abbrechen)}
+        dlgStyle_QuickinfoAbbrechen.Buttons = {m_Translation.TT.GetText(eLabelID.DlgQuickInfo), m_Translation.TT.GetText(eLabelID.Abbrechen)}
         Return dlgStyle_QuickinfoAbbrechen
     End Function
 
@@ -423,7 +423,7 @@ Partial Public Class frmMain
                         If GoProHero5.isAvailable Then
                             ax_RTSP.connect(Me.Handle, GoProHero5.getStreamUrl(), value.Name)
                         Else
-                            MessageBox.Show(m_Translation.GetText(eLabelID.GoProHero5_NotAvailable))
+                            MessageBox.Show(m_Translation.TT.GetText(eLabelID.GoProHero5_NotAvailable))
                         End If
                     Catch ex As Exception
                     End Try
@@ -549,14 +549,14 @@ Partial Public Class frmMain
             ' The first two entries are fixed: no camera, which is also the default selection, and
             ' picture file.
             NoCamera = New DC_Camera
-            NoCamera.Comment = m_Translation.GetText(eLabelID.DlgNoCamera)
+            NoCamera.Comment = m_Translation.TT.GetText(eLabelID.DlgNoCamera)
             NoCamera.Type = eCameraType.CAM_NO
             NoCamera.Name = String.Empty
             Me.Cameras.Add(NoCamera)
             pSelectedCamera = NoCamera
 
             DlgFloppy = New DC_Camera
-            DlgFloppy.Comment = m_Translation.GetText(eLabelID.DlgFloppyPictureFile)
+            DlgFloppy.Comment = m_Translation.TT.GetText(eLabelID.DlgFloppyPictureFile)
             DlgFloppy.Type = eCameraType.CAM_MANUEL
             DlgFloppy.Name = String.Empty
             Me.Cameras.Add(DlgFloppy)

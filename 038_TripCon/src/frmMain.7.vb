@@ -464,22 +464,22 @@ Partial Public Class frmMain
             SelectedMFD.Disconnect()
         End If
 
-        m_main.DisposeObject(MFDVideoForm)
+        m_main1.DisposeObject(MFDVideoForm)
         MFDVideoForm = Nothing
 
         tmr_GetNMEA.Stop()
 
-        m_main.DisposeObject(pViewBmpStream)
+        m_main1.DisposeObject(pViewBmpStream)
         pViewBmpStream = Nothing
         lbl_ProgressInfo.Text = TT.GetText(eLabelID.lbl_unconfigured)
         SetSmallSize()
-        m_main.DisposeObject(pBesegelung)
+        m_main1.DisposeObject(pBesegelung)
         pBesegelung = Nothing
-        m_main.DisposeObject(pMotorisierung)
+        m_main1.DisposeObject(pMotorisierung)
         pMotorisierung = Nothing
-        m_main.DisposeObject(pViewBesegelung)
+        m_main1.DisposeObject(pViewBesegelung)
         pViewBesegelung = Nothing
-        m_main.DisposeObject(pViewMotorisierung)
+        m_main1.DisposeObject(pViewMotorisierung)
         pViewMotorisierung = Nothing
 
         Webcam = Nothing
@@ -512,7 +512,7 @@ Partial Public Class frmMain
 
         SetSmallSize()
 
-        m_main.DisposeObject(JobInfo)
+        m_main1.DisposeObject(JobInfo)
         JobInfo = Nothing
 
         Try
@@ -541,7 +541,7 @@ Partial Public Class frmMain
         db.CloseConnection()
 
         LogInfo("Close logfile and exit application", m_Tools.eLogInfoType.info, 0)
-        m_main.DisposeObject(ErrLog)
+        m_main1.DisposeObject(ErrLog)
         ErrLog = Nothing
 
         ' Kill ends the process immediately, so whatever must be saved or closed has to happen
