@@ -69,6 +69,6 @@ namespace OBLEVIO
 			}
 		}
 
-		internal static string AppPath => new Uri(Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase)).LocalPath;
+		internal static string AppPath => Path.GetDirectoryName(new Uri(Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath);
 	}
 }

@@ -35,7 +35,7 @@ namespace TripConUpdater
 
 		private string KeyPath = RegSoftware + "\\" + Manufacturer + "\\" + ProduktName;
 
-		private string UrlPath = "https://updates.example/download/patch/";
+		private string UrlPath = Properties.Settings.Default.UrlPath;
 
 		private eProgress Progress;
 

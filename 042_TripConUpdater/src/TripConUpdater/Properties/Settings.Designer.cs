@@ -13,5 +13,15 @@ namespace TripConUpdater.Properties
 				return defaultInstance;
 			}
 		}
+
+		[global::System.Configuration.ApplicationScopedSetting]
+		[global::System.Configuration.DefaultSettingValue("https://updates.example/download/patch/")]
+		public string UrlPath
+		{
+			get
+			{
+				return (string)this["UrlPath"];
+			}
+		}
 	}
 }
