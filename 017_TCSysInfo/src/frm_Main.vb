@@ -226,17 +226,15 @@ Public Class frm_Main
 
             GetPathInfo(System.IO.Path.Combine(companyPath, "Backup"))
             GetPathInfo(System.IO.Path.Combine(companyPath, "Logfiles"))
-            GetPathInfo(System.IO.Path.Combine(companyPath, "Export\Bilder"))
-            GetPathInfo(System.IO.Path.Combine(companyPath, "Export\Audio"))
+            GetPathInfo(System.IO.Path.Combine(companyPath, "Export\Images"))
+            GetPathInfo(System.IO.Path.Combine(companyPath, "Export\Audio & Video"))
             GetPathInfo(System.IO.Path.Combine(companyPath, "Export\GoogleEarth"))
             GetPathInfo(System.IO.Path.Combine(companyPath, "Import\RemoteFoto"))
-            GetPathInfo(System.IO.Path.Combine(companyPath, "Import\Wetter"))
+            GetPathInfo(System.IO.Path.Combine(companyPath, "Import\Weather"))
 
             GetDirectoryContent(startupPath)
             txt.AppendText(vbCrLf)
 
-            ' GetFiles throws if this folder does not exist; with no Catch, the log file below is
-            ' then not appended.
             GetDirectoryContent(companyPath)
             txt.AppendText(vbCrLf)
 
@@ -256,6 +254,7 @@ Public Class frm_Main
     Private Sub GetDirectoryContent(Path As String)
 
         txt.AppendText("Inhalt von '" & Path & "'" & vbCrLf)
+        If Not System.IO.Directory.Exists(Path) Then Return
 
         For Each file As String In System.IO.Directory.GetFiles(Path)
 

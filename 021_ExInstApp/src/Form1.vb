@@ -161,7 +161,8 @@ Public Class Form1
 
     Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
-        Dim action As String = Environment.GetCommandLineArgs(1).ToLower
+        Dim args() As String = Environment.GetCommandLineArgs()
+        Dim action As String = If(args.Length > 1, args(1).ToLower, String.Empty)
 
         Tools.GetRegistryValue(Tools.eRootKey.HKEY_LOCAL_MACHINE, KeyPath, "SetupDir", srcDir)
         Tools.GetRegistryValue(Tools.eRootKey.HKEY_LOCAL_MACHINE, KeyPath, "InstallDir", InstallDir)
@@ -552,6 +553,7 @@ Public Class Form1
         Finally
             Me.Cursor = Cursors.Default
         End Try
+        Check_AcrobatReader()
 
     End Sub
 
@@ -565,7 +567,7 @@ Public Class Form1
             Dim body As String = String.Format(TextLookup.GetText(TextLookup.eLabelID.Installer_0020), vbCrLf)
             Dim title As String = TextLookup.GetText(TextLookup.eLabelID.Installer_0021)
             Dim link As String = TextLookup.GetText(TextLookup.eLabelID.Installer_0022)
-            ShowAppMissing(link, body, title)
+            ShowAppMissing(title, body, link)
         End If
 
     End Sub
@@ -579,14 +581,14 @@ Public Class Form1
         GetFileExtApp = String.Empty
 
         iniStr = RegSoftware & "/Microsoft/Windows/CurrentVersion/Explorer/FileExts/" & Extension
-        GetRegistryValue(Microsoft.Win32.RegistryHive.CurrentUser, iniStr, "Application", GetFileExtApp)
+        GetRegistryValue(CType(Microsoft.Win32.RegistryHive.CurrentUser, eRootKey), iniStr, "Application", GetFileExtApp)
 
         If GetFileExtApp = String.Empty Then
             'If Value does not exist
             GetRegistryValue(eRootKey.HKEY_CLASSES_ROOT, Extension, "", Extension)
 
             iniStr = Extension & "/Shell/Open/Command"
-            GetRegistryValue(Microsoft.Win32.RegistryHive.ClassesRoot, iniStr, "", GetFileExtApp)
+            GetRegistryValue(CType(Microsoft.Win32.RegistryHive.ClassesRoot, eRootKey), iniStr, "", GetFileExtApp)
         End If
     End Function
 
@@ -665,7 +667,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub btn_Weiter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btn_Weiter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_DeleteData.Click
 
         With edt_UninstallOverview
 
@@ -911,6 +913,40 @@ Public Class Form1
 
         pnl_InstallOverview.Visible = False
         pnl_PathConfig.Visible = True
+
+    End Sub
+
+    Private Sub ShowPathConfig(ByVal PathConfig As ePathConfig)
+
+        AktPathConfig = PathConfig
+        lbl_Path.Text = lst_PathConfig.Item(AktPathConfig).SettingValue
+        btn_Back.Enabled = AktPathConfig > ePathConfig.Backup
+
+    End Sub
+
+    Private Sub btn_Back_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Back.Click
+        ShowPathConfig(AktPathConfig - 1)
+    End Sub
+
+    Private Sub btn_Next_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Next.Click
+
+        If AktPathConfig + 1 = ePathConfig.Overview Then
+            PrepareInstall(False)
+        Else
+            ShowPathConfig(AktPathConfig + 1)
+        End If
+
+    End Sub
+
+    Private Sub btn_ChangePath_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_ChangePath.Click
+
+        Dim fld As New FolderBrowserDialog
+        fld.ShowNewFolderButton = True
+        fld.SelectedPath = lbl_Path.Text
+        If fld.ShowDialog() = Forms.DialogResult.OK Then
+            lst_PathConfig.Item(AktPathConfig) = New TPathConfig(lst_PathConfig.Item(AktPathConfig).SettingKey, fld.SelectedPath)
+            lbl_Path.Text = fld.SelectedPath
+        End If
 
     End Sub
 
