@@ -19,7 +19,15 @@ namespace OBLEVIO.DBConnector
             NordOstsee = 1,
             Mittelmeer = 2,
             Nordatlantik = 3,
-            WestEurSeas = 4
+            WestEurSeas = 4,
+            // Names TripCon (038) uses: the DWD regions of its bulletin codes
+            Nord = NordOstsee,
+            West = Mittelmeer,
+            Ost = Nordatlantik,
+            Süd = WestEurSeas,
+            WestEuropSeasAtl = WestEurSeas,
+            // bulletins for more than one region
+            Supra = 5,
         }
         public enum eWetterberichtstyp
         {
@@ -28,6 +36,16 @@ namespace OBLEVIO.DBConnector
             Warnungen = 2,
             Hinweise = 3,
             Sonstige = -1,
+            // Names TripCon (038) uses
+            Vorhersage = Berichte,
+            Report = Berichte,
+            Warnung = Warnungen,
+            Warning = Warnungen,
+            Hint = Hinweise,
+            StationDaten = Stationsmeldungen,
+            // bulletin kinds that have no value above
+            Situation = 5,
+            TagesAussicht = 6,
         }
         public enum eWettercode
         {
@@ -51,7 +69,10 @@ namespace OBLEVIO.DBConnector
             WWXX60,
             WOEN69,
             WOBQ61,
-            SMVX
+            SMVX,
+            // Names TripCon (038) uses
+            NotFound = Unknown,
+            BarogrammGet,
         }
 
         public enum eWeatherValueType
@@ -61,6 +82,21 @@ namespace OBLEVIO.DBConnector
             image = 2,
             opg = 3,
             url = 4,
+            // Names TripCon (038) uses
+            TextFilename = txt,
+            TextFaxfile = txt,
+            Nachricht = txt,
+            isTextTransmission = txt,
+            ImageFilename = image,
+            Imagefile = image,
+            Bild = image,
+            isImageTransmission = image,
+            isGrpxTransmission = image,
+            OpenWeatherMap = opg,
+            Anker = opg,
+            Windfinder = url,
+            Stamm = url,
+            isLinkTransmission = url,
         }
 
         public enum oldeRecordType
@@ -341,7 +377,22 @@ namespace OBLEVIO.DBConnector
             /// <summary>
             /// copy of a ship's engine for a running trip
             /// </summary>
-            Running = 5
+            Running = 5,
+            // Names TripCon (038) uses
+            isActive = active,
+            IS_ACTIVE = active,
+            Activated = active,
+            activ = active,
+            aktiv = active,
+            istaktiv = active,
+            True = active,
+            Ja = active,
+            isInactive = inactive,
+            Nein = inactive,
+            Hidden = invisible,
+            Fix = invisible,
+            BeimStart = invisible,
+            autologpersonOnly = invisible,
         }
 
        
@@ -409,19 +460,40 @@ namespace OBLEVIO.DBConnector
         {
             _Default = 0,
             German = 7,
-            English = 9
+            English = 9,
+            // Names TripCon (038) uses
+            Undefined = _Default,
+            Deutsch = German,
+            AK_German = German,
+            GB = English,
+            AK_English = English,
         }
 
         public enum eAntriebsArt
         {
             Segel = 1,
-            Motor = 2
+            Motor = 2,
+            // Names TripCon (038) uses
+            Segelschiff = Segel,
+            Sailvessel = Segel,
+            reiner_Segler = Segel,
+            SegelMomentor = Segel,
+            Motorschiff = Motor,
+            Motorvessel = Motor,
+            reiner_Motorer = Motor,
+            SementjeMotor = Motor,
+            // drive kinds that have no value above
+            Ruder = 3,
+            Mischantrieb = 4,
         }
 
         public enum eDriveType
         {
             Segel = 1,
-            Motor = 2
+            Motor = 2,
+            // Names TripCon (038) uses
+            Transmission = Segel,
+            Diesel = Motor,
         }
 
         public struct DV_LegReportAntrieb
@@ -2257,7 +2329,7 @@ namespace OBLEVIO.DBConnector
             Base_Done = 80030,
             Beaufort = 80031,
             Bezeichnung = 80032,
-            Bft = 80033,
+            Bft = Unit_WindSpeed_bft,
             Bild = 80034,
             Bildername_erweiterung = 80035,
             BindReefTyp = 80036,
@@ -2418,10 +2490,10 @@ namespace OBLEVIO.DBConnector
             Export_OpenWith = 80188,
             Exporting_SaveInLocalDirectory = 80189,
             FAHRENHEIT_Temperature = 80190,
-            FBPermission_Caption = 80191,
-            FBPermission_Disallow = 80192,
-            FBPermission_Permission = 80193,
-            FBPermission_PleaseWait = 80194,
+            FBPermission_Caption = frmConfig_1092,
+            FBPermission_Disallow = frmConfig_1091,
+            FBPermission_Permission = frmConfig_1090,
+            FBPermission_PleaseWait = frmConfig_1086,
             FORM_ADD_CAMERA_CAPTION = 80195,
             FORM_ADD_IMAGE_CAPTION = 80196,
             FUP_Label_ViewLogevent = 80197,
@@ -2679,8 +2751,8 @@ namespace OBLEVIO.DBConnector
             Par2_Hide = 80449,
             Par2_Parameter = 80450,
             Par2_Show = 80451,
-            Par_Antrieb = 80452,
-            Par_Ausstattung = 80453,
+            Par_Antrieb = Label__Antrieb,
+            Par_Ausstattung = Label__Schiffsausstattung,
             Picture = 80454,
             PlayAudio = 80455,
             Position = 80456,
@@ -2848,17 +2920,17 @@ namespace OBLEVIO.DBConnector
             _Log_Kommentar_AL_Wassertiefe = 80617,
             _Log_Kommentar_Standard = 80618,
             _NewValue = 80619,
-            _Par_Antrieb = 80620,
-            _Par_Binnenrevier = 80621,
-            _Par_Dienst = 80622,
-            _Par_LogEvent = 80623,
-            _Par_Seerevier = 80624,
-            _Par_ShipEquipType = 80625,
+            _Par_Antrieb = Label__Antrieb,
+            _Par_Binnenrevier = Label__Binnenrevier,
+            _Par_Dienst = Label__Dienst,
+            _Par_LogEvent = Label__LogEvent,
+            _Par_Seerevier = Label__Seerevier,
+            _Par_ShipEquipType = Label__Schiffsausstattung,
             _Tooltip_Reffarten = 80626,
             _Wechsel = 80627,
-            _neu_Par_Bewoelkung = 80628,
-            _neu_Par_Niederschlag = 80629,
-            _neu_Par_Sicht = 80630,
+            _neu_Par_Bewoelkung = Label__Bewoelkung,
+            _neu_Par_Niederschlag = Label__Niederschlag,
+            _neu_Par_Sicht = Label__Sicht,
             bitteauswaehlen = 80632,
             btn_Abbrechen = 80634,
             butAccept = 80635,
@@ -3010,6 +3082,57 @@ namespace OBLEVIO.DBConnector
             watertemperature = 80782,
             windBeaufort = 80783,
             windKmh = 80784,
+            // Further names TripCon (038) uses for labels above.
+            butt_OK = Button_OK,
+            butt_Close = Close,
+            CreateReport = Button_CreateReport,
+            str_ReportIsBeingCreated = CreatingReport,
+            MB_File_CantOpenRenamePath = Error_FileNotFound,
+            kmh_Wind = Unit_WindSpeed_kmh,
+            str_SelectDevice = frmMain_1178,
+            str_PleaseSelectDeviceForSearching = frmMain_1179,
+            str_PleaseWait = frmConfig_1086,
+            lbl_RequiredPermissionsDescription = frmConfig_1090,
+            lbl_DisallowPermissionDescription = frmConfig_1091,
+            frm_TwitterPermissions = frmConfig_1092,
+            _Par_Tanks = Label__Tanks,
+            _Par_Stromversorgung = Label__Stromversorgung,
+            _Dim_Names_Besegelung = Label_Antrieb_Gros,
+            _Dim_Names_Segel = Label_Antrieb_Vor,
+            _Dim_Names_Motor = Label_Antrieb_Motor,
+            _Dim_Names_Normal = Label_Reff_None,
+            _Dim_Names_Bindereff = Label_Reff_Binde,
+            _Dim_Names_Rollreff = Label_Reff_Roll,
+            // Label IDs from here up are the user's own entries (S000_Translation).
+            _StartOfUserDefinedEntries = 100000,
+            // Further labels TripCon (038) uses that have none above.
+            Autofill_Message = 80786,
+            DGWActive_CMSTSI_Send_As_EMail = 80787,
+            LicenceDoesNotAllowLiveReport = 80788,
+            List_MinuteFull = 80789,
+            LiveReportConfig = 80790,
+            LiveReportConfig_SendAybeFromToLogentriesTo = 80791,
+            LiveReportConfig_SendLiveReportToCustomEMail = 80792,
+            LiveReportConfig_SendLiveReportToCustomFTP = 80793,
+            LiveReportConfig_SendLiveReportToFTPServer = 80794,
+            LiveReportConfig_SendLiveReportToTripCon = 80795,
+            LiveReportConfig_SendLiveReportToTripConEMail = 80796,
+            LiveReportConfig_SendToTripConError = 80797,
+            LiveReport_FacebookAuthentificationFailed = 80798,
+            LiveReport_TwitterAuthentificationFailed = 80799,
+            Lizenzierung_FalscheSerienNr = 80800,
+            SendAllPictures = 80801,
+            SendDefaultPictureOnly = 80802,
+            SendNoPicture = 80803,
+            SendTo = 80804,
+            SendToTwitter = 80805,
+            ShowMessageDialog = 80806,
+            SocialNetworks_Facebook = 80807,
+            SocialNetworks_Twitter = 80808,
+            TCWebAutoUpload = 80809,
+            TCWebAutoUploadRetryInterval = 80810,
+            lbl_StartDate = 80811,
+            str_FuelReportTitle = 80812,
             // The same labels under another spelling.
             Luftdruck = LuftDruck,
             Nm = NM,
@@ -3041,7 +3164,16 @@ namespace OBLEVIO.DBConnector
             /// <summary>
             /// Newer Videos
             /// </summary>
-            mp4
+            mp4,
+            // Names TripCon (038) uses
+            None = unknown,
+            Foto = jpg,
+            Picture = jpg,
+            Logimage = jpg,
+            WAV = wma,
+            PWEBM = wmv,
+            // the first media type of the main form, before anything is recorded
+            PDA = 6,
         }
 
         /// <summary>
@@ -3063,7 +3195,30 @@ namespace OBLEVIO.DBConnector
             Kurswechsel = (int)eLabelID.Label_LogEvent_Kurswechsel,
             Etappenstart = (int)eLabelID.Label_LogEvent_Etappenstart,
             Dienstwechsel = (int)eLabelID.Label_LogEvent_Dienstwechsel,
-            RemoteEntry = (int)eLabelID.Label_LogEvent_RemoteEntry
+            RemoteEntry = (int)eLabelID.Label_LogEvent_RemoteEntry,
+            // Names TripCon (038) uses
+            Antrieb = Manuell,
+            AutoLog_Interval = Intervall,
+            ALbis1mWaterdepth = Intervall,
+            Autolog_GroundSpeed = GroundSpeed,
+            ALMagnetischeAblenkungKorrigiert = GroundSpeed,
+            Autolog_WaterSpeed = WaterSpeed,
+            ALKorrigierterKompass = WaterSpeed,
+            Autolog_SpeedDelay = SpeedDelay,
+            CorrectGPSSpeed = SpeedDelay,
+            Autolog_WaterDepth = Wassertiefe,
+            ALMinimaleWasserTiefeInMeter = Wassertiefe,
+            Au_ALChangeCourse = Kurswechsel,
+            ChangeCourseCorrectSpeed = Kurswechsel,
+            ChangeGroundCourse = Kurswechsel,
+            OdometerDistance = Distanz,
+            Etappe_starten = Etappenstart,
+            AutoLog = Etappenstart,
+            FotofromDICON_or_Playlooger = Etappenstart,
+            AutoLog_NewPicture = RemoteEntry,
+            SetWaypoint = RemoteEntry,
+            // the closing entry of a trip, which has no label
+            Stop_Log = -1,
         }
 
         public enum eLogeventStyle
@@ -3081,7 +3236,20 @@ namespace OBLEVIO.DBConnector
             /// set" marker in Merge.
             /// </summary>
             off = (int)eLabelID.Label_Motor_Aus,
-            on = (int)eLabelID.Label_Motor_Ein
+            on = (int)eLabelID.Label_Motor_Ein,
+            // Names TripCon (038) uses
+            kA = NotDefined,
+            _nicht_definiert = NotDefined,
+            Auto = NotDefined,
+            Aus = off,
+            Motor_Aus = off,
+            Maschine_Aus = off,
+            Motor__aus_alle_Motoren_aus = off,
+            Motor = on,
+            Start = on,
+            AufDieserUeberfahrt = on,
+            // the first state of an engine the log view shows, before its stored state is set
+            Bremse = -1,
         }
 
         public struct DV_Parameter
@@ -3323,7 +3491,36 @@ namespace OBLEVIO.DBConnector
             Mobotix = 2,
             gofree = 3,
             fromfile = 4,
-            GoProHero5 = 5
+            GoProHero5 = 5,
+            // Names TripCon (038) uses
+            CAM_NO = none,
+            Undefined = none,
+            CAM_WEBCAM = WebCam,
+            VideoCaptureDevice = WebCam,
+            VideoCamera = WebCam,
+            CAM_MXPEG = Mobotix,
+            MXPEG_IP = Mobotix,
+            MobotixIP = Mobotix,
+            CAM_GOFREE = gofree,
+            GoFreeDevice = gofree,
+            MFD = gofree,
+            MFDVision = gofree,
+            CAM_MANUEL = fromfile,
+            CAM_GOPROHERO5 = GoProHero5,
+            GoPro = GoProHero5,
+            // camera kinds that have no value above
+            RTSP = 6,
+            RTSPStream = RTSP,
+            networkCam = 7,
+            Netzwerk = networkCam,
+            mobotixV2 = 8,
+            picture = 9,
+            video = 10,
+            background = 11,
+            isDocumentCamera = 12,
+            istTripCamera = 13,
+            istFishCam = 14,
+            isUserSelectableCamera = 15,
         }
 
         public abstract class ManualOrAutoRecord
@@ -4137,7 +4334,11 @@ namespace OBLEVIO.DBConnector
             /// <summary>
             /// Filed belonging to the structure DC_....LabelID
             /// </summary>
-            LabelID
+            LabelID,
+            // Names TripCon (038) uses
+            Ohne = ID,
+            None = ID,
+            t_TripCon = LabelID,
         }
 
         public struct DV_SetSail
@@ -4187,7 +4388,50 @@ namespace OBLEVIO.DBConnector
             Remote = 9,
             RemoteChanged = 10,
             RemoteAdded = 11,
-            RemoteAddedChanged = 12
+            RemoteAddedChanged = 12,
+            // Names TripCon (038) uses: its log entry and trip kinds, each with its edited form
+            Hand = Manuell,
+            Start = Manuell,
+            Stop = ManuellChanged,
+            Pause = ManuellAdded,
+            End = ManuellAddedChanged,
+            NewObj = Manuell,
+            Normal = Manuell,
+            Changed = ManuellChanged,
+            Open = ManuellAdded,
+            Segel = Manuell,
+            Segel_manuell = ManuellChanged,
+            Dienst = ManuellAdded,
+            Dienst_manuell = ManuellAddedChanged,
+            DB_inserted = ManuellAdded,
+            MOBStatus = Autolog,
+            Routinebeginn = Autolog,
+            Routine = AutologChanged,
+            Manoever = AutologAdded,
+            Manoever_manuell = AutologAddedChanged,
+            LatLongChange = Remote,
+            Ereignis = Remote,
+            Ereignis_manuell = RemoteChanged,
+            Polizeiboarding = RemoteAdded,
+            Polizeiboarding_manuell = RemoteAddedChanged,
+            // states that have no value above
+            Invalid = 13,
+            Cancelled = 14,
+            Automatic_interrupted = 15,
+            Aktiv = 16,
+            Gesperrt = 17,
+            LinkStatusDirectly_OK = 18,
+            LinkStatusOnline_OK = 19,
+            LinkStatusIndirect_OK = 20,
+            LinkStatusDirectly_OtherPersonCannotSend = 21,
+            LinkStatusOnline_OtherPersonCannotSend = 22,
+            LinkStatusIndirect_OtherPersonCannotSend = 23,
+            LinkStatusDirectly_NotAllowedToReceiveFiles = 24,
+            LinkStatusOnline_NotAllowedToReceiveFiles = 25,
+            LinkStatusIndirect_NotAllowedToReceiveFiles = 26,
+            LinkStatusDirectly_NotAllowedToReceiveTexts = 27,
+            LinkStatusOnline_NotAllowedToReceiveTexts = 28,
+            LinkStatusIndirect_NotAllowedToReceiveTexts = 29,
         }
 
         public enum eLCLogentryFilter
