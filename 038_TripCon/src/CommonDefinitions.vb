@@ -110,6 +110,9 @@ Namespace Classes
 
         MFD = 64778
         MFDC = 64779
+
+        ' Name TripCon uses for the unset value
+        unknown = _unknown
     End Enum
 
 End Namespace

@@ -62,6 +62,15 @@ Public Class GD
     Public Enum eTclElementType
         serialnumber
         email
+        ' Name frm_Lizenzverwaltung uses
+        serial = serialnumber
+    End Enum
+
+    ''' <summary>
+    ''' DV_BinDat.DefBinDat: 1 marks the default picture of a log entry.
+    ''' </summary>
+    Public Enum eDefaultBinDat
+        Log = 1
     End Enum
 
     Public Structure TNMEAImport

@@ -29,6 +29,23 @@ Public Class frmParameter2
       Equipment
    End Enum
 
+   ''' <summary>
+   ''' Indexes of the ButtonPics images, in the order of their keys.
+   ''' </summary>
+   Private Enum eButtonPics
+      save = 0
+      accept = 1
+      delete = 2
+      Rollreff = 3
+      Bindereff = 4
+      Normal = 5
+      add = 6
+      unlocked = 7
+      locked_yellow = 8
+      locked = 9
+      Motor = 10
+   End Enum
+
 #End Region
 
    'Declare dialog styles...
@@ -109,7 +126,7 @@ Public Class frmParameter2
 
          ' User-defined values can be deleted from the database. Built-in values can only be
          ' toggled between shown and hidden.
-         If PV.LabelID > eLabelIDs._StartOfUserDefinedEntries Then
+         If PV.LabelID > eLabelID._StartOfUserDefinedEntries Then
             Me.it_DelParam.Visible = True
             Me.it_DelParam.Enabled = True
             Me.it_HideParam.Visible = False
@@ -226,7 +243,7 @@ Public Class frmParameter2
          Dim Item As def.DV_ParamValue = CType(CType(Me.lst_Equip.SelectedItem, fbListBox.TImageItem).Item, def.DV_ParamValue)
          ' The item stays visible for built-in equipment but is disabled, so only user-defined
          ' entries can be deleted.
-         Me.it_DelEquip.Enabled = (Item.LabelID > eLabelIDs._StartOfUserDefinedEntries)
+         Me.it_DelEquip.Enabled = (Item.LabelID > eLabelID._StartOfUserDefinedEntries)
          Me.it_DelEquip.Text = String.Format("'{0}' {1}", Item.Label, TT.GetText(eLabelID._Functions_DeleteThis))
 
       Else
@@ -486,28 +503,28 @@ Public Class frmParameter2
       With DV_Param
 
          Select Case LabelID
-            Case eLabelIDs._Par_Antrieb
+            Case eLabelID._Par_Antrieb
                DV_Param = m_Tools.GetParameter(def.TParameter.Antrieb)
-            Case eLabelIDs._neu_Par_Bewoelkung
+            Case eLabelID._neu_Par_Bewoelkung
                DV_Param = m_Tools.GetParameter(def.TParameter.Bewoelkung)
-            Case eLabelIDs._Par_Dienst
+            Case eLabelID._Par_Dienst
                DV_Param = m_Tools.GetParameter(def.TParameter.Dienst)
-            Case eLabelIDs._neu_Par_Niederschlag
+            Case eLabelID._neu_Par_Niederschlag
                DV_Param = m_Tools.GetParameter(def.TParameter.Niederschlag)
-            Case eLabelIDs._Par_ShipEquipType
+            Case eLabelID._Par_ShipEquipType
                DV_Param = m_Tools.GetParameter(def.TParameter.ShipEquipType)
-            Case eLabelIDs._neu_Par_Sicht
+            Case eLabelID._neu_Par_Sicht
                DV_Param = m_Tools.GetParameter(def.TParameter.Sicht)
 
-            Case eLabelIDs._Par_LogEvent
+            Case eLabelID._Par_LogEvent
                DV_Param = m_Tools.GetParameter(def.TParameter.LogEvent)
-            Case eLabelIDs._Par_Binnenrevier
+            Case eLabelID._Par_Binnenrevier
                DV_Param = m_Tools.GetParameter(def.TParameter.Binnenrevier)
-            Case eLabelIDs._Par_Seerevier
+            Case eLabelID._Par_Seerevier
                DV_Param = m_Tools.GetParameter(def.TParameter.Seerevier)
-            Case eLabelIDs._Par_Stromversorgung
+            Case eLabelID._Par_Stromversorgung
                DV_Param = m_Tools.GetParameter(def.TParameter.Stromversorgung)
-            Case eLabelIDs._Par_Tanks
+            Case eLabelID._Par_Tanks
                DV_Param = m_Tools.GetParameter(def.TParameter.Tanks)
          End Select
 
@@ -530,60 +547,60 @@ Public Class frmParameter2
       Dim Item As fbListBox.TImageItem
 
       ' Only the Dienst parameter shows the fixed entries above the normal values.
-      Me._DienstSelected = (ParamItem.LabelID = eLabelIDs._Par_Dienst)
+      Me._DienstSelected = (ParamItem.LabelID = eLabelID._Par_Dienst)
 
       ' Propulsion values cannot be added here; sails and engines are added through
       ' btn_NewAntrieb. A LabelID without a case leaves ParamName empty, so lst_PV stays empty and
       ' btn_NewParam keeps its previous state.
       Select Case ParamItem.LabelID
-         Case eLabelIDs._Par_Antrieb
+         Case eLabelID._Par_Antrieb
             ParamName = def.TParameter.Antrieb
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Antrieb).ID
             Me.btn_NewParam.Enabled = False
 
-         Case eLabelIDs._neu_Par_Bewoelkung
+         Case eLabelID._neu_Par_Bewoelkung
             ParamName = def.TParameter.Bewoelkung
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Bewoelkung).ID
             Me.btn_NewParam.Enabled = True
 
-         Case eLabelIDs._Par_Dienst
+         Case eLabelID._Par_Dienst
             ParamName = def.TParameter.Dienst
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Dienst).ID
             Me.btn_NewParam.Enabled = True
 
-         Case eLabelIDs._neu_Par_Niederschlag
+         Case eLabelID._neu_Par_Niederschlag
             ParamName = def.TParameter.Niederschlag
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Niederschlag).ID
             Me.btn_NewParam.Enabled = True
 
-         Case eLabelIDs._Par_ShipEquipType
+         Case eLabelID._Par_ShipEquipType
             ParamName = def.TParameter.ShipEquipType
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.ShipEquipType).ID
             Me.btn_NewParam.Enabled = True
 
-         Case eLabelIDs._neu_Par_Sicht
+         Case eLabelID._neu_Par_Sicht
             ParamName = def.TParameter.Sicht
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Sicht).ID
             Me.btn_NewParam.Enabled = True
 
             '####################################################################################
-         Case eLabelIDs._Par_Tanks
+         Case eLabelID._Par_Tanks
             ParamName = def.TParameter.Tanks
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Tanks).ID
             Me.btn_NewParam.Enabled = True
-         Case eLabelIDs._Par_Stromversorgung
+         Case eLabelID._Par_Stromversorgung
             ParamName = def.TParameter.Stromversorgung
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Stromversorgung).ID
             Me.btn_NewParam.Enabled = True
-         Case eLabelIDs._Par_LogEvent
+         Case eLabelID._Par_LogEvent
             ParamName = def.TParameter.LogEvent
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.LogEvent).ID
             Me.btn_NewParam.Enabled = True
-         Case eLabelIDs._Par_Binnenrevier
+         Case eLabelID._Par_Binnenrevier
             ParamName = def.TParameter.Binnenrevier
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Binnenrevier).ID
             Me.btn_NewParam.Enabled = True
-         Case eLabelIDs._Par_Seerevier
+         Case eLabelID._Par_Seerevier
             ParamName = def.TParameter.Seerevier
             Me.pLastPVID = m_Tools.GetParameter(def.TParameter.Seerevier).ID
             Me.btn_NewParam.Enabled = True
@@ -620,7 +637,7 @@ Public Class frmParameter2
             ' Entries at or above _StartOfUserDefinedEntries are user-defined and drawn unlocked.
             ' Only built-in entries get a yellow lock and a ForeColor that greys them out when
             ' hidden.
-            If Params.Item(n).LabelID >= eLabelIDs._StartOfUserDefinedEntries Then
+            If Params.Item(n).LabelID >= eLabelID._StartOfUserDefinedEntries Then
                Item.Image = CType(ButtonPics.Images(eButtonPics.unlocked), Bitmap)
             Else
                Item.Image = CType(ButtonPics.Images(eButtonPics.locked_yellow), Bitmap)
@@ -685,7 +702,7 @@ Public Class frmParameter2
          For n As Integer = 0 To DV.Count - 1
             ImgItem = New fbListBox.TImageItem
             ImgItem.Item = DV.Item(n)
-            If DV.Item(n).LabelID >= eLabelIDs._StartOfUserDefinedEntries Then
+            If DV.Item(n).LabelID >= eLabelID._StartOfUserDefinedEntries Then
                ImgItem.Image = CType(ButtonPics.Images(eButtonPics.unlocked), Bitmap)
             Else
                ImgItem.Image = CType(ButtonPics.Images(eButtonPics.locked_yellow), Bitmap)
@@ -727,15 +744,15 @@ Public Class frmParameter2
          Me.SelIndex = Me.lst_PV.SelectedIndex
 
          Select Case CType(Me.lst_Parameter.SelectedItem, TParamItem).LabelID
-            Case eLabelIDs._Par_Antrieb
+            Case eLabelID._Par_Antrieb
                Me.gbx_Antrieb.Text = ParamValue.Label
                Me.FillAntrieb(ParamValue.LabelID)
-            Case eLabelIDs._Par_Dienst
+            Case eLabelID._Par_Dienst
                ' Only for Dienst does the movable range start after the fixed entries.
                ' _LockedItems is read only here, and GetLastPVID always refreshes it before the
                ' list is filled.
                Me.MinIndex = Me._LockedItems
-            Case eLabelIDs._Par_ShipEquipType
+            Case eLabelID._Par_ShipEquipType
                Me.gbx_Equipment.Text = ParamValue.Label
                Me.FillEquip(ParamValue)
          End Select
@@ -768,7 +785,7 @@ Public Class frmParameter2
          Select Case LabelID
             ' Both sail categories load their sails by the same LabelID. The motor category lists
             ' all engines regardless of the selected value.
-            Case eLabelIDs._Dim_Names_Besegelung, eLabelIDs._Dim_Names_Segel
+            Case eLabelID._Dim_Names_Besegelung, eLabelID._Dim_Names_Segel
                ' The tooltip explains the reef icons and is cleared for engines, which have no
                ' reef type.
                Me.TTip.SetToolTip(Me.lst_Antrieb, """R ""- Rollreff" & vbNewLine & """B"" - Bindereff" & vbNewLine & """-"" - kein Reff")
@@ -784,17 +801,17 @@ Public Class frmParameter2
                   ' Only these three reef types get an icon. Any other reef type is listed without
                   ' an image.
                   Select Case sList.Item(n).ReefTypeLabelID
-                     Case eLabelIDs._Dim_Names_Rollreff
+                     Case eLabelID._Dim_Names_Rollreff
                         Item.Image = CType(Me.ButtonPics.Images(eButtonPics.Rollreff), Bitmap)
-                     Case eLabelIDs._Dim_Names_Bindereff
+                     Case eLabelID._Dim_Names_Bindereff
                         Item.Image = CType(Me.ButtonPics.Images(eButtonPics.Bindereff), Bitmap)
-                     Case eLabelIDs._Dim_Names_Normal
+                     Case eLabelID._Dim_Names_Normal
                         Item.Image = CType(Me.ButtonPics.Images(eButtonPics.Normal), Bitmap)
                   End Select
                   Me.lst_Antrieb.Items.Add(Item)
                Next
 
-            Case eLabelIDs._Dim_Names_Motor
+            Case eLabelID._Dim_Names_Motor
                Me.TTip.SetToolTip(Me.lst_Antrieb, "")
 
                Dim sList As List(Of def.DC_Engine) = db.DK_Engine.GetListeEngine()
@@ -1141,12 +1158,12 @@ Public Class frmParameter2
          ' The LabelID of the selected propulsion value decides between the sail dialog and the
          ' engine dialog.
          Select Case MasterPV.LabelID
-            Case eLabelIDs._Dim_Names_Besegelung, eLabelIDs._Dim_Names_Segel
+            Case eLabelID._Dim_Names_Besegelung, eLabelID._Dim_Names_Segel
                f = New frm_AddNewSail
                CType(f, frm_AddNewSail)._SailType = MasterPV
                CType(f, frm_AddNewSail).ParamForm = Me
 
-            Case eLabelIDs._Dim_Names_Motor
+            Case eLabelID._Dim_Names_Motor
                f = New frm_AddNewEngine
                CType(f, frm_AddNewEngine).ParamForm = Me
          End Select

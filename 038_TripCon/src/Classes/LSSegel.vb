@@ -276,7 +276,7 @@ Namespace Classes
 				Dim Item As TItem = DirectCast(pItem(Index), TItem)
 				If TypeOf Item.Tag Is def.DC_Engine Then
 					Dim MotorStatus As CircleComboBox.TPercentObj = CType(Item.Status.SelectedItem, CircleComboBox.TPercentObj)
-					Dim Status As def.eMotorStatus = CType(MotorStatus.Item, def.DV_ParamValue).LabelID
+					Dim Status As def.eMotorStatus = CType(CType(MotorStatus.Item, def.DV_ParamValue).LabelID, def.eMotorStatus)
 					' Once an engine reports Maschine_Aus, the result stays at that value. Before
 					' that, each engine overwrites the result, so the last one counts.
 					If ret <> def.eMotorStatus.Maschine_Aus Then ret = Status
