@@ -3217,8 +3217,9 @@ namespace OBLEVIO.DBConnector
             FotofromDICON_or_Playlooger = Etappenstart,
             AutoLog_NewPicture = RemoteEntry,
             SetWaypoint = RemoteEntry,
-            // the closing entry of a trip, which has no label
+            // the closing entry of a trip and the harbour entry or exit, which have no label
             Stop_Log = -1,
+            Enter_or_Exit_Harbor = -2,
         }
 
         public enum eLogeventStyle

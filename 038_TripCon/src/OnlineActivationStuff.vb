@@ -64,7 +64,7 @@ Public Class OnlineActivationStuff
 
                 ElseIf RV.state = 0 Then
 
-                    Dim frm As New frm_AnnihilationDeclaration
+                    Dim frm As New TorroTix.frm_AnnihilationDeclaration
                     frm.web.DocumentText = RV.htm
                     frm.ShowDialog()
                     DisposeObject(frm)

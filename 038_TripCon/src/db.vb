@@ -1501,12 +1501,25 @@ Module db
         End Function
 
         Public Shared Function GetListePictures(ByVal LogID As Integer) As List(Of DV_BinDat)
-            Return dbc.Binary.GetListeBinDat(LogID, eBinType.Picture)
+            Return dbc.Binary.GetListeBinDat(LogID, New eBinType() {eBinType.Picture})
         End Function
 
         Public Shared Function GetListeTripPictures(ByVal TripID As Integer) As List(Of DV_BinDat)
-            Return dbc.Binary.GetListeBinDatByTripId(TripID, eBinType.Picture)
+            Return dbc.Binary.GetListeBinDatByTripId(TripID, New eBinType() {eBinType.Picture})
         End Function
+
+        ''' <summary>
+        ''' The sound and video recordings of a log entry (all but its pictures).
+        ''' </summary>
+        Public Shared Function GetListeMultimedia(ByVal LogID As Integer) As List(Of DV_BinDat)
+            Return dbc.Binary.GetListeBinDat(LogID, MultimediaTypes)
+        End Function
+
+        Public Shared Function GetListeTripMultimedia(ByVal TripID As Integer) As List(Of DV_BinDat)
+            Return dbc.Binary.GetListeBinDatByTripId(TripID, MultimediaTypes)
+        End Function
+
+        Private Shared ReadOnly MultimediaTypes As eBinType() = {eBinType.wma, eBinType.wmv, eBinType.mxg, eBinType.mp4}
 
         Public Shared Function GetTripPicture(ByVal TripID As Integer) As DV_BinDat
             Return dbc.Binary.GetTripPicture(TripID)

@@ -129,7 +129,7 @@ Partial Public Class frmMain
                                 ' image path, and that image file is deleted after shrinking. Any
                                 ' other file is itself treated as the image.
                                 If Filepic.Name.EndsWith(".xml", StringComparison.InvariantCultureIgnoreCase) Then
-                                    Dim oParsedXML As Classes.TXMLEntry = XMLImporter.ParseXMLFromFile(Filepic.FullName)
+                                    Dim oParsedXML As TXMLEntry = XMLImporter.ParseXMLFromFile(Filepic.FullName)
                                     LogCommentText = oParsedXML.Comment
                                     oLogEntry.LogEvent = GetLogevent(oParsedXML.Logevent)
                                     _RemoteFoto = Nothing

@@ -153,7 +153,7 @@ Partial Public Class frmMain
                 Dim LogDetail As def.DC_LogDetails = CType(item.Tag, def.DC_LogDetails)
                 If LogDetail.Autolog Then
                     ' SubItems(2) is the event column: date, distance, event.
-                    If LogDetail.LogEventID = def.eLogEvents.Enter_or_Exit_Harbor Then
+                    If LogDetail.LogEventID = def.eLogEvent.Enter_or_Exit_Harbor Then
                         ' Spezial - Log für Hafenein - und Ausfahrt
                         item.SubItems(2).ForeColor = Color.Red
                     ElseIf LogDetail.Autolog Then
@@ -325,7 +325,7 @@ Partial Public Class frmMain
 
         ' Event
         so = New ListViewItem.ListViewSubItem(tag, log.LogEvent)
-        If log.LogEventID = def.eLogEvents.Enter_or_Exit_Harbor Then
+        If log.LogEventID = def.eLogEvent.Enter_or_Exit_Harbor Then
             ' Spezial - Log für Hafenein - und Ausfahrt
             so.ForeColor = Color.Red
         ElseIf log.Autolog Then

@@ -13,6 +13,14 @@ Partial Public Class frmMain
   Inherits System.Windows.Forms.Form
 
 #Region " VARIABLEN "
+  ''' <summary>
+  ''' The NMEA data of NMEA_Stuff; the bare name would be 031's class NMEAData.
+  ''' </summary>
+  Private ReadOnly Property NMEAData As OBLEVIO.NMEA0183.Connection
+    Get
+      Return NMEA_Stuff.NMEAData
+    End Get
+  End Property
   Private dpi As Single
 
 #Region " Event-Variablen "

@@ -107,7 +107,7 @@ Partial Public Class frmSchiffe2
     ''' share one label ID each.
     ''' </summary>
     Private Sub TranslateGUI()
-        With m_Translation.TT
+        With New m_Translation.TT
             lbl_ShipType.Text = .GetText(DBConnector.def.eLabelID.Dialog_lbl_ShipType)
             lbl_Equipment.Text = .GetText(DBConnector.def.eLabelID.Dialog_lbl_Equipment)
             lbl_Antrieb.Text = .GetText(DBConnector.def.eLabelID.Dialog_lbl_Imp)

@@ -192,6 +192,33 @@ Partial Public Class frmSchiffe2
         If btn_AntriebAdd.Enabled Then btn_AddAntrieb_Click(sender, New EventArgs())
         m_Tools.StopDauerSubFunction(String.Format("{0} --> {1}.lst_AddAntrieb_MouseDoubleClick", m_Tools.IIf(Of String)(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name))
     End Sub
+    Private Sub btn_RemoveAntrieb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_AntriebRemove.Click
+        m_Tools.StartSubFunction(String.Format("{0} --> {1}.btn_RemoveAntrieb_Click", m_Tools.IIf(Of String)(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name))
+        ' As in btn_RemoveEquip_Click, entry 0 is taken until no selected entry is left.
+        While lst_Antrieb.SelectedItems.Count > 0
+            Dim x As fbListBox.TImageItem = CType(lst_Antrieb.SelectedItems(0), fbListBox.TImageItem)
+            lst_Antrieb.Items.Remove(x)
+
+            ' The catalogue entry of the removed sail or engine can be added again.
+            For i As Integer = 0 To lst_AddAntrieb.Items.Count - 1
+                Dim y As fbListBox.TImageItem = CType(lst_AddAntrieb.Items(i), fbListBox.TImageItem)
+                If TypeOf x.Item Is DV_ShipSail AndAlso TypeOf y.Item Is DC_SailReduced Then
+                    If CType(y.Item, DC_SailReduced).SailID = CType(x.Item, DV_ShipSail).SailNameReduced.SailID Then
+                        y.Enabled = True
+                        Exit For
+                    End If
+                ElseIf TypeOf x.Item Is DV_ShipEngine AndAlso TypeOf y.Item Is DC_Engine Then
+                    If CType(y.Item, DC_Engine).ID = CType(x.Item, DV_ShipEngine).Engine.ID Then
+                        y.Enabled = True
+                        Exit For
+                    End If
+                End If
+            Next
+        End While
+        lst_AddAntrieb.Invalidate()
+        SetAntriebButtonState()
+        m_Tools.StopDauerSubFunction(String.Format("{0} --> {1}.btn_RemoveAntrieb_Click", m_Tools.IIf(Of String)(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name))
+    End Sub
     Private Sub lst_AddAntrieb_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lst_AddAntrieb.SelectedIndexChanged
         SetAntriebButtonState()
     End Sub

@@ -59,7 +59,7 @@ Partial Public Class frmSchiffe2
             _Changed = True
             SetLayout(False, False)
         Else
-            Classes.DialogBox.Show(m_Translation.TT.GetText(eLabelID.mtx_NoSelection), DlgStyle_Close, Classes.DialogBox.btn.Btn_OK, 0)
+            Classes.DialogBox.Show(m_Translation.TT.GetText(eLabelID.mtx_NoSelection), DlgStyle_Close, 0, 0)
         End If
         m_Tools.StopDauerSubFunction(MethodeName)
     End Sub
@@ -140,12 +140,12 @@ Partial Public Class frmSchiffe2
                     AddNewParam = New frm_AddNewSail()
                     CType(AddNewParam, frm_AddNewSail).ExitAfterSave = True
                     CType(AddNewParam, frm_AddNewSail)._SailType = intID
-                    Dim _ParamForm As frmBase = Me
+                    Dim _ParamForm As Form = Me
                     CType(AddNewParam, frm_AddNewSail).ParamForm = _ParamForm
                 Case eLabelID.Muskelkraft
                     AddNewParam = New frm_AddNewEngine()
                     CType(AddNewParam, frm_AddNewEngine).ExitAfterSave = True
-                    Dim _ParamForm As frmBase = Me
+                    Dim _ParamForm As Form = Me
                     CType(AddNewParam, frm_AddNewEngine).ParamForm = _ParamForm
             End Select
 

@@ -127,7 +127,7 @@ Public Class frm_AISInfo
   Public Sub connectLiveNMEAData()
     ' The list is filled from the current data before subscribing to further updates.
     initLiveNMEAData()
-    AddHandler NMEAData.AIVDM.EntryUpdated, AddressOf AIVDM_EntryUpdated
+    AddHandler NMEA_Stuff.NMEAData.AIVDM.EntryUpdated, AddressOf AIVDM_EntryUpdated
   End Sub
 
   Private Sub AIVDM_EntryUpdated(sender As Object, e As AisListenerBasicEventArgs)
@@ -217,7 +217,7 @@ Public Class frm_AISInfo
 
   Private Sub initLiveNMEAData()
     lv.Items.Clear()
-    For Each pair In NMEAData.AIVDM.getBasicData()
+    For Each pair In NMEA_Stuff.NMEAData.AIVDM.getBasicData()
       Dim data As AisBasicEntry = pair.Value
       updateList(data)
     Next
@@ -233,7 +233,7 @@ Public Class frm_AISInfo
   End Sub
 
   Private Sub frm_AISInfo_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
-    RemoveHandler NMEAData.AIVDM.EntryUpdated, AddressOf AIVDM_EntryUpdated
+    RemoveHandler NMEA_Stuff.NMEAData.AIVDM.EntryUpdated, AddressOf AIVDM_EntryUpdated
   End Sub
 
   Private Sub btn_CreateImage_Click(sender As Object, e As EventArgs) Handles btn_CreateImage.Click

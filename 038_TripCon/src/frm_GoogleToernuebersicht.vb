@@ -102,21 +102,19 @@ Public Class frm_GoogleToernuebersicht
     End Sub
 #Region "TranslateGUI"
     Private Sub TranslateGUI()
-        With m_Translation
-            gbx_Inhaber.Text = .TT.GetText(eLabelID.ImTrip_BerichtTitel)
-            btn_Close.Text = .TT.GetText(eLabelID.IGEN_Cancel)
-            btn_CreateBericht.Text = .TT.GetText(eLabelID.IMG_Report_Create)
+        gbx_Inhaber.Text = TT.GetText(eLabelID.ImTrip_BerichtTitel)
+        btn_Close.Text = TT.GetText(eLabelID.IGEN_Cancel)
+        btn_CreateBericht.Text = TT.GetText(eLabelID.IMG_Report_Create)
 
-            rb_SaveAsZip.Text = .TT.GetText(eLabelID.IT_SaveLocaly)
-            ' The trademark sign is passed as the format argument of the translated text.
-            rb_OpenWithGoogle.Text = String.Format(.TT.GetText(eLabelID.IT_DisplayIn), "™")
-            Me.Text = .TT.GetText(eLabelID.IT_Overview)
+        rb_SaveAsZip.Text = TT.GetText(eLabelID.IT_SaveLocaly)
+        ' The trademark sign is passed as the format argument of the translated text.
+        rb_OpenWithGoogle.Text = String.Format(TT.GetText(eLabelID.IT_DisplayIn), "™")
+        Me.Text = TT.GetText(eLabelID.IT_Overview)
 
-            rb_UTC.Text = .TT.GetText(eLabelID.IT_UTC)
-            rb_LocalTime.Text = .TT.GetText(eLabelID.IT_Local)
+        rb_UTC.Text = TT.GetText(eLabelID.IT_UTC)
+        rb_LocalTime.Text = TT.GetText(eLabelID.IT_Local)
 
-            chk_LabelingStartAndDestination.Text = .TT.GetText(eLabelID.IT_LabelingStartAndDestination)
-        End With
+        chk_LabelingStartAndDestination.Text = TT.GetText(eLabelID.IT_LabelingStartAndDestination)
     End Sub
 
 #End Region

@@ -129,7 +129,7 @@ Public Class frm_ViewWetter
     End Sub
 
     Private Sub TranslateGUI()
-        Dim TT As TTranslation = m_Translation.TT
+        Dim TT As New m_Translation.TT
         btn_WEDelete.Text = TT.GetText(eLabelID.lblDelete)
         Label15.Text = TT.GetText(eLabelID.lblComment)
         Label11.Text = TT.GetText(eLabelID.lblStamp3)

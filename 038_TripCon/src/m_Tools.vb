@@ -1008,7 +1008,7 @@ Partial Public Module m_Tools
                     result = True
                 End If
                 If Not result Then
-                    If String.Compare(New TripConCommonStaticStuff.TripConSystemcode().getWin7SystemCode.Replace("-", ""), Syscode, True) = 0 Then
+                    If String.Compare(New OBLEVIO.Systemcode().getWin7SystemCode.Replace("-", ""), Syscode, True) = 0 Then
                         result = True
                     End If
                 End If

@@ -338,6 +338,28 @@ Namespace Classes
 			Return ret
 		End Function
 
+		''' <summary>
+		''' Sets the stored state of a sail row: the reef position, by its parameter value ID, or
+		''' for roller reefing the percentage set. Rows of other sails are left unchanged.
+		''' </summary>
+		Friend Sub SetSegelStatus(SailID As Integer, Value As Integer, Segelart As eSegelart)
+			For Each Item As TItem In pItem
+				If TypeOf Item.Tag Is def.DV_ShipSail AndAlso CType(Item.Tag, def.DV_ShipSail).ID = SailID Then
+					Select Case Segelart
+						Case eSegelart.Rollreff
+							If Item.RollStatus IsNot Nothing Then Item.RollStatus.Progress = Value
+						Case eSegelart.Bindereff, eSegelart.Ohne_Reff
+							If Item.Status IsNot Nothing Then
+								For j As Integer = 0 To Item.Status.Items.Count - 1
+									Dim SailPos As CircleComboBox.TPercentObj = CType(Item.Status.Items(j), CircleComboBox.TPercentObj)
+									If CType(SailPos.Item, def.DV_ParamValue).ID = Value Then Item.Status.SelectedIndex = j
+								Next
+							End If
+					End Select
+				End If
+			Next
+		End Sub
+
 		Friend Sub SetMotorStatus(EngineID As Integer, Status As def.eMotorStatus)
 			With pItem
 				For i As Integer = 0 To .Count - 1

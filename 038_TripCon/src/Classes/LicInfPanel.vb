@@ -73,11 +73,11 @@ Namespace Classes
                     Dim ExpDiff As Integer = 0
                     ' A date is shown only for the two Enterprise options when the licence is
                     ' Enterprise; every other entry gets the status icon.
-                    If (SerialNumber.Option = eOption.Enterprise12 Or SerialNumber.Option = eOption.Enterprise24) AndAlso Tools.lic.Enterprise Then
+                    If (SerialNumber.Option = eOption.Enterprise12 Or SerialNumber.Option = eOption.Enterprise24) AndAlso m_Tools.lic.Enterprise Then
                         Dim Exp As New Label
                         Exp.Tag = Idx
                         Exp.AutoSize = True
-                        Exp.Text = Tools.lic.ExpirationDate.ToShortDateString
+                        Exp.Text = m_Tools.lic.ExpirationDate.ToShortDateString
                         .State = Exp
                         ExpDiff = 20
                     Else

@@ -584,7 +584,7 @@ Namespace Classes
 		''' </summary>
 		''' <returns> Codestring oder String.Empty </returns>
 		Friend Shared Function GetSystemCode() As String
-			Return New TripConCommonStaticStuff.TripConSystemcode().getWin8SystemCode()
+			Return New OBLEVIO.Systemcode().getWin8SystemCode()
 		End Function
 		Friend Shared Function GetLicAnfData(ByVal fn As String) As Byte()
 			Dim data As Byte() = {} ' Mit Leerdaten initialisieren
