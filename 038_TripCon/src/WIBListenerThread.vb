@@ -183,7 +183,7 @@ Public Class WIBListenerThread
         Dim aValue As Long
         If QueryPerformanceCounter(aValue) = 0 Then
             ' Counter not Supported, Best Precision is into Seconds
-            aValue = CLng(Timer)
+            aValue = CLng(DateAndTime.Timer)
         End If
         Return aValue
     End Function

@@ -394,11 +394,11 @@ Partial Public Class frmMain
             Case eCameraType.Webcam
                 ' Each branch starts from a timestamp base name in the form yyyyMMdd-HHmmss. The
                 ' extension is added later by the recording path.
-                MediaFilename = Format(Now, "yyyyMMdd-HHmmss")
+                MediaFilename = Strings.Format(Now, "yyyyMMdd-HHmmss")
                 MediaType = eBinType.PWEBM
                 ForceCaptureDirectshow()
             Case eCameraType.Mobotix
-                MediaFilename = Format(Now, "yyyyMMdd-HHmmss")
+                MediaFilename = Strings.Format(Now, "yyyyMMdd-HHmmss")
                 MediaType = eBinType.MXG
 
                 Camname = SelectedCamera.Name
@@ -410,14 +410,14 @@ Partial Public Class frmMain
 
                 SetMediaRecording()
             Case eCameraType.RTSP
-                MediaFilename = Format(Now, "yyyyMMdd-HHmmss")
+                MediaFilename = Strings.Format(Now, "yyyyMMdd-HHmmss")
 
                 MediaType = eBinType.MP4
                 ax_RTSP.startRecord(30)
                 SetMediaRecording()
             ' Camera types without video recording fall back to audio only.
             Case Else
-                MediaFilename = Format(Now, "yyyyMMdd-HHmmss")
+                MediaFilename = Strings.Format(Now, "yyyyMMdd-HHmmss")
                 MediaType = eBinType.WAV
 
                 ForceCaptureDirectshow()

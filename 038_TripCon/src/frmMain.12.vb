@@ -240,7 +240,7 @@ Partial Public Class frmMain
             Return True
         End If
 
-        TripID = m_Tools.LastLog.TripID()
+        TripID = m_Tools.LastLog.TripID
         If TripID > 0 Then
             GetTripDet(TripID, m_Translation.TT.GetText(def.eLabelID.Dialog_SearchTripWithLog))
             Return True

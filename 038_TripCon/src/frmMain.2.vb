@@ -577,7 +577,7 @@ Partial Public Class frmMain
         Refresh()
 
         If initVideoDevices Then
-            InitVideoDevices()
+            Me.InitVideoDevices()
         End If
 
     End Sub

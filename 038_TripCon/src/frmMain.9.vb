@@ -70,7 +70,7 @@ Partial Public Class frmMain
       SaveDeathTime -= 1
     End If
 
-    If TCWebAutoUpload Then
+    If LiveReportStuff.TCWebAutoUpload Then
       lbl_TCWebAutoUploadWarning.Visible = toggle
     Else
       lbl_TCWebAutoUploadWarning.Visible = False

@@ -9,9 +9,9 @@ Public Class frmPersons
 
 #Region "Privat"
 
-    Private DlgStyle_Close As New Classes.DialogStyle
-    Private DlgStyle_Error As New Classes.DialogStyle
-    Private DlgStyle_DelOrNot As New Classes.DialogStyle
+    Private DlgStyle_Close As New Classes.DialogStyle(Me)
+    Private DlgStyle_Error As New Classes.DialogStyle(Me)
+    Private DlgStyle_DelOrNot As New Classes.DialogStyle(Me)
 
     Private SelectID As Integer = 0
     Private SavePreSelect As Boolean

@@ -13,7 +13,7 @@ Public Class frm_AddOLEntry
   Friend InsertedLogentries As New List(Of DV_Log)
 
   Private _template As DV_Log
-  Private LastShownTrackInfo As DV_TrackInfo
+  Private LastShownTrackInfo As DV_TrackInfo?
 
   ''' <summary>
   ''' The setters compare against this text to decide the active colour, so a real value must never
@@ -250,7 +250,7 @@ Public Class frm_AddOLEntry
     If bundle IsNot Nothing AndAlso bundle.MTW IsNot Nothing Then
       SetWaterTemparature(bundle.MTW.WaterTemperature)
     Else
-      SetWaterTemparature(Nothing)
+      SetWaterTemparature(CType(Nothing, Double?))
     End If
   End Sub
 

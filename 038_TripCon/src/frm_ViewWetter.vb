@@ -84,7 +84,7 @@ Public Class frm_ViewWetter
             Dim weather As DC_Weather = itm.Item
 
 
-            Select Case weather.ValueType()
+            Select Case weather.ValueType
                 Case eWeatherValueType.Nachricht
                     Me.edt_WEPreview.Visible = True
                     Me.pic_WEPreview.Visible = False

@@ -100,7 +100,7 @@ Public Class th_AutoUpload
         End Function
         Public Function getImages() As IDictionary(Of String, Stream)
             Dim ret As New Dictionary(Of String, Stream)
-            For Each val In Files
+            For Each val As TUploadFile In Files
                 ' Only names ending in lowercase "jpg" match. The key is the file name, and a
                 ' duplicate name makes Add throw.
                 If val.Filename.EndsWith("jpg") Then
@@ -512,7 +512,7 @@ Public Class th_AutoUpload
     Private Shared Sub FTPDelete(ByVal connInfo As TFTPConnectionInfo, ByVal fn As String, ByRef [Error] As String)
         Try
             Dim uri As String = String.Format(connInfo.FTPTarget, connInfo.FTPServer)
-            Dim aFiles() As String = FTP.GetFileList(uri, connInfo.FTPUser, connInfo.FTPPassword, connInfo.FTPActiveMode)
+            Dim aFiles() As String = FTP.GetFileList(uri, connInfo.FTPUser, connInfo.FTPPassword, connInfo.FTPActiveMode).ToArray
             If aFiles.Contains(fn) = True Then
                 FTP.Delete(uri + fn, connInfo.FTPUser, connInfo.FTPPassword, connInfo.FTPActiveMode)
             End If

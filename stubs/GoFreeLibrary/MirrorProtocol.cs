@@ -81,5 +81,11 @@ namespace OBLEVIO.GoFreeLibrary
 		public void SendKey(eKeyType key, eKeyEventType keyEvent)
 		{
 		}
+
+		/// <summary>Key and key event by their numbers, as the MFD window passes them.</summary>
+		public void SendKey(int key, int keyEvent)
+		{
+			SendKey((eKeyType)key, (eKeyEventType)keyEvent);
+		}
 	}
 }

@@ -218,7 +218,7 @@ Public Class LSTankVol
             With MI
                 .Name = New Label
                 .Name.Text = m_Tools.abbreviateText(Engine.Comment, 140)
-                If .Name.Text <> Engine.Comment() Then
+                If .Name.Text <> Engine.Comment Then
                     info.SetToolTip(.Name, Engine.Comment)
                 End If
 
