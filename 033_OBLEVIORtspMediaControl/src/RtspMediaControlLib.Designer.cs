@@ -21,6 +21,7 @@ namespace OBLEVIO.RtspMediaControl
             this.pic.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom;
             this.pic.TabIndex = 3;
             this.pic.TabStop = false;
+            this.pic.Click += new System.EventHandler(this.pnl_Display_Click);
             // 
             // RtspMediaControlLib
             // 

@@ -1,4 +1,4 @@
-using OBLEVIO.CommonDefinitions;
+using OBLEVIO.RtspMediaControl.Rtsp;
 using System;
 using System.Windows.Forms;
 using System.Diagnostics;
@@ -77,6 +77,8 @@ namespace OBLEVIO.RtspMediaControl
             this.m_Graph.OnDeviceConnected += m_Graph_OnDeviceConnected;
             this.m_Graph.OnDeviceDisconnected += m_Graph_OnDeviceDisconnected;
             this.m_Graph.OnVideoRecordingCompleted += m_Graph_OnVideoRecordingCompleted;
+            // The video window follows the control's size once the graph exists.
+            this.Resize += new EventHandler(this.Form1_Resize);
         }
 
         [DebuggerStepThrough]
@@ -137,7 +139,8 @@ namespace OBLEVIO.RtspMediaControl
                 // This label is already set before the calls, so a failure while creating or
                 // adding the filter reports it.
                 sLastStep = "create filter instance. If project is built with \"Any\" as target platform, so it will run the x86 filter on a 32bit OS and the x64 filter on a 64bit OS, verify that you have registered the corresponding filter.";
-                m_Graph.m_DatasteadRTSPSource = (IBaseFilter)Activator.CreateInstance(Type.GetTypeFromCLSID(Datastead.RTSPFilter.DatasteadRtspRtmpSource));
+                // Mono has no COM activation by CLSID: the filter's class is made directly.
+                m_Graph.m_DatasteadRTSPSource = (IBaseFilter)Activator.CreateInstance(typeof(Datastead.RTSPFilter.DatasteadRtspRtmpSourceFilter));
                 DsError.ThrowExceptionForHR(m_Graph.m_graphBuilder.AddFilter(m_Graph.m_DatasteadRTSPSource, "Datastead RTSP/RTMP DirectShow Source"));
 
                 m_Graph.QueryFilterInterfaces();
@@ -544,6 +547,7 @@ namespace OBLEVIO.RtspMediaControl
         public void connect(IntPtr hMainthread, String url, String name, SizeF? targetVideoSize)
         {
             this.name = name;
+            this.handleMainthread = hMainthread;
             // Any existing connection is torn down first. An empty url therefore leaves the
             // control disconnected.
             this.disconnect();

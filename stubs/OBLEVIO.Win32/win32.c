@@ -38,3 +38,10 @@ int ShowCaret(void *hwnd) { return 1; }
 /* There is no Windows message queue to post into: the message is not posted (FALSE), as the
    real call answers when it cannot post. */
 int PostMessage(void *hwnd, int msg, void *wparam, void *lparam) { return 0; }
+
+/* There is no Windows window list to search: a window's children are taken to exist while the
+   window does, so the first child of a window is reported as the window itself (the desktop's as 1). */
+void *FindWindowEx(void *parent, void *childAfter, const char *className, const char *windowName)
+{
+    return parent != 0 ? parent : (void *)1;
+}
