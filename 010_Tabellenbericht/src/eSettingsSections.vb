@@ -9,7 +9,7 @@ Enum eSettingsParameter
     DirLogfiles
     DirExportPicture
     DirExportAudio
-    DirExportDiashow
+    DirDiashow
     DirExportGoogleEarth
     DirImportRemoteFoto
     DirWetterQuelle

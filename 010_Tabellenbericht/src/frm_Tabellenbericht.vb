@@ -16,12 +16,12 @@ Public Class frm_Tabellenbericht
     Friend _ViewAutolog As Boolean = True
     Friend _ViewWetter As Integer = 1
     Friend _Revision As Integer = 0
-    Friend _DistanceUnit As eLabelID = eLabelID.Unit_NauticMiles
-    Friend _LuftdruckUnit As eLabelID = eLabelID.Unit_mmHG
-    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Celsius
-    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_Meters
-    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_Knoten
-    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Kmh
+    Friend _DistanceUnit As eLabelID = eLabelID.Unit_Distance_nm
+    Friend _LuftdruckUnit As eLabelID = eLabelID.Unit_Luftdruck_Torr
+    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Temperatur_C
+    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_Depth_Meter
+    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_WindSpeed_kn
+    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Speed_kmh
     Private ShipInfo As New TShipInfo
     Friend _LockComment As Integer = 1
 
@@ -106,8 +106,8 @@ Public Class frm_Tabellenbericht
     Private Sub GetMotorMiles(ByRef MotorOn As Double, ByRef MotorOff As Double)
         MotorOn = 0 : MotorOff = 0
         Dim d As List(Of TTriplogInfo) = db.Logentries.getTriplogInfo(_TripID)
-        Dim motorstatus_vorher As eMotorStatus = eMotorStatus.Aus
-        Dim motorstatus_vorher_null As eMotorStatus = eMotorStatus.Aus
+        Dim motorstatus_vorher As eMotorStatus = eMotorStatus.off
+        Dim motorstatus_vorher_null As eMotorStatus = eMotorStatus.off
         Dim triplog_vorher As Double = 0, triplog_vorher_null As Double = Double.PositiveInfinity
 
         For Each i As TTriplogInfo In d
@@ -126,11 +126,11 @@ Public Class frm_Tabellenbericht
 
             If i.triplog.HasValue AndAlso i.triplog.Value > 0 Then
                 Select Case motorstatus_vorher
-                    Case eMotorStatus.Aus
+                    Case eMotorStatus.off
                         MotorOff = MotorOff + (i.triplog.Value - triplog_vorher)
                         ' Math.Max keeps the reference at the highest reading seen so far.
                         triplog_vorher = Math.Max(i.triplog.Value, triplog_vorher)
-                    Case eMotorStatus.Ein
+                    Case eMotorStatus.on
                         MotorOn = MotorOn + (i.triplog.Value - triplog_vorher)
                         triplog_vorher = Math.Max(i.triplog.Value, triplog_vorher)
                 End Select
@@ -144,8 +144,8 @@ Public Class frm_Tabellenbericht
         ' was credited to it.
         If triplog_vorher_null <> Double.PositiveInfinity Then
             Select Case motorstatus_vorher_null
-                Case eMotorStatus.Aus : If MotorOff > 0 Then MotorOff = MotorOff - triplog_vorher_null
-                Case eMotorStatus.Ein : If MotorOn > 0 Then MotorOn = MotorOn - triplog_vorher_null
+                Case eMotorStatus.off : If MotorOff > 0 Then MotorOff = MotorOff - triplog_vorher_null
+                Case eMotorStatus.on : If MotorOn > 0 Then MotorOn = MotorOn - triplog_vorher_null
             End Select
         End If
     End Sub
@@ -183,11 +183,11 @@ Public Class frm_Tabellenbericht
         If String.IsNullOrEmpty(ReportTitle) Then
             Dim s1 As String = GetTranslation(57591)
             Dim s2 As String
-            If ShipInfo.DriveType = eDriveType.Trimaran Then
-                s2 = GetText(eLabelID.TypeOfDrive_Sail)
+            If ShipInfo.DriveType = eDriveType.Segel Then
+                s2 = GetText(eLabelID.YachtType_SY)
             Else
-                ' Non-trimaran drive types use the label that follows TypeOfDrive_Sail.
-                s2 = GetText(eLabelID.TypeOfDrive_Sail + 1)
+                ' Motor boats get the motor yacht label.
+                s2 = GetText(eLabelID.YachtType_MY)
             End If
             ReportTitle = String.Format("{0} {1} {2}", s1, s2, ShipInfo.ShipName)
         End If
@@ -262,7 +262,7 @@ Public Class frm_Tabellenbericht
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles Me.Load
         'Settings einlesen
-        Dim s As New Settings(IO.Path.Combine(Application.StartupPath, "..\TripCon.exe.Settings"))
+        Dim s As New Settings(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), Application.CompanyName, Application.ProductName, "Settings.xml"))
 
         Dim args() As String
         args = System.Environment.GetCommandLineArgs
@@ -319,7 +319,7 @@ Public Class frm_Tabellenbericht
         ReportViewer1.LocalReport.LoadSubreportDefinition("Crew_Left", GetCustomizedReportDefinition("Tabellenbericht.Crew.rdlc"))
         ReportViewer1.LocalReport.LoadSubreportDefinition("Crew_Right", GetCustomizedReportDefinition("Tabellenbericht.Crew.rdlc"))
         'Gesamtkilometer: motor vs sail:
-        If ShipInfo.DriveType = eDriveType.Sail Then
+        If ShipInfo.DriveType = eDriveType.Segel Then
             ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Tabellenbericht.GesamtKilometerTrip_Sail.rdlc"))
         Else
             ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Tabellenbericht.GesamtKilometerTrip_Motor.rdlc"))
@@ -332,8 +332,8 @@ Public Class frm_Tabellenbericht
         ' filter returns no entries.
         ds_logdetails_Current = getDatasetLogDetails(eLCLogentryFilter.Current)
         If _Revision = 1 Then
-            ds_logdetails_changed = getDatasetLogDetails(eLCLogentryFilter.RevisionEdited)
-            ds_logdetails_deleted = getDatasetLogDetails(eLCLogentryFilter.RevisionDeleted)
+            ds_logdetails_changed = getDatasetLogDetails(eLCLogentryFilter.Changed)
+            ds_logdetails_deleted = getDatasetLogDetails(eLCLogentryFilter.Deleted)
         End If
 
         'Dataset für Tabelle Logdetails wird in diesem Event übergeben:
@@ -463,8 +463,8 @@ Public Class frm_Tabellenbericht
             ' the report code change, the German text stays.
             s = s.Replace("+ ""bis"" +", String.Format("+ ""{0}"" +", GetTranslation(57510)))
 
-            s = s.Replace("Return ""aus""", String.Format("Return ""{0}""", GetTranslation(eLabelID.Aus)))
-            s = s.Replace("Return ""ein""", String.Format("Return ""{0}""", GetTranslation(eLabelID.Ein)))
+            s = s.Replace("Return ""aus""", String.Format("Return ""{0}""", GetTranslation(eLabelID.Label_Motor_Aus)))
+            s = s.Replace("Return ""ein""", String.Format("Return ""{0}""", GetTranslation(eLabelID.Label_Motor_Ein)))
 
             node.InnerText = s
         End If

@@ -14,7 +14,7 @@ Friend Enum eSettingsParameter
   DirLogfiles
   DirExportPicture
   DirExportAudio
-  DirExportDiashow
+  DirDiashow
   DirExportGoogleEarth
   DirImportRemoteFoto
   DirWetterQuelle

@@ -30,7 +30,7 @@ Partial Class frm_Main
         Me.ds_Wind = New Toernuebersicht.ds_Wind()
         Me.ds_Clouds = New Toernuebersicht.ds_Clouds()
         Me.ds_Luftdruck = New Toernuebersicht.ds_Luftdruck()
-        Me.ds_GesCrew = New Toernuebersicht.ds_GesCrew()
+        Me.ds_GesCrew = New Toernuebersicht.ds_Mannschaft()
         Me.ds_Crew = New Toernuebersicht.ds_Crew()
         Me.ds_Engine = New Toernuebersicht.ds_Engine()
         CType(Me.ds_Schiffe, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -160,7 +160,7 @@ Partial Class frm_Main
     Friend WithEvents ds_Wind As Toernuebersicht.ds_Wind
     Friend WithEvents ds_Clouds As Toernuebersicht.ds_Clouds
     Friend WithEvents ds_Luftdruck As Toernuebersicht.ds_Luftdruck
-    Friend WithEvents ds_GesCrew As Toernuebersicht.ds_GesCrew
+    Friend WithEvents ds_GesCrew As Toernuebersicht.ds_Mannschaft
     Friend WithEvents ds_Crew As Toernuebersicht.ds_Crew
     Friend WithEvents ds_Engine As Toernuebersicht.ds_Engine
 #End Region

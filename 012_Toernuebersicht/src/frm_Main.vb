@@ -15,12 +15,12 @@ Public Class frm_Main
     Private _toernBild As String = String.Empty
     Private _LangID As Integer
     Private _Translations As New List(Of DV_Translation)
-    Friend _DistanceUnit As eLabelID = eLabelID.Unit_Distance
-    Friend _LuftdruckUnit As eLabelID = eLabelID.Pressure
-    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Tempature
-    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_WaterDepth
-    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_Windspeed
-    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Speed
+    Friend _DistanceUnit As eLabelID = eLabelID.Unit_Distance_nm
+    Friend _LuftdruckUnit As eLabelID = eLabelID.Unit_Luftdruck_hPa
+    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Temperatur_C
+    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_Depth_Meter
+    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_WindSpeed_kn
+    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Speed_kn
     Private _Enterprise As Boolean = False
     ''' <summary>
     ''' Only 1 forces the page break; every other value keeps the default layout.
@@ -87,8 +87,8 @@ Public Class frm_Main
         MotorOn = 0
         MotorOff = 0
         Dim ll = db.Logentries.getTriplogInfo(TripID)
-        Dim vor As eMotorStatus = eMotorStatus.MotorAus
-        Dim aktuell As eMotorStatus = eMotorStatus.MotorAus
+        Dim vor As eMotorStatus = eMotorStatus.off
+        Dim aktuell As eMotorStatus = eMotorStatus.off
         Dim last_TripLogValue As Double = 0
         Dim min_TripLogValue As Double = Double.PositiveInfinity
         For Each t In ll
@@ -111,12 +111,12 @@ Public Class frm_Main
             ' Under a status other than MotorAn or MotorAus nothing is added and the reference
             ' also stays put, so the next counted difference covers that stretch as well.
             If t.triplog.HasValue AndAlso t.triplog.Value > 0 Then
-                If vor = eMotorStatus.MotorAus Then
+                If vor = eMotorStatus.off Then
                     MotorOff = MotorOff + (t.triplog.Value - last_TripLogValue)
                     ' Max keeps the reference from moving backwards when a lower reading follows a
                     ' higher one.
                     last_TripLogValue = Math.Max(t.triplog.Value, last_TripLogValue)
-                ElseIf vor = eMotorStatus.MotorAn Then
+                ElseIf vor = eMotorStatus.on Then
                     MotorOn = MotorOn + (t.triplog.Value - last_TripLogValue)
                     last_TripLogValue = Math.Max(t.triplog.Value, last_TripLogValue)
                 End If
@@ -131,11 +131,11 @@ Public Class frm_Main
         ' becomes 120 - 100 = 20, giving 20 motored and 30 sailed.
         If min_TripLogValue <> Double.PositiveInfinity Then
             Select Case aktuell
-                Case eMotorStatus.MotorAus
+                Case eMotorStatus.off
                     If MotorOff > 0 Then
                         MotorOff = MotorOff - min_TripLogValue
                     End If
-                Case eMotorStatus.MotorAn
+                Case eMotorStatus.on
                     If MotorOn > 0 Then
                         MotorOn = MotorOn - min_TripLogValue
                     End If
@@ -179,20 +179,20 @@ Public Class frm_Main
             r("ShipID") = s.ID
             Select Case s.TypeOfDrive
                 Case eAntriebsArt.Segel
-                    r("TypeOfDrive") = converter.GetText(eLabelID.Sail)
+                    r("TypeOfDrive") = converter.GetText(eLabelID.YachtType_SY)
                 Case Else
-                    r("TypeOfDrive") = converter.GetText(eLabelID.Motor)
+                    r("TypeOfDrive") = converter.GetText(eLabelID.YachtType_MY)
             End Select
             r("ShipName") = s.ShipName
             r("ShipType") = s.ShipType
             r("Number") = s.Number
             ' Formatted with two decimals in the current culture, followed by the length unit
             ' label, so 3.5 becomes "3.50" plus the unit.
-            r("WoA") = String.Format("{0:0.00} {1}", s.WoA, converter.GetText(eLabelID.Unit_Length))
-            r("LoA") = String.Format("{0:0.00} {1}", s.LoA, converter.GetText(eLabelID.Unit_Length))
+            r("WoA") = String.Format("{0:0.00} {1}", s.WoA, converter.GetText(eLabelID.Unit_m))
+            r("LoA") = String.Format("{0:0.00} {1}", s.LoA, converter.GetText(eLabelID.Unit_m))
             r("Kielart") = s.Keeltype
-            r("Tiefgang") = String.Format("{0:0.00} {1}", s.Draft_Max, converter.GetText(eLabelID.Unit_Length))
-            r("PassHeight") = String.Format("{0:0.00} {1}", s.PassHeight, converter.GetText(eLabelID.Unit_Length))
+            r("Tiefgang") = String.Format("{0:0.00} {1}", s.Draft_Max, converter.GetText(eLabelID.Unit_m))
+            r("PassHeight") = String.Format("{0:0.00} {1}", s.PassHeight, converter.GetText(eLabelID.Unit_m))
             Dim ms As IO.MemoryStream = db.Ships.getShipImage(s.ID)
             ' An empty image stream leaves the picture cell empty.
             If ms.Length > 0 Then
@@ -350,8 +350,8 @@ Public Class frm_Main
         Return ds
     End Function
 
-    Private Function getDatasetMannschaft(vondz As DateTime, bisdz As DateTime) As ds_GesCrew
-        Dim ds As New ds_GesCrew
+    Private Function getDatasetMannschaft(vondz As DateTime, bisdz As DateTime) As ds_Mannschaft
+        Dim ds As New ds_Mannschaft
         Dim ll = db.Crew.GetListeCrew(vondz, bisdz)
         Dim dt As DataTable = ds.Tables(0)
         For Each c In ll
@@ -399,8 +399,8 @@ Public Class frm_Main
         ' every trip to GesMotor_NM and GesSegel_NM and fills _Revier, so rebuilding would add the
         ' distances a second time.
         If IsNothing(trip_details) Then
-            Dim Motor As String = converter.GetText(eLabelID.Motor)
-            Dim Sail As String = converter.GetText(eLabelID.Sail)
+            Dim Motor As String = converter.GetText(eLabelID.YachtType_MY)
+            Dim Sail As String = converter.GetText(eLabelID.YachtType_SY)
 
             Dim ds As New ds_TripDetails
             Dim ll = db.Trips.GetListeTrips(vondz, bisdz)
@@ -450,7 +450,7 @@ Public Class frm_Main
 
 
 
-        Dim sets = New Settings(IO.Path.Combine(Application.StartupPath, "..\TripCon.exe.Settings"))
+        Dim sets = New Settings(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), Application.CompanyName, Application.ProductName, "Settings.xml"))
 
         Dim ca() As String = Environment.GetCommandLineArgs()
         Dim serverName As String = String.Empty
@@ -562,7 +562,7 @@ Public Class frm_Main
 
         ' DriveType, filled just above from the ships in the range, picks the Sail or Motor
         ' variants of these three subreports.
-        If ShipInfo.DriveType = eDriveType.Sail Then
+        If ShipInfo.DriveType = eDriveType.Segel Then
             ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometer", GetCustomizedReportDefinition("Toernuebersicht.GesamtKilometer_Sail.rdlc"))
             ReportViewer1.LocalReport.LoadSubreportDefinition("Schiffe", GetCustomizedReportDefinition("Toernuebersicht.Schiffe_Sail.rdlc"))
             ReportViewer1.LocalReport.LoadSubreportDefinition("Segelkilometer", GetCustomizedReportDefinition("Toernuebersicht.Segelkilometer_Sail.rdlc"))
@@ -603,7 +603,7 @@ Public Class frm_Main
                 ' Combine yields the bare file name, relative to the current directory.
                 path = IO.Path.GetTempPath
             Else
-                sets.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirExportDiashow, path)
+                sets.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, path)
             End If
             Dim dn As String = String.Format("Törnübersicht_{0}_{1:yyyyMMdd_hhmmss}.{2}", NormalizeString(_Toern), Now, extensionReport)
             dn = IO.Path.Combine(path, dn)

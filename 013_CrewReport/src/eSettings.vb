@@ -6,7 +6,7 @@ Friend Enum eSettingsParameter As Integer
   ''' <summary>
   ''' Read as the PDF export folder when -OpenPDF is not 1.
   ''' </summary>
-  DirExportDiashow = 4
+  DirDiashow = 4
   DirExportGoogleEarth = 5
   DirImportRemoteFoto = 6
   DirWetterQuelle = 7

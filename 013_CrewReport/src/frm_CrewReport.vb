@@ -72,7 +72,7 @@ Public Class frm_CrewReport
   End Function
   Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-    Dim config As New Settings(Path.Combine(Application.StartupPath, "..\TripCon.exe.Settings"))
+    Dim config As New Settings(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), Application.CompanyName, Application.ProductName, "Settings.xml"))
     Dim args() As String
     Dim arg As String
     Dim dbServer As String = String.Empty
@@ -140,7 +140,7 @@ Public Class frm_CrewReport
       Else
         ' If exportPath is empty, Path.Combine gives a bare file name, which resolves against the
         ' working directory.
-        config.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirExportDiashow, exportPath)
+        config.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, exportPath)
       End If
 
       pdfFile = String.Format("CrewReport_{0:yyyyMMdd_hhmmss}.{1}", Now, extension)

@@ -56,18 +56,18 @@ Module mStart
 
 #Region "Global Members"
 
-    Friend _DistanceUnit As eLabelID = eLabelID.UnitDistanceNauticalMiles
-    Friend _LuftdruckUnit As eLabelID = eLabelID.UnitLuftdruckHektaPascal
-    Friend _TemperaturUnit As eLabelID = eLabelID.UnitTemperaturGrad
-    Friend _WaterDepthUnit As eLabelID = eLabelID.UnitWassertiefeFeet
-    Friend _WindspeedUnit As eLabelID = eLabelID.UnitWindspeedKnots
-    Friend _SpeedUnit As eLabelID = eLabelID.UnitSpeedNauticalMilesPerHour
+    Friend _DistanceUnit As eLabelID = eLabelID.Unit_Distance_nm
+    Friend _LuftdruckUnit As eLabelID = eLabelID.Unit_Luftdruck_hPa
+    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Temperatur_C
+    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_Depth_Feet
+    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_WindSpeed_kn
+    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Speed_kn
 
     Friend WithEvents ds_TripDetails As ds_TripDetails
     Friend WithEvents ds_LogDetails As ds_LogDetails
     Friend WithEvents ds_Equipment As ds_Equipment
     Friend WithEvents ds_Tanks As ds_Tanks
-    Friend WithEvents ds_GesCrew As ds_GesCrew
+    Friend WithEvents ds_GesCrew As ds_Mannschaft
     Friend WithEvents ds_Besegelung As ds_Besegelung
     Friend WithEvents ds_Strom As ds_Strom
     Friend WithEvents ds_Schiffe As ds_Schiffe
@@ -120,7 +120,7 @@ Module mStart
         ds_LogDetails = New ds_LogDetails()
         ds_Equipment = New ds_Equipment()
         ds_Tanks = New ds_Tanks()
-        ds_GesCrew = New ds_GesCrew()
+        ds_GesCrew = New ds_Mannschaft()
         ds_Besegelung = New ds_Besegelung()
         ds_Strom = New ds_Strom()
         ds_Schiffe = New ds_Schiffe()
@@ -291,9 +291,9 @@ Module mStart
         Dim dt As DataTable = ds.Tables(0)
         For Each Sail As DV_ShipSail In lstSegel
             Dim dr As DataRow = dt.NewRow
-            ' The reef type is appended unless its label is ConfigAllesSingleWord.
+            ' The reef type is appended unless its label is Label_Reff_None.
             Dim Segelbez As String = Sail.SailNameReduced.Sail
-            If Not Sail.SailNameReduced.ReefTypeLabelID = eLabelID.ConfigAllesSingleWord Then
+            If Not Sail.SailNameReduced.ReefTypeLabelID = eLabelID.Label_Reff_None Then
                 Segelbez = Segelbez & " - " & Sail.SailNameReduced.ReefType
             End If
             dr("Segel") = Segelbez
@@ -371,8 +371,8 @@ Module mStart
     ''' <summary>
     ''' Returns the crew for the whole date range, not per trip.
     ''' </summary>
-    Private Function getDatasetMannschaft(ByVal vondz As DateTime, ByVal bisdz As DateTime) As ds_GesCrew
-        Dim ds As ds_GesCrew = New ds_GesCrew
+    Private Function getDatasetMannschaft(ByVal vondz As DateTime, ByVal bisdz As DateTime) As ds_Mannschaft
+        Dim ds As ds_Mannschaft = New ds_Mannschaft
 
         Dim lstCrewEB As List(Of DC_Person) = db.Crew.GetListeCrew(vondz, bisdz)
 
@@ -405,7 +405,7 @@ Module mStart
 
         For Each ld As LC_LogDetails In lstLogDetails
             ' Inactive entries are dropped only when the Aktive filter is requested.
-            If ld.Active = eActive.INactive And filter = eLCLogentryFilter.Aktive Then
+            If ld.Active = eActive.INactive And filter = eLCLogentryFilter.Current Then
                 Continue For
             End If
 
@@ -481,11 +481,11 @@ Module mStart
             dr("Number") = Schiff.Number
             ' Lengths are written with two decimals plus the length unit text, so 12.5 becomes
             ' "12.50" followed by the unit.
-            dr("WoA") = String.Format("{0:0.00} {1}", Schiff.WoA, Converter.GetText(eLabelID.UnitLength))
-            dr("LoA") = String.Format("{0:0.00} {1}", Schiff.LoA, Converter.GetText(eLabelID.UnitLength))
+            dr("WoA") = String.Format("{0:0.00} {1}", Schiff.WoA, Converter.GetText(eLabelID.Unit_m))
+            dr("LoA") = String.Format("{0:0.00} {1}", Schiff.LoA, Converter.GetText(eLabelID.Unit_m))
             dr("Kielart") = Schiff.Keeltype
-            dr("Tiefgang") = String.Format("{0:0.00} {1}", Schiff.Draft_Max, Converter.GetText(eLabelID.UnitLength))
-            dr("PassHeight") = String.Format("{0:0.00} {1}", Schiff.PassHeight, Converter.GetText(eLabelID.UnitLength))
+            dr("Tiefgang") = String.Format("{0:0.00} {1}", Schiff.Draft_Max, Converter.GetText(eLabelID.Unit_m))
+            dr("PassHeight") = String.Format("{0:0.00} {1}", Schiff.PassHeight, Converter.GetText(eLabelID.Unit_m))
 
             Dim ms As MemoryStream = db.Ships.getShipImage(Schiff.ID)
             If ms.Length > 0 Then
@@ -570,8 +570,8 @@ Module mStart
     Private Function getDatasetTripDetails(ByVal vondz As DateTime, ByVal bisdz As DateTime) As ds_TripDetails
         If IsNothing(trip_details) Then
 
-            Dim TU As String = Converter.GetText(eLabelID.ChartYacht)
-            Dim Alpha As String = Converter.GetText(eLabelID.YachtModelAlpha)
+            Dim TU As String = Converter.GetText(eLabelID.YachtType_SY)
+            Dim Alpha As String = Converter.GetText(eLabelID.YachtType_MY)
             Dim ds As ds_TripDetails = New ds_TripDetails
             Dim lstTrips As List(Of DV_TripDetails) = db.Trips.GetListeTrips(vondz, bisdz)
 
@@ -584,8 +584,8 @@ Module mStart
                 dr("Startort") = Trip.FromLocation
                 dr("Zielort") = Trip.ToLocation
                 dr("Revier") = Trip.Revier
-                ' Motor trips get the YachtModelAlpha text before the ship name. All other drive
-                ' types get the ChartYacht text.
+                ' Motor trips get the motor yacht text before the ship name. All other drive
+                ' types get the sailing yacht text.
                 dr("Schiffsname") = IIf(Trip.TypeOfDrive = eDriveType.Motor, Alpha & " " & Trip.ShipName, TU & " " & Trip.ShipName)
                 dr("Territory") = Trip.Revier
                 dr("TypeOfDrive") = Trip.TypeOfDrive
@@ -610,7 +610,7 @@ Module mStart
             dr("ValueType") = eWeatherValueType.image
             dr("Value") = wea.ValueImage.ToArray()
         Else
-            dr("ValueType") = eWeatherValueType.text
+            dr("ValueType") = eWeatherValueType.txt
             dr("TextValue") = wea.ValueTxt
         End If
 
@@ -1011,7 +1011,7 @@ Module mStart
 
             Dim ds As ReportDataSource = New ReportDataSource
             ds.Name = "ds_LogDetails_LC_GetLogDetails"
-            ds.Value = getDatasetLogDetails(TripID, eLCLogentryFilter.Aktive).Tables(0)
+            ds.Value = getDatasetLogDetails(TripID, eLCLogentryFilter.Current).Tables(0)
             rv.LocalReport.DataSources.Add(ds)
 
             LoadReportLogDetails(rv)
@@ -1041,7 +1041,7 @@ Module mStart
             .LoadSubreportDefinition("TU_Details", GetCustomizedReportDefinition("Toernbericht_JPG.TU_Details.rdlc"))
 
             ' Sail ships get the _Sail layouts. Every other drive type gets the _Motor layouts.
-            If ShipInfo.DriveType = eDriveType.Sail Then
+            If ShipInfo.DriveType = eDriveType.Segel Then
                 .LoadSubreportDefinition("GesamtKilometer", GetCustomizedReportDefinition("Toernbericht_JPG.GesamtKilometer_Sail.rdlc"))
                 .LoadSubreportDefinition("Schiffe", GetCustomizedReportDefinition("Toernbericht_JPG.Schiffe_Sail.rdlc"))
                 .LoadSubreportDefinition("Segelkilometer", GetCustomizedReportDefinition("Toernbericht_JPG.Segelkilometer_Sail.rdlc"))
@@ -1062,7 +1062,7 @@ Module mStart
         With rv.LocalReport
             .LoadReportDefinition(GetCustomizedReportDefinition("Toernbericht_JPG.Etappenfoto.rdlc"))
 
-            If ShipInfo.DriveType = eDriveType.Sail Then
+            If ShipInfo.DriveType = eDriveType.Segel Then
                 .LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Toernbericht_JPG.GesamtKilometerTrip_Sail.rdlc"))
             Else
                 .LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Toernbericht_JPG.GesamtKilometerTrip_Motor.rdlc"))
@@ -1112,7 +1112,7 @@ Module mStart
             Select Case tran.LabelID
                 ' These two subtitles become an expression that appends the report's Zeitraum
                 ' parameter. A label X turns into ="X " + Parameters!Zeitraum.Value.
-                Case eLabelID.ReportTechnischesLogbuchSubTitle_Trip, eLabelID.ReportTechnischesLogbuchSubTitle_Zeitraum
+                Case 57574, 57575
                     text = String.Format("=""{0} "" + Parameters!Zeitraum.Value", text)
             End Select
             SetNodeValue(node, text)

@@ -28,12 +28,12 @@ Public Class frm_Main
     Private _Translations As New List(Of DV_Translation)
     Private _Enterprise As Boolean = False
     '~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=
-    Friend _DistanceUnit As eLabelID = eLabelID.NM
-    Friend _LuftdruckUnit As eLabelID = eLabelID.hPa
-    Friend _TemperaturUnit As eLabelID = eLabelID.Grad_Celsius
-    Friend _WaterDepthUnit As eLabelID = eLabelID.EinheitMetern
-    Friend _WindspeedUnit As eLabelID = eLabelID.EinheitKnoten
-    Friend _SpeedUnit As eLabelID = eLabelID.Knoten
+    Friend _DistanceUnit As eLabelID = eLabelID.Unit_Distance_nm
+    Friend _LuftdruckUnit As eLabelID = eLabelID.Unit_Luftdruck_hPa
+    Friend _TemperaturUnit As eLabelID = eLabelID.Unit_Temperatur_C
+    Friend _WaterDepthUnit As eLabelID = eLabelID.Unit_Depth_Meter
+    Friend _WindspeedUnit As eLabelID = eLabelID.Unit_WindSpeed_kn
+    Friend _SpeedUnit As eLabelID = eLabelID.Unit_Speed_kn
     '~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=~=
     Friend _PageBreakAtStart As Integer = 0
     ''' <summary>
@@ -231,22 +231,22 @@ Public Class frm_Main
                     MyRow("ShipCount") = Nothing
                 End If
                 MyRow("ShipID") = Sail.ID
-                ' Every drive type other than oMotor is labelled as sail.
+                ' Every drive type other than Motor is labelled as sail.
                 Select Case Sail.TypeOfDrive
-                    Case eAntriebsArt.oMotor
-                        MyRow("TypeOfDrive") = OBLEVIO.DBConnector.converter.GetText(eLabelID.ULS_Engine)
+                    Case eAntriebsArt.Motor
+                        MyRow("TypeOfDrive") = OBLEVIO.DBConnector.converter.GetText(eLabelID.YachtType_MY)
                     Case Else
-                        MyRow("TypeOfDrive") = OBLEVIO.DBConnector.converter.GetText(eLabelID.ULS_Sail)
+                        MyRow("TypeOfDrive") = OBLEVIO.DBConnector.converter.GetText(eLabelID.YachtType_SY)
                 End Select
                 MyRow("ShipName") = Sail.ShipName
                 MyRow("ShipType") = Sail.ShipType
                 MyRow("Number") = Sail.Number
-                MyRow("WoA") = String.Format("{0:0.00} {1}", Sail.WoA, OBLEVIO.DBConnector.converter.GetText(eLabelID.EinheitMeter))
-                MyRow("LoA") = String.Format("{0:0.00} {1}", Sail.LoA, OBLEVIO.DBConnector.converter.GetText(eLabelID.EinheitMeter))
+                MyRow("WoA") = String.Format("{0:0.00} {1}", Sail.WoA, OBLEVIO.DBConnector.converter.GetText(eLabelID.Unit_m))
+                MyRow("LoA") = String.Format("{0:0.00} {1}", Sail.LoA, OBLEVIO.DBConnector.converter.GetText(eLabelID.Unit_m))
                 MyRow("Kielart") = Sail.Keeltype
 
-                MyRow("Tiefgang") = String.Format("{0:0.00} {1}", Sail.Draft_Max, OBLEVIO.DBConnector.converter.GetText(eLabelID.EinheitMeter))
-                MyRow("PassHeight") = String.Format("{0:0.00} {1}", Sail.PassHeight, OBLEVIO.DBConnector.converter.GetText(eLabelID.EinheitMeter))
+                MyRow("Tiefgang") = String.Format("{0:0.00} {1}", Sail.Draft_Max, OBLEVIO.DBConnector.converter.GetText(eLabelID.Unit_m))
+                MyRow("PassHeight") = String.Format("{0:0.00} {1}", Sail.PassHeight, OBLEVIO.DBConnector.converter.GetText(eLabelID.Unit_m))
                 Dim ms As MemoryStream = db.Ships.getShipImage(Sail.ID)
                 ' An empty image stream leaves the picture empty and adds no zero-length byte
                 ' array.
@@ -316,8 +316,8 @@ Public Class frm_Main
         ' Built once from _VonDZ and _BisDZ. Later calls return the same dataset even if the range
         ' changes afterwards.
         If IsNothing(trip_details) Then
-            Dim SailS As String = converter.GetText(eLabelID.ULS_Sail)
-            Dim Engine As String = converter.GetText(eLabelID.ULS_Engine)
+            Dim SailS As String = converter.GetText(eLabelID.YachtType_SY)
+            Dim Engine As String = converter.GetText(eLabelID.YachtType_MY)
             Dim DS As New ds_TripDetails
             Dim Liste As List(Of DV_TripDetails) = db.Trips.GetListeTrips(_VonDZ, _BisDZ)
             With DS.Tables(0)
@@ -330,7 +330,7 @@ Public Class frm_Main
                     MyRow("Zielort") = Trip.ToLocation
                     MyRow("HasEngines") = Convert.ToInt32(Trip.HasEngines)
                     MyRow("Revier") = Trip.Revier
-                    MyRow("Schiffsname") = IIf(Trip.TypeOfDrive = eDriveType.oMotor, Engine & " " & Trip.ShipName, SailS & " " & Trip.ShipName)
+                    MyRow("Schiffsname") = IIf(Trip.TypeOfDrive = eDriveType.Motor, Engine & " " & Trip.ShipName, SailS & " " & Trip.ShipName)
                     .Rows.Add(MyRow)
                 Next
             End With
@@ -367,10 +367,10 @@ Public Class frm_Main
             ' A row holds either image bytes or text, and ValueType tells the report which one to
             ' show.
             If Wetter.ValueImage IsNot Nothing Then
-                MyRow("ValueType") = eWeatherValueType.ImageValue
+                MyRow("ValueType") = eWeatherValueType.image
                 MyRow("Value") = Wetter.ValueImage.ToArray()
             Else
-                MyRow("ValueType") = eWeatherValueType.TextValue
+                MyRow("ValueType") = eWeatherValueType.txt
                 MyRow("TextValue") = Wetter.ValueTxt
             End If
             MyRow("ReportDZ") = converter.convertDateTime(Wetter.ReportDZ)
@@ -393,7 +393,7 @@ Public Class frm_Main
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The settings file is read from the directory one level above the executable.
-        Dim settings As New Settings(System.IO.Path.Combine(Application.StartupPath, "..\TripCon.exe.Settings"))
+        Dim settings As New Settings(System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), Application.CompanyName, Application.ProductName, "Settings.xml"))
         Dim _Parts() As String = Environment.GetCommandLineArgs
         Dim parameter As String
         Dim DBname As String = String.Empty
@@ -496,7 +496,7 @@ Public Class frm_Main
 
         ' The definition file changes, but the subreport names stay the same, so the handler cases
         ' apply to both variants.
-        If ShipInfo.DriveType = eDriveType.oMotor Then
+        If ShipInfo.DriveType = eDriveType.Motor Then
             Me.ReportViewer1.LocalReport.LoadSubreportDefinition("Segelkilometer", GetCustomizedReportDefinition("Fahrtenbuch.Segelkilometer_Motor.rdlc"))
             Me.ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometer", GetCustomizedReportDefinition("Fahrtenbuch.GesamtKilometer_Motor.rdlc"))
         Else
@@ -540,7 +540,7 @@ Public Class frm_Main
                     ' name relative to the current directory.
                     DirExportHostDiashow = System.IO.Path.GetTempPath
                 Else
-                    settings.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirExportDiashow, DirExportHostDiashow)
+                    settings.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, DirExportHostDiashow)
                 End If
                 ' The name is built from the decoded owner and the current time, with hh on the
                 ' 12-hour clock. Characters in the owner that are invalid in file names make the
@@ -819,8 +819,8 @@ Public Class frm_Main
         MotorOn = 0
         MotorOff = 0
         Dim triplog As List(Of TTriplogInfo) = db.Logentries.getTriplogInfo(TripID)
-        Dim LastDriven As eMotorStatus = eMotorStatus.Segeln
-        Dim firstDriven As eMotorStatus = eMotorStatus.Segeln
+        Dim LastDriven As eMotorStatus = eMotorStatus.off
+        Dim firstDriven As eMotorStatus = eMotorStatus.off
         Dim LastLogValue As Double = 0
         Dim firstLogValue As Double = Double.PositiveInfinity
         For Each triplogInfo As TTriplogInfo In triplog
@@ -838,10 +838,10 @@ Public Class frm_Main
             ' keeps the higher value.
             If triplogInfo.triplog.HasValue AndAlso triplogInfo.triplog.Value > 0 Then
                 Select Case LastDriven
-                    Case eMotorStatus.Segeln
+                    Case eMotorStatus.off
                         MotorOff += triplogInfo.triplog.Value - LastLogValue
                         LastLogValue = System.Math.Max(triplogInfo.triplog.Value, LastLogValue)
-                    Case eMotorStatus.Motor
+                    Case eMotorStatus.on
                         MotorOn += triplogInfo.triplog.Value - LastLogValue
                         LastLogValue = System.Math.Max(triplogInfo.triplog.Value, LastLogValue)
                 End Select
@@ -857,11 +857,11 @@ Public Class frm_Main
         ' give sail 110 − 100 = 10 and engine 15.
         If firstLogValue <> Double.PositiveInfinity Then
             Select Case firstDriven
-                Case eMotorStatus.Segeln
+                Case eMotorStatus.off
                     If MotorOff > 0 Then
                         MotorOff -= firstLogValue
                     End If
-                Case eMotorStatus.Motor
+                Case eMotorStatus.on
                     If MotorOn > 0 Then
                         MotorOn -= firstLogValue
                     End If

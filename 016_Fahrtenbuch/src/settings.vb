@@ -10,7 +10,7 @@ Friend Enum eSettingsParameter
   DirLogfiles
   DirExportPicture
   DirExportAudio
-  DirExportDiashow
+  DirDiashow
   DirExportGoogleEarth
   DirImportRemoteFoto
   DirWetterQuelle

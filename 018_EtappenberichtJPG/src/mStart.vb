@@ -26,12 +26,12 @@ Module mStart
 
     Private _Translations As New List(Of DV_Translation)
 
-    Friend _DistanceUnit As def.eLabelID = def.eLabelID.Distance_NM ' Label_NM = 102,
-    Friend _LuftdruckUnit As def.eLabelID = def.eLabelID.Luftdruck_hPa ' Luftdruck_hPa = 121,
-    Friend _TemperaturUnit As def.eLabelID = def.eLabelID.Temperatur_C ' Temperatur_C = 131,
-    Friend _WaterDepthUnit As def.eLabelID = def.eLabelID.WaterDepth_m ' WaterDepth_m = 251,
-    Friend _WindspeedUnit As def.eLabelID = def.eLabelID.Speed_Bft ' Beaufort = 144,
-    Friend _SpeedUnit As def.eLabelID = def.eLabelID.Speed_kn ' Knots = 112,
+    Friend _DistanceUnit As def.eLabelID = def.eLabelID.Unit_Distance_nm ' Label_NM = 102,
+    Friend _LuftdruckUnit As def.eLabelID = def.eLabelID.Unit_Luftdruck_hPa ' Luftdruck_hPa = 121,
+    Friend _TemperaturUnit As def.eLabelID = def.eLabelID.Unit_Temperatur_C ' Temperatur_C = 131,
+    Friend _WaterDepthUnit As def.eLabelID = def.eLabelID.Unit_Depth_Meter ' WaterDepth_m = 251,
+    Friend _WindspeedUnit As def.eLabelID = def.eLabelID.Unit_WindSpeed_kn ' Beaufort = 144,
+    Friend _SpeedUnit As def.eLabelID = def.eLabelID.Unit_Speed_kn ' Knots = 112,
 
     Private GesMotor_NM As Double = 0.0
     Private GesSegel_NM As Double = 0.0
@@ -105,7 +105,7 @@ Module mStart
             Dim segel As String = s.SailNameReduced.Sail
             ' The reef type is appended unless the sail is marked as not reefed, for example
             ' "Genua - 1. Reff".
-            If s.SailNameReduced.ReefTypeLabelID <> OBLEVIO.DBConnector.def.eLabelID.SNR_ReffType_NoReff Then
+            If s.SailNameReduced.ReefTypeLabelID <> OBLEVIO.DBConnector.def.eLabelID.Label_Reff_None Then
                 segel += " - " + s.SailNameReduced.ReefType
             End If
             dr("Segel") = segel
@@ -205,7 +205,7 @@ Module mStart
         For Each entry As LC_LogDetails In lst
             ' With OnlyVisible, inactive entries are dropped here even if the query returned
             ' them.
-            If entry.Active = 0 And filter = eLCLogentryFilter.OnlyVisible Then Continue For
+            If entry.Active = 0 And filter = eLCLogentryFilter.Current Then Continue For
             Dim dr As DataRow = dt.NewRow
             dr("TripID") = entry.TripID
             dr("LogID") = entry.LogID
@@ -348,8 +348,8 @@ Module mStart
 
             Return trip_details
         End If
-        Dim TXT_MITSEGEL As String = converter.GetText(def.eLabelID.mitSegel) 'MITSEGEL = LabelId = 10601 Reportübersetzung ='mit Segel'
-        Dim TXT_YACHT As String = converter.GetText(def.eLabelID.YACHT) 'YACHT = LabelId = 10600 Reportübersetzung ='Schiff'
+        Dim TXT_MITSEGEL As String = converter.GetText(def.eLabelID.YachtType_SY) 'MITSEGEL = LabelId = 10601 Reportübersetzung ='mit Segel'
+        Dim TXT_YACHT As String = converter.GetText(def.eLabelID.YachtType_MY) 'YACHT = LabelId = 10600 Reportübersetzung ='Schiff'
 
         Dim details As def.DV_TripDetails = db.Trips.GetTripDetails(TripID)
         Dim ds As New ds_Deckblatt
@@ -362,7 +362,7 @@ Module mStart
         dr("Revier") = details.Revier
         ' Motorboats get the YACHT label in front of the ship name. Every other drive type
         ' gets the "mit Segel" label.
-        dr("ShipName") = IIf(details.TypeOfDrive = OBLEVIO.DBConnector.def.eDriveType.Motorboot, TXT_YACHT + " " + details.ShipName, TXT_MITSEGEL + " " + details.ShipName)
+        dr("ShipName") = IIf(details.TypeOfDrive = OBLEVIO.DBConnector.def.eDriveType.Motor, TXT_YACHT + " " + details.ShipName, TXT_MITSEGEL + " " + details.ShipName)
         dr("HasEtappenfoto") = True
         dt.Rows.Add(dr)
         trip_details = ds
@@ -379,10 +379,10 @@ Module mStart
         Dim dt As DataTable = ds.Tables(0)
         Dim dr As DataRow = dt.NewRow
         If weather.ValueImage IsNot Nothing Then
-            dr("ValueType") = OBLEVIO.DBConnector.def.eWeatherValueType.ValueTypeImage
+            dr("ValueType") = OBLEVIO.DBConnector.def.eWeatherValueType.image
             dr("Value") = weather.ValueImage.ToArray
         Else
-            dr("ValueType") = OBLEVIO.DBConnector.def.eWeatherValueType.ValueTypeText
+            dr("ValueType") = OBLEVIO.DBConnector.def.eWeatherValueType.txt
             dr("TextValue") = weather.ValueTxt
         End If
         dr("ReportDZ") = converter.convertDateTime(weather.ReportDZ)
@@ -406,8 +406,8 @@ Module mStart
         'Ermittle alle Motordaten aus dem Logbuch
         'Speichere diese in einer MotorStatus Liste
         Dim LstTriplogInfo As List(Of TTriplogInfo) = db.Logentries.getTriplogInfo(TripID)
-        Dim MotorOldStatus As eMotorStatus = eMotorStatus.MotorOFF
-        Dim MotorNewStatus As eMotorStatus = eMotorStatus.MotorOFF
+        Dim MotorOldStatus As eMotorStatus = eMotorStatus.off
+        Dim MotorNewStatus As eMotorStatus = eMotorStatus.off
 
         Dim triplog As Double = 0.0
         Dim triplogStart As Double = Double.PositiveInfinity
@@ -440,7 +440,7 @@ Module mStart
                 'Die folgenden Differenzen sind Triplogwert zu Vorgänger Triplogwert
 
                 Select Case MotorOldStatus
-                    Case eMotorStatus.MotorOFF
+                    Case eMotorStatus.off
                         'Der Motor lief vorher nicht
                         'Aufzeichnung der Triplogmeilen ohne Motor
                         MotorOff += m.triplog.Value - triplog
@@ -448,7 +448,7 @@ Module mStart
                         ' measured against that.
                         triplog = Math.Max(m.triplog.Value, triplog)
 
-                    Case eMotorStatus.MotorON
+                    Case eMotorStatus.on
                         'Der Motor lief vorher
                         'Aufzeichnung der Triplogmeilen unter Motor
                         MotorOn += m.triplog.Value - triplog
@@ -467,9 +467,9 @@ Module mStart
         'Korrektur der eingetragenen Triplogmeile
         If triplogStart <> Double.PositiveInfinity Then
             Select Case MotorNewStatus
-                Case eMotorStatus.MotorOFF
+                Case eMotorStatus.off
                     If MotorOff > 0 Then MotorOff -= triplogStart
-                Case eMotorStatus.MotorON
+                Case eMotorStatus.on
                     If MotorOn > 0 Then MotorOn -= triplogStart
             End Select
         End If
@@ -574,7 +574,7 @@ Module mStart
 
             Dim rds As New ReportDataSource
             rds.Name = "ds_LogDetails_LC_GetLogDetails"
-            rds.Value = getDatasetLogDetails(_TripID, eLCLogentryFilter.OnlyVisible).Tables(0)
+            rds.Value = getDatasetLogDetails(_TripID, eLCLogentryFilter.Current).Tables(0)
             rv.LocalReport.DataSources.Add(rds)
 
             LoadReportLogDetails(rv)
@@ -604,7 +604,7 @@ Module mStart
         rv.LocalReport.LoadSubreportDefinition("Equipment", GetCustomizedReportDefinition("Etappenbericht_JPG.Equipment.rdlc"))
         rv.LocalReport.LoadSubreportDefinition("Mannschaft", GetCustomizedReportDefinition("Etappenbericht_JPG.Mannschaft.rdlc"))
         ' Sailing boats use the _Sail layout. Every other drive type uses the _Motor layout.
-        If ShipInfo.DriveType = eDriveType.Segelboot Then
+        If ShipInfo.DriveType = eDriveType.Segel Then
             rv.LocalReport.LoadSubreportDefinition("Schiffe", GetCustomizedReportDefinition("Etappenbericht_JPG.Schiffe_Sail.rdlc"))
         Else
             rv.LocalReport.LoadSubreportDefinition("Schiffe", GetCustomizedReportDefinition("Etappenbericht_JPG.Schiffe_Motor.rdlc"))
@@ -615,7 +615,7 @@ Module mStart
 
     Private Sub LoadReportEtappenfoto(rv As ReportViewer)
         rv.LocalReport.LoadReportDefinition(GetCustomizedReportDefinition("Etappenbericht_JPG.Etappenfoto.rdlc"))
-        If ShipInfo.DriveType = eDriveType.Segelboot Then
+        If ShipInfo.DriveType = eDriveType.Segel Then
             rv.LocalReport.LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Etappenbericht_JPG.GesamtKilometerTrip_Sail.rdlc"))
         Else
             rv.LocalReport.LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Etappenbericht_JPG.GesamtKilometerTrip_Motor.rdlc"))

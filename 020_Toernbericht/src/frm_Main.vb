@@ -302,12 +302,12 @@ Public Class frm_Main
 
         ' ************************************************************************************
 
-        Dim driveOld As def.eMotorStatus = def.eMotorStatus.motorOff
+        Dim driveOld As def.eMotorStatus = def.eMotorStatus.off
         Dim Triplog_Old As Double = 0.0
         ' Despite its name, MaxTriplog ends up holding the smallest triplog reading of the trip.
         ' It stays +Infinity until the first row with a reading, and driveFirst is the drive state
         ' in force at that row.
-        Dim MaxTriplog As Double = Double.PositiveInfinity, driveFirst As def.eMotorStatus = def.eMotorStatus.motorOff
+        Dim MaxTriplog As Double = Double.PositiveInfinity, driveFirst As def.eMotorStatus = def.eMotorStatus.off
 
         For Each row In lst
 
@@ -326,10 +326,10 @@ Public Class frm_Main
                 ' Readings of zero or null add no distance, but their drive state still updates
                 ' driveOld at the end of the loop. Triplog_Old only ever rises, so a reading below
                 ' the highest one so far subtracts the difference.
-                If driveOld = def.eMotorStatus.motorOff Then
+                If driveOld = def.eMotorStatus.off Then
                     MotorOff += row.triplog.Value - Triplog_Old
                     Triplog_Old = Math.Max(row.triplog.Value, Triplog_Old)
-                ElseIf driveOld = def.eMotorStatus.motorOn Then
+                ElseIf driveOld = def.eMotorStatus.on Then
                     MotorOn += row.triplog.Value - Triplog_Old
                     Triplog_Old = Math.Max(row.triplog.Value, Triplog_Old)
                 End If
@@ -348,9 +348,9 @@ Public Class frm_Main
             ' starting in state off, give MotorOff 5 + 7 = 12 and MotorOn 8. Subtracting 5 leaves
             ' 7 sailed and 8 motored, which together match the span from 5 to 20.
             Select Case driveFirst
-                Case def.eMotorStatus.motorOff
+                Case def.eMotorStatus.off
                     If MotorOff > 0 Then MotorOff -= MaxTriplog
-                Case def.eMotorStatus.motorOn
+                Case def.eMotorStatus.on
                     If MotorOn > 0 Then MotorOn -= MaxTriplog
             End Select
         End If
@@ -410,11 +410,11 @@ Public Class frm_Main
         row("Number") = ship.Number
         ' A width of 3.9 with the label text "m" gives "3.90 m"; the decimal separator follows the
         ' current culture.
-        row("WoA") = String.Format("{0:0.00} {1}", ship.WoA, converter.GetText(def.eLabelID.Meter))
-        row("LoA") = String.Format("{0:0.00} {1}", ship.LoA, converter.GetText(def.eLabelID.Meter))
+        row("WoA") = String.Format("{0:0.00} {1}", ship.WoA, converter.GetText(def.eLabelID.Unit_m))
+        row("LoA") = String.Format("{0:0.00} {1}", ship.LoA, converter.GetText(def.eLabelID.Unit_m))
         row("Kielart") = ship.Keeltype
-        row("Tiefgang") = String.Format("{0:0.00} {1}", ship.Draft_Max, converter.GetText(def.eLabelID.Meter))
-        row("PassHeight") = String.Format("{0:0.00} {1}", ship.PassHeight, converter.GetText(def.eLabelID.Meter))
+        row("Tiefgang") = String.Format("{0:0.00} {1}", ship.Draft_Max, converter.GetText(def.eLabelID.Unit_m))
+        row("PassHeight") = String.Format("{0:0.00} {1}", ship.PassHeight, converter.GetText(def.eLabelID.Unit_m))
 
         ' An empty image becomes Nothing, so the report shows no picture.
         ByteArr = db.Ships.getShipImage(ship.ID).ToArray
@@ -444,7 +444,7 @@ Public Class frm_Main
             row = tbl.NewRow
             sailname = s.SailNameReduced.Sail
             ' The reef type is appended only for reefed sails, as "<sail> - <reef type>".
-            If s.SailNameReduced.ReefTypeLabelID <> def.eLabelID.keinReef Then
+            If s.SailNameReduced.ReefTypeLabelID <> def.eLabelID.Label_Reff_None Then
                 sailname &= " - " & s.SailNameReduced.ReefType
             End If
 
@@ -655,7 +655,7 @@ Public Class frm_Main
 
         ' Distances are held in nautical miles. Any unit other than NauticMile is converted with
         ' nmToKm, so it is treated as kilometres.
-        If _DistanceUnit = def.eLabelID.NauticMile Then
+        If _DistanceUnit = def.eLabelID.Unit_Distance_nm Then
             row("GesMotor") = String.Format(strFormat, GesMotor_NM)
             row("GesSegel") = String.Format(strFormat, GesSegel_NM)
             row("Gesamt") = String.Format(strFormat, GesMotor_NM + GesSegel_NM)
@@ -719,10 +719,10 @@ Public Class frm_Main
         ' An uploaded image takes precedence over text. Only one of Value and TextValue is filled,
         ' and ValueType tells the report which one.
         If Not wet.ValueImage Is Nothing Then
-            row("ValueType") = def.eWeatherValueType.uploadedImage
+            row("ValueType") = def.eWeatherValueType.image
             row("Value") = wet.ValueImage.ToArray
         Else
-            row("ValueType") = def.eWeatherValueType.freeText
+            row("ValueType") = def.eWeatherValueType.txt
             row("TextValue") = wet.ValueTxt
         End If
         row("ReportDZ") = converter.convertDateTime(wet.ReportDZ)
@@ -772,7 +772,7 @@ Public Class frm_Main
 
         row("Engine") = Engine
         row("TripID") = TripID
-        row("Unit") = converter.GetText(def.eLabelID.Hours)
+        row("Unit") = converter.GetText(def.eLabelID.Unit_h)
 
         Table.Rows.Add(row)
     End Sub
@@ -875,8 +875,8 @@ Public Class frm_Main
         If Not IsNothing(trip_details) Then Return trip_details
 
         Dim ds As New ds_TripDetails, tbl As DataTable, row As DataRow,
-            driveS As String = converter.GetText(def.eLabelID.Segelboot),
-            driveM As String = converter.GetText(def.eLabelID.Motorboot)
+            driveS As String = converter.GetText(def.eLabelID.YachtType_SY),
+            driveM As String = converter.GetText(def.eLabelID.YachtType_MY)
 
         lst_TripDetails = db.Trips.GetListeTrips(vondz, bisdz)
 
@@ -898,8 +898,8 @@ Public Class frm_Main
                 _RevierList &= ", " & Toern.Revier
             End If
 
-            ' Any drive type other than Motorschiff is labelled as a sailing boat.
-            row("Schiffsname") = IIf(Toern.TypeOfDrive = def.eDriveType.Motorschiff, driveM & " " & Toern.ShipName, driveS & " " & Toern.ShipName)
+            ' Any drive type other than Motor is labelled as a sailing boat.
+            row("Schiffsname") = IIf(Toern.TypeOfDrive = def.eDriveType.Motor, driveM & " " & Toern.ShipName, driveS & " " & Toern.ShipName)
             tbl.Rows.Add(row)
         Next
 
@@ -1062,7 +1062,7 @@ Public Class frm_Main
         ReportViewer1.LocalReport.LoadSubreportDefinition("WetterText", GetCustomizedReportDefinition("Toernbericht.WetterText.rdlc"))
 
         ' 19.03.2011
-        If ShipInfo.DriveType = def.eDriveType.Segelschiff Then
+        If ShipInfo.DriveType = def.eDriveType.Segel Then
 
             ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometer", GetCustomizedReportDefinition("Toernbericht.GesamtKilometer_Sail.rdlc"))
             ReportViewer1.LocalReport.LoadSubreportDefinition("GesamtKilometerTrip", GetCustomizedReportDefinition("Toernbericht.GesamtKilometerTrip_Sail.rdlc"))
@@ -1622,7 +1622,7 @@ Public Class frm_Main
                 ds_Logdetails = New ReportDataSource
 
                 ds_Logdetails.Name = "ds_Logdetails"
-                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.aktive_Logbucheinträge).Tables(0)
+                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.Current).Tables(0)
 
                 e.DataSources.Add(ds_Logdetails)
 
@@ -1633,7 +1633,7 @@ Public Class frm_Main
                 ds_Logdetails = New ReportDataSource
 
                 ds_Logdetails.Name = "ds_Logdetails"
-                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.gelöschte_Logbucheinträge).Tables(0)
+                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.Deleted).Tables(0)
 
                 e.DataSources.Add(ds_Logdetails)
 
@@ -1645,7 +1645,7 @@ Public Class frm_Main
                 ds_Logdetails = New ReportDataSource
 
                 ds_Logdetails.Name = "ds_Logdetails"
-                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.geänderte_Logbucheinträge).Tables(0)
+                ds_Logdetails.Value = getDatasetLogDetails(def.eLCLogentryFilter.Changed).Tables(0)
 
                 e.DataSources.Add(ds_Logdetails)
 
@@ -1761,7 +1761,7 @@ Public Class frm_Main
 
         Dim strFormat As String = String.Format("{{0:0.00}} {0}", Unit)
 
-        If _DistanceUnit = def.eLabelID.NauticMile Then
+        If _DistanceUnit = def.eLabelID.Unit_Distance_nm Then
             row("Gesamt") = String.Format(strFormat, Segel_NM + Motor_NM)
             row("Segel") = String.Format(strFormat, Segel_NM)
             row("Motor") = String.Format(strFormat, Motor_NM)

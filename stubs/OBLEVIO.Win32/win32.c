@@ -1,9 +1,10 @@
-/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls call on
-   their way under Mono on Linux. Mapped in by the Mono dllmap files OBLEVIO.Common.dll.config and
-   OBLEVIO.ButtonDropDown.dll.config. */
+/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls and the
+   report programs call on their way under Mono on Linux. Mapped in by the Mono dllmap files
+   OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the report programs' <exe>.config. */
 #include <string.h>
 #include <stdio.h>
 #include <sys/utsname.h>
+#include <X11/Xlib.h>
 
 /* OSVERSIONINFOA: the size field, major, minor, build, platform id and 128 characters of text. */
 typedef struct {
@@ -35,6 +36,29 @@ int GetVersionExA(OSVERSIONINFOA *info)
 int HideCaret(void *hwnd) { return 1; }
 int ShowCaret(void *hwnd) { return 1; }
 
-/* There is no Windows message queue to post into: the message is not posted (FALSE), as the
-   real call answers when it cannot post. */
-int PostMessage(void *hwnd, int msg, void *wparam, void *lparam) { return 0; }
+#define WM_CLOSE 0x10
+
+/* Under Mono's X11 driver a window handle is an X window, so WM_CLOSE is posted as the window
+   manager's close request (WM_PROTOCOLS / WM_DELETE_WINDOW), which Mono turns into WM_CLOSE for that
+   window. Like the real call it queues the message and does not wait; any other message, or no
+   display, is not posted (FALSE). */
+int PostMessage(void *hwnd, int msg, void *wparam, void *lparam)
+{
+    Display *d;
+    XEvent ev;
+    Status ok;
+    Window w = (Window)(unsigned long)hwnd;
+    if (w == 0 || msg != WM_CLOSE || (d = XOpenDisplay(NULL)) == NULL)
+        return 0;
+    memset(&ev, 0, sizeof ev);
+    ev.xclient.type = ClientMessage;
+    ev.xclient.window = w;
+    ev.xclient.message_type = XInternAtom(d, "WM_PROTOCOLS", False);
+    ev.xclient.format = 32;
+    ev.xclient.data.l[0] = (long)XInternAtom(d, "WM_DELETE_WINDOW", False);
+    ev.xclient.data.l[1] = CurrentTime;
+    ok = XSendEvent(d, w, False, NoEventMask, &ev);
+    XSync(d, False);
+    XCloseDisplay(d);
+    return ok != 0;
+}
