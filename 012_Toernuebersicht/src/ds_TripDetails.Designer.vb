@@ -520,7 +520,6 @@ Partial Public Class ds_TripDetails
             Me.columnSchiffsname.MaxLength = 50
             Me.columnRevier.MaxLength = 2000
             Me.columnTypeOfDrive.ReadOnly = true
-            Me.columnTypeOfDrive.MaxLength = 2
             Me.columnTerritory.ReadOnly = true
             Me.columnTerritory.MaxLength = 8000
         End Sub

@@ -518,7 +518,6 @@ Public Class ds_Schiffe
             MyBase.Columns.Add(New Global.System.Data.DataColumn("BisDZ", GetType(Date)))
             Me.columnShipID.ReadOnly = True
             Me.columnTypeOfDrive.ReadOnly = True
-            Me.columnTypeOfDrive.MaxLength = 10
             Me.columnShipName.MaxLength = 50
             Me.columnShipType.MaxLength = 50
             Me.columnNumber.MaxLength = 20

@@ -3573,7 +3573,7 @@ namespace OBLEVIO.DBConnector
             /// <summary>
             /// Kann für 'Multimedia' aufgerufen werden meint aber den kleinsten Bin-Datensatz in Verbindung mit einem Log
             /// </summary>
-            public byte[] FirstSnapShot;
+            public byte[] FirstSnapShot = new byte[0];
             public int Status;
             public string Comment;
             public eActive Active;
