@@ -126,6 +126,9 @@ Public Class ReportProgramsTests
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .RedirectStandardInput = True}
         psi.EnvironmentVariables("TMPDIR") = temp
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' The programs show times in TripCon's zone (W. Europe) and read the report's times back as
+        ' the machine's local time, as on the machines TripCon runs on.
+        psi.EnvironmentVariables("TZ") = "Europe/Berlin"
         Dim output As String
         Using p As Process = Process.Start(psi)
             p.StandardInput.Close()
@@ -175,18 +178,21 @@ Public Class ReportProgramsTests
         Dim t As String = Text(Run("Toernbericht.exe", String.Format("-Toern {0} -VonDZ {1} -BisDZ {2} -ViewAutolog 1 -Sender 0 -ViewWetter 1 -Enterprise 0 -Etappenbericht 1 -Revision 0",
                                                                      Hex("Albatros"), Dz(fx.Trip1.FromDZ), Dz(fx.Trip1.ToDZ)), "T*rn_*.pdf")(0))
         Assert.Contains("Laboe", t)
+        Assert.DoesNotContain("Heiligenhafen", t)
     End Sub
 
     <Fact>
     Public Sub Logbook()
         Dim t As String = Text(Run("Fahrtenbuch.exe", String.Format("-Inhaber {0} -Verein {1} -Sender 0 -ViewWetter 1 -OpenPDF 1 {2} -LangID 1 -Enterprise 0", Hex("Eva Meier"), Hex("SC Kiel"), Span), "Fahrtenbuch_*.pdf")(0))
         Assert.Contains("Eva Meier", t)
+        Assert.Contains("Hansen", t)
     End Sub
 
     <Fact>
     Public Sub LegReportAsJpgPages()
         Dim pages As String() = Run("Etappenbericht_JPG.exe", String.Format("-TripID {0} -ViewAutolog 1 -Sender 0 -TargetPath {{1}} -LangID 1 -Enterprise 0", fx.Trip1.ID), "*.jpg")
         Assert.True(pages.Length >= 2)
+        Assert.Equal(&HD8, IO.File.ReadAllBytes(pages(0))(1))
     End Sub
 
     <Fact>
