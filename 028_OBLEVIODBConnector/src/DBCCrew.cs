@@ -32,11 +32,16 @@ namespace OBLEVIO.DBConnector
 		#endregion
 
 		/// <summary>
-		/// Always returns an empty list; personId is not read.
+		/// Every crew row of the person, active or not (ID and trip only).
 		/// </summary>
 		public List<DV_Crew> GetCrew(int personId)
 		{
 			List<DV_Crew> returnValue = new List<DV_Crew>();
+			OBLEVIODatabaseReader q = this.Query.getReader(String.Format("SELECT ID, Trip FROM B001_Crew WHERE Person={0}", personId));
+			while (q.getNext())
+			{
+				returnValue.Add(new DV_Crew() { ID = q.Field("ID").AsInteger, TripID = q.Field("Trip").AsInteger });
+			}
 			return returnValue;
 		}
 

@@ -356,9 +356,7 @@ namespace OBLEVIO.DBConnector
                 sSQLCommand.AppendLine("SELECT pv.*, t.Label FROM S005_ParamValue pv");
                 sSQLCommand.AppendLine(string.Format("JOIN S000_Translation t ON (t.LabelID=pv.LabelID AND (t.LangID={0} OR t.LabelID >= 100000))", iLang));
                 sSQLCommand.AppendLine(string.Format("WHERE (Active={0}) AND (PID={1})", (int)Active, pid));
-                // MasterID is compared with equality, so a row whose MasterID is NULL is never
-                // returned, even when 0 is passed.
-                sSQLCommand.AppendLine(string.Format("AND MasterID={0}", MasterID));
+                sSQLCommand.AppendLine(string.Format("AND IFNULL(MasterID, 0)={0}", MasterID));
                 sSQLCommand.AppendLine("ORDER BY MasterID, Sort");
 
                 DBConnector.OBLEVIODatabaseReader r = q.getReader(sSQLCommand.ToString());

@@ -1017,6 +1017,8 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                     onBeforeSqlExec(sql);
                     query.ExecuteUsingTransaction(sql);
                 }
+                query.ExecuteUsingTransaction(queries.Insert_Ais_NavStatus);
+                query.ExecuteUsingTransaction(queries.Insert_Ais_Shiptypes);
                 return true;
             }
             catch (Exception ex)
@@ -1745,6 +1747,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                          [Description]   TEXT,
                          [Active]        INTEGER);";
                     query.ExecuteUsingTransaction(sql);
+                    query.ExecuteUsingTransaction(queries.Insert_Ais_NavStatus);
                 }
                 sql = "SELECT name FROM sqlite_master WHERE type='table' AND name='AisShiptypes';";
                 if (!query.getReader(sql).getNext())
@@ -1754,6 +1757,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
                          [Description]   TEXT,
                          [Active]        INTEGER);";
                     query.ExecuteUsingTransaction(sql);
+                    query.ExecuteUsingTransaction(queries.Insert_Ais_Shiptypes);
                 }
 
                 sql = "SELECT name FROM sqlite_master WHERE type='table' AND name='NMEA_SerialConnections';";

@@ -21,12 +21,16 @@ namespace OBLEVIO.Tests
                     new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Anna"), new DatabaseQuery.TParamDetails("@f", 1.5) });
                 int id2 = q.ExecuteIdentityUsingTransaction("INSERT INTO T (Name, F) VALUES (@n, @f)",
                     new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Bert"), new DatabaseQuery.TParamDetails("@f", 2.5) });
+                // One transaction's command keeps every parameter added so far: a new set binds its own values.
+                q.ExecuteUsingTransaction("UPDATE T SET F = @x WHERE Name = @who",
+                    new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@x", 3.5), new DatabaseQuery.TParamDetails("@who", "Anna") });
                 q.Commit();
                 Assert.Equal(id1 + 1, id2);
 
                 OBLEVIODatabaseReader r = q.getReader("SELECT Name, F FROM T ORDER BY ID");
                 Assert.True(r.getNext());
                 Assert.Equal("Anna", r.Field("Name").AsString);
+                Assert.Equal(3.5, r.Field("F").AsDouble);
                 Assert.True(r.getNext());
                 Assert.Equal("Bert", r.Field("Name").AsString);
                 Assert.Equal(2.5, r.Field("F").AsDouble);
