@@ -4,7 +4,6 @@ using System.Linq;
 
 namespace OBLEVIO.NMEA0183.AIS
 {
-    using Device.Location;
     /// <summary>
     /// Collects the own-vessel sentences, reassembles multi-part messages, and keeps per-vessel
     /// records up to date.
@@ -45,7 +44,7 @@ namespace OBLEVIO.NMEA0183.AIS
         public event AisListenerHandler DataReceived;
 
         /// <summary>
-        /// Only message types 1, 5, 9, 18, 19 and 24 are stored and forwarded. Any other merged
+        /// Only message types 1 to 3, 5, 9, 18, 19 and 24 are stored and forwarded. Any other merged
         /// message is dropped silently.
         /// </summary>
         public void add(AIVDO VDO)
@@ -57,6 +56,8 @@ namespace OBLEVIO.NMEA0183.AIS
                 switch (data.MessageType)
                 {
                     case 1:
+                    case 2:
+                    case 3:
                     case 5:
                     case 9:
                     case 18:

@@ -1,0 +1,64 @@
+/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls and the
+   report programs call on their way under Mono on Linux. Mapped in by the Mono dllmap files
+   OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the report programs' <exe>.config. */
+#include <string.h>
+#include <stdio.h>
+#include <sys/utsname.h>
+#include <X11/Xlib.h>
+
+/* OSVERSIONINFOA: the size field, major, minor, build, platform id and 128 characters of text. */
+typedef struct {
+    int dwOSVersionInfoSize;
+    int dwMajorVersion;
+    int dwMinorVersion;
+    int dwBuildNumber;
+    int dwPlatformId;
+    char szCSDVersion[128];
+} OSVERSIONINFOA;
+
+/* Platform id of a Unix system (as .NET's PlatformID.Unix): none of the Windows platforms 0..2. */
+#define VER_PLATFORM_UNIX 4
+
+/* Reports the running kernel: "Linux 6.1.0-13-amd64" gives 6, 1, 0 and that text. */
+int GetVersionExA(OSVERSIONINFOA *info)
+{
+    struct utsname u;
+    if (info == NULL || info->dwOSVersionInfoSize < (int)sizeof(OSVERSIONINFOA) || uname(&u) != 0)
+        return 0;
+    info->dwMajorVersion = info->dwMinorVersion = info->dwBuildNumber = 0;
+    sscanf(u.release, "%d.%d.%d", &info->dwMajorVersion, &info->dwMinorVersion, &info->dwBuildNumber);
+    info->dwPlatformId = VER_PLATFORM_UNIX;
+    snprintf(info->szCSDVersion, sizeof info->szCSDVersion, "%s %s", u.sysname, u.release);
+    return 1;
+}
+
+/* Mono's Windows Forms draws its own caret, so there is none to hide or show here. */
+int HideCaret(void *hwnd) { return 1; }
+int ShowCaret(void *hwnd) { return 1; }
+
+#define WM_CLOSE 0x10
+
+/* Under Mono's X11 driver a window handle is an X window, so WM_CLOSE is posted as the window
+   manager's close request (WM_PROTOCOLS / WM_DELETE_WINDOW), which Mono turns into WM_CLOSE for that
+   window. Like the real call it queues the message and does not wait; any other message, or no
+   display, is not posted (FALSE). */
+int PostMessage(void *hwnd, int msg, void *wparam, void *lparam)
+{
+    Display *d;
+    XEvent ev;
+    Status ok;
+    Window w = (Window)(unsigned long)hwnd;
+    if (w == 0 || msg != WM_CLOSE || (d = XOpenDisplay(NULL)) == NULL)
+        return 0;
+    memset(&ev, 0, sizeof ev);
+    ev.xclient.type = ClientMessage;
+    ev.xclient.window = w;
+    ev.xclient.message_type = XInternAtom(d, "WM_PROTOCOLS", False);
+    ev.xclient.format = 32;
+    ev.xclient.data.l[0] = (long)XInternAtom(d, "WM_DELETE_WINDOW", False);
+    ev.xclient.data.l[1] = CurrentTime;
+    ok = XSendEvent(d, w, False, NoEventMask, &ev);
+    XSync(d, False);
+    XCloseDisplay(d);
+    return ok != 0;
+}
