@@ -64,7 +64,7 @@ Partial Public Module m_Tools
     Friend goFree As New GoFree
     Friend GoProHero5 As New GoProHero5
 
-    Friend _DefaultTimeZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById("W. Europe Standard Time")
+    Friend _DefaultTimeZone As TimeZoneInfo = OBLEVIO.DBConnector.converter.defaultTimeZone
     Friend _ShortTripConUrl As String = "https://www.vendor.example/"
     Friend _LastMFD As String = String.Empty
     Friend TCBasis_TestingDuration As Integer = 30
@@ -1007,7 +1007,7 @@ Partial Public Module m_Tools
                 If String.Compare(SystemCode.Replace("-", ""), Syscode, True) = 0 Then
                     result = True
                 End If
-                If Not result Then
+                If Not result AndAlso Not String.IsNullOrEmpty(SystemCode) Then
                     If String.Compare(New OBLEVIO.Systemcode().getWin7SystemCode.Replace("-", ""), Syscode, True) = 0 Then
                         result = True
                     End If

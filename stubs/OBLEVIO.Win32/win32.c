@@ -1,10 +1,11 @@
-/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls and the
-   report programs call on their way under Mono on Linux. Mapped in by the Mono dllmap files
-   OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the report programs' <exe>.config. */
+/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls, the
+   report programs and TripCon call on their way under Mono on Linux. Mapped in by the Mono dllmap
+   files OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the programs' <exe>.config. */
 #include <string.h>
 #include <stdio.h>
 #include <sys/utsname.h>
 #include <X11/Xlib.h>
+#include <time.h>
 
 /* OSVERSIONINFOA: the size field, major, minor, build, platform id and 128 characters of text. */
 typedef struct {
@@ -68,4 +69,25 @@ int PostMessage(void *hwnd, int msg, void *wparam, void *lparam)
 void *FindWindowEx(void *parent, void *childAfter, const char *className, const char *windowName)
 {
     return parent != 0 ? parent : (void *)1;
+}
+
+/* There is no Windows clipboard viewer chain: a window joins none, so it has no next viewer (NULL)
+   and gets no clipboard messages; leaving the chain succeeds. */
+void *SetClipboardViewer(void *hwnd) { return 0; }
+int ChangeClipboardChain(void *hwnd, void *next) { return 1; }
+
+/* The performance counter is the monotonic clock in nanoseconds: 10^9 counts a second. */
+int QueryPerformanceFrequency(long long *frequency)
+{
+    *frequency = 1000000000LL;
+    return 1;
+}
+
+int QueryPerformanceCounter(long long *count)
+{
+    struct timespec ts;
+    if (clock_gettime(CLOCK_MONOTONIC, &ts) != 0)
+        return 0;
+    *count = (long long)ts.tv_sec * 1000000000LL + ts.tv_nsec;
+    return 1;
 }

@@ -584,7 +584,13 @@ Namespace Classes
 		''' </summary>
 		''' <returns> Codestring oder String.Empty </returns>
 		Friend Shared Function GetSystemCode() As String
-			Return New OBLEVIO.Systemcode().getWin8SystemCode()
+			' Where the system disk can't be read (no WMI, as under Mono) there is no code, and no
+			' licence file is valid on this machine.
+			Try
+				Return New OBLEVIO.Systemcode().getWin8SystemCode()
+			Catch ex As Exception
+				Return String.Empty
+			End Try
 		End Function
 		Friend Shared Function GetLicAnfData(ByVal fn As String) As Byte()
 			Dim data As Byte() = {} ' Mit Leerdaten initialisieren
