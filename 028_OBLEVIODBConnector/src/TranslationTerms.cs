@@ -51,11 +51,13 @@ namespace OBLEVIO.DBConnector
         private static IList<Term> buildTerms()
         {
             Dictionary<int, string> labels = new Dictionary<int, string>();
-            foreach (def.eLabelID id in Enum.GetValues(typeof(def.eLabelID)))
+            // in the order of declaration, so that a label's first name gives its text, not a later alias
+            foreach (System.Reflection.FieldInfo f in typeof(def.eLabelID).GetFields(System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Static))
             {
-                if (id != def.eLabelID._Invalid && !labels.ContainsKey((int)id))
+                def.eLabelID id = (def.eLabelID)f.GetValue(null);
+                if (id != def.eLabelID._Invalid && id < def.eLabelID._StartOfUserDefinedEntries && !labels.ContainsKey((int)id))
                 {
-                    labels.Add((int)id, readable(id.ToString()));
+                    labels.Add((int)id, readable(f.Name));
                 }
             }
             Dictionary<string, int> count = new Dictionary<string, int>();

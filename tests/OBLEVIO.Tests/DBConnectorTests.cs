@@ -368,7 +368,7 @@ namespace OBLEVIO.Tests
             DC_Camera gofree = new DC_Camera() { Name = "Plotter", Comment = "B", Type = eCameraType.gofree };
             db.Camera.Insert(ref web, true);
             db.Camera.Insert(ref gofree, true);
-            Assert.Equal("WebCam gofree", string.Join(" ", db.Camera.GetListeCamera().Select(c => c.Type)));
+            Assert.Equal(new[] { eCameraType.WebCam, eCameraType.gofree }, db.Camera.GetListeCamera().Select(c => c.Type).ToArray());
             db.Camera.DeleteGoFree(true);
             db.Camera.Delete(web.ID, true);
             Assert.Empty(db.Camera.GetListeCamera());
