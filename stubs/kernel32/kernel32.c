@@ -1,10 +1,9 @@
 /*
  * Stand-in for the Windows system library kernel32.dll, for Mono on Linux (mapped by a dllmap in the
- * calling assembly's .config). It holds only the calls the programs make:
+ * calling assembly's .config). It holds the clock calls of 043 SetTime:
  * - GetSystemTime / SetSystemTime (043 SetTime): a clock of its own, the machine's UTC clock plus an
  *   offset kept in a file (KERNEL32_CLOCK_FILE, else /tmp/kernel32-clock-offset). Setting the time
  *   moves that offset; the machine's clock is never changed.
- * - GetVersionExA (021 ExInstApp): there is no Windows version here, so the call fails (returns 0).
  */
 #include <stdio.h>
 #include <stdlib.h>
@@ -70,10 +69,4 @@ int SetSystemTime(const SYSTEMTIME *st)
     if (!fp) return 0;
     fprintf(fp, "%lld\n", wanted - machine_ms());
     return fclose(fp) == 0;
-}
-
-int GetVersionExA(void *versionInfo)
-{
-    (void)versionInfo;
-    return 0;
 }

@@ -44,7 +44,7 @@ Public Class ExInstAppTests
     Public Sub New()
         If Directory.Exists(Company) Then Directory.Move(Company, Aside)
         Directory.CreateDirectory(Inst)
-        For Each f As String In {"ExInstApp.exe", "ExInstApp.exe.config", "ExInstApp-Translation.xml", "libkernel32.so", "net.exe"}
+        For Each f As String In {"ExInstApp.exe", "ExInstApp.exe.config", "ExInstApp-Translation.xml", "libOBLEVIOWin32.so", "net.exe"}
             File.Copy(Path.Combine(Bin, f), Path.Combine(Inst, f))
         Next
         Dim src As String = Path.Combine(Root, "src")
