@@ -84,7 +84,7 @@ Public Class frm_ViewWetter
             Dim weather As DC_Weather = itm.Item
 
 
-            Select Case weather.ValueType()
+            Select Case weather.ValueType
                 Case eWeatherValueType.Nachricht
                     Me.edt_WEPreview.Visible = True
                     Me.pic_WEPreview.Visible = False
@@ -129,7 +129,7 @@ Public Class frm_ViewWetter
     End Sub
 
     Private Sub TranslateGUI()
-        Dim TT As TTranslation = m_Translation.TT
+        Dim TT As New m_Translation.TT
         btn_WEDelete.Text = TT.GetText(eLabelID.lblDelete)
         Label15.Text = TT.GetText(eLabelID.lblComment)
         Label11.Text = TT.GetText(eLabelID.lblStamp3)

@@ -276,7 +276,7 @@ Namespace Classes
 				Dim Item As TItem = DirectCast(pItem(Index), TItem)
 				If TypeOf Item.Tag Is def.DC_Engine Then
 					Dim MotorStatus As CircleComboBox.TPercentObj = CType(Item.Status.SelectedItem, CircleComboBox.TPercentObj)
-					Dim Status As def.eMotorStatus = CType(MotorStatus.Item, def.DV_ParamValue).LabelID
+					Dim Status As def.eMotorStatus = CType(CType(MotorStatus.Item, def.DV_ParamValue).LabelID, def.eMotorStatus)
 					' Once an engine reports Maschine_Aus, the result stays at that value. Before
 					' that, each engine overwrites the result, so the last one counts.
 					If ret <> def.eMotorStatus.Maschine_Aus Then ret = Status
@@ -337,6 +337,28 @@ Namespace Classes
 			End Try
 			Return ret
 		End Function
+
+		''' <summary>
+		''' Sets the stored state of a sail row: the reef position, by its parameter value ID, or
+		''' for roller reefing the percentage set. Rows of other sails are left unchanged.
+		''' </summary>
+		Friend Sub SetSegelStatus(SailID As Integer, Value As Integer, Segelart As eSegelart)
+			For Each Item As TItem In pItem
+				If TypeOf Item.Tag Is def.DV_ShipSail AndAlso CType(Item.Tag, def.DV_ShipSail).ID = SailID Then
+					Select Case Segelart
+						Case eSegelart.Rollreff
+							If Item.RollStatus IsNot Nothing Then Item.RollStatus.Progress = Value
+						Case eSegelart.Bindereff, eSegelart.Ohne_Reff
+							If Item.Status IsNot Nothing Then
+								For j As Integer = 0 To Item.Status.Items.Count - 1
+									Dim SailPos As CircleComboBox.TPercentObj = CType(Item.Status.Items(j), CircleComboBox.TPercentObj)
+									If CType(SailPos.Item, def.DV_ParamValue).ID = Value Then Item.Status.SelectedIndex = j
+								Next
+							End If
+					End Select
+				End If
+			Next
+		End Sub
 
 		Friend Sub SetMotorStatus(EngineID As Integer, Status As def.eMotorStatus)
 			With pItem
