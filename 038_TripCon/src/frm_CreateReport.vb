@@ -5,6 +5,8 @@ Public Class frm_CreateReport
     Private _TitelLabelID As OBLEVIO.DBConnector.def.eLabelID
     Private _WaitInfoLabelID As OBLEVIO.DBConnector.def.eLabelID
     Private sw As New Stopwatch
+    Private ReportProcess As Process
+    Private WithEvents tmr_ProcessExited As New Timer With {.Interval = 500}
 
     Friend Sub New(ByVal TitelLabelID As OBLEVIO.DBConnector.def.eLabelID,
                    ByVal WaitInfoLabelID As OBLEVIO.DBConnector.def.eLabelID,
@@ -74,13 +76,23 @@ Public Class frm_CreateReport
             Else
                 psi.WindowStyle = ProcessWindowStyle.Maximized
             End If
-            Process.Start(psi)
+            ReportProcess = Process.Start(psi)
+            tmr_ProcessExited.Enabled = ReportProcess IsNot Nothing
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The report program closes this window with WM_CLOSE when done; the wait also ends when it has
+    ''' ended without doing so (on an error after its file is written).
+    ''' </summary>
+    Private Sub tmr_ProcessExited_Tick(sender As Object, e As EventArgs) Handles tmr_ProcessExited.Tick
+        If ReportProcess.HasExited Then Close()
     End Sub
 #End Region
 
     Private Sub frm_CreateReport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         sw.Stop()
+        tmr_ProcessExited.Stop()
         m_Tools.LogInfo(String.Format("frm_CreateReport_FormClosed elapsed after {0} ms", sw.ElapsedMilliseconds), m_Tools.eLogInfoType.info, 0)
     End Sub
 

@@ -1,0 +1,288 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports System.Text
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector
+Imports OBLEVIO.DBConnector.def
+Imports Xunit
+
+''' <summary>
+''' TripCon started once on the report programs' database (ReportDatabase: a ship, two closed trips with
+''' log entries and crew, a refuelling) plus a picture and a sound on the first trip's first log entry
+''' and a second ship's trip ten days before; the evaluation tab shows the two trips of the first ship.
+''' The report programs TripCon starts write into the fixture's own temp folder (TMPDIR, which they inherit).
+''' </summary>
+Public Class ReportsAndExportsFixture
+    Implements IDisposable
+
+    Public ReadOnly Data As New ReportDatabase()
+    Public ReadOnly TC As New TripConHarness()
+    Public ReadOnly Temp As String = Path.Combine(Data.Folder, "temp")
+    Private ReadOnly OldTemp As String = Environment.GetEnvironmentVariable("TMPDIR")
+    Private ReadOnly OldZone As String = Environment.GetEnvironmentVariable("TZ")
+    Private ReadOnly OldArgs As String() = Environment.GetCommandLineArgs()
+
+    Public Sub New()
+        Dim db As New DatabaseConnectorBase(Data.File)
+        Dim firstLog As Integer = CInt(db.Logentries.getLogIdsByTripId(Data.Trip1.ID).Split(","c)(0))
+        Dim png As New MemoryStream()
+        Using bmp As New Drawing.Bitmap(4, 3)
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        db.Binary.Insert(New DV_BinDat() With {.LogID = firstLog, .BinType = eBinType.Picture, .Value = png, .CreateDZ = Data.From1.AddHours(1)}, True)
+        db.Binary.Insert(New DV_BinDat() With {.LogID = firstLog, .BinType = eBinType.wma, .Value = New MemoryStream(New Byte() {1, 2, 3}), .CreateDZ = Data.From1.AddHours(1)}, True)
+        Dim ship As New DC_Ship() With {.ShipName = "Möwe", .Number = "G 2", .TypeOfDrive = eAntriebsArt.Motor, .Active = eActive.active}
+        db.Ships.Insert(ship, True)
+        Dim trip As New DV_Trip() With {.FromLocation = "Eckernförde", .FromDZ = Data.From1.AddDays(-10), .ToLocation = "Kiel", .ToDZ = Data.From1.AddDays(-10).AddHours(5),
+            .Ship = ship, .Skipper = Data.Trip1.Skipper, .Territory = Data.Trip1.Territory, .Status = eStatus.Manuell}
+        db.Trips.Insert(trip, True)
+        db.Commit()
+        db.CloseConnection()
+
+        File.Copy(Data.File, TC.Database, True)
+        Directory.CreateDirectory(Temp)
+        Environment.SetEnvironmentVariable("TMPDIR", Temp)
+        ' The report programs run in TripCon's zone (W. Europe), as on the machines TripCon runs on.
+        Environment.SetEnvironmentVariable("TZ", "Europe/Berlin")
+        mono_runtime_set_main_args(1, {Path.Combine(ExInstAppTests.Bin, "TripCon.exe")})
+        TC.Start()
+        Search(Data.From1.AddDays(-1))
+    End Sub
+
+    ''' <summary>Searches the trips from the given day to three days after the first trip (evaluation tab).</summary>
+    Public Sub Search(from As DateTime)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                   TC.Main.dtp_From.Value = from
+                   TC.Main.dtp_To.Value = Data.From1.AddDays(3)
+               End Sub)
+        TC.Click("btn_SearchTrips")
+    End Sub
+
+    ''' <summary>
+    ''' TripCon finds the report programs beside itself (AppPath: Application.StartupPath, the folder of
+    ''' the program the process was started as). In the test process that is the test host's folder, so
+    ''' Mono's command line is set to TripCon's program file, as when TripCon is started from bin/.
+    ''' </summary>
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(argc As Integer, argv As String()) As Integer
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+        mono_runtime_set_main_args(OldArgs.Length, OldArgs)
+        Environment.SetEnvironmentVariable("TMPDIR", OldTemp)
+        Environment.SetEnvironmentVariable("TZ", OldZone)
+        Data.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' Issue 11: reports, Google Earth exports and the picture export from TripCon's main window, each
+''' through the dialogs as a user goes through them.
+''' </summary>
+<Collection("CommonAppData")>
+Public Class ReportsAndExportsTests
+    Implements IClassFixture(Of ReportsAndExportsFixture)
+
+    Private ReadOnly fx As ReportsAndExportsFixture
+    Private ReadOnly TC As TripConHarness
+
+    Public Sub New(fixture As ReportsAndExportsFixture)
+        fx = fixture
+        TC = fx.TC
+        TC.Seen.Clear()
+        TC.Unanswered.Clear()
+    End Sub
+
+#Region "helpers"
+    ''' <summary>Selects the trips (by their place in the found list, newest first) and the report (by its label).</summary>
+    Private Sub Choose(report As Integer, ParamArray trips() As Integer)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                   For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
+                       item.Selected = trips.Contains(item.Index)
+                   Next
+                   TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(p) p.LabelID = report)
+               End Sub)
+    End Sub
+
+    ''' <summary>Clicks a button of the main window without waiting, so the dialogs it opens can stay open while the test waits.</summary>
+    Private Sub ClickLater(tab As TabPage, name As String)
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = tab)
+        Dim b As Button = TC.Find(Of Button)(name)
+        TC.Main.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
+    End Sub
+
+    ''' <summary>Waits until TripCon's wait window (frm_CreateReport) is gone; returns the files the report wrote (put aside).</summary>
+    Private Function WaitForReport(folder As String, pattern As String) As String()
+        Dim waiting As Func(Of Boolean) = Function() TC.Run(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "frm_CreateReport"))
+        Dim until As DateTime = DateTime.Now.AddSeconds(30)
+        While Not waiting()
+            Assert.True(DateTime.Now < until, "no wait window: " & String.Join(" / ", TC.Seen))
+            Threading.Thread.Sleep(200)
+        End While
+        until = DateTime.Now.AddMinutes(3)
+        While waiting()
+            Assert.True(DateTime.Now < until, "the wait window did not close")
+            Threading.Thread.Sleep(500)
+        End While
+        Dim files As String() = Directory.GetFiles(folder, pattern, SearchOption.AllDirectories)
+        Assert.NotEmpty(files)
+        Array.Sort(files)
+        Dim aside As String = Path.Combine(fx.Data.Folder, Path.GetRandomFileName())
+        Directory.CreateDirectory(aside)
+        For i As Integer = 0 To files.Length - 1
+            Dim moved As String = Path.Combine(aside, i & "_" & Path.GetFileName(files(i)))
+            File.Move(files(i), moved)
+            files(i) = moved
+        Next
+        Return files
+    End Function
+
+    Private Shared Function Pdf(file As String) As String
+        Dim s As String = Encoding.GetEncoding("ISO-8859-1").GetString(IO.File.ReadAllBytes(file))
+        Assert.StartsWith("%PDF-", s)
+        Return s
+    End Function
+
+    ''' <summary>A dialog step: sets the named text boxes (name, text), ticks the named check and radio boxes (name alone), then presses the last name's button.</summary>
+    Private Shared Function Fill(ParamArray names() As String) As Action(Of Form)
+        Return Sub(f As Form)
+                   Dim i As Integer = 0
+                   While i < names.Length - 1
+                       Dim c As Control = f.Controls.Find(names(i), True)(0)
+                       If TypeOf c Is TextBoxBase Then
+                           c.Text = names(i + 1)
+                           i += 2
+                       Else
+                           CType(c, Object).Checked = True
+                           i += 1
+                       End If
+                   End While
+                   CType(f.Controls.Find(names(names.Length - 1), True)(0), Button).PerformClick()
+               End Sub
+    End Function
+#End Region
+
+#Region "reports from the evaluation tab"
+    <Fact>
+    Public Sub LegReportInTableAndGraphicLayout()
+        Choose(311, 1)
+        TC.Answer(Fill("rbtn_TableLayout", "btn_CreateBericht"))
+        TC.Click("btn_CreateReport")
+        Assert.Contains("Albatros", Pdf(WaitForReport(fx.Temp, "TabEtappe_*.pdf")(0)))
+
+        TC.Answer(Fill("rbtn_GraphicLayout", "btn_CreateBericht"))
+        TC.Click("btn_CreateReport")
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "T*rn_*.pdf")(0))
+        Assert.Contains("Laboe", t)
+        Assert.DoesNotContain("Heiligenhafen", t)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub Logbook()
+        Choose(312)
+        TC.Answer(Fill("edt_Inhaber", "Eva Meier", "edt_Verein", "SC Kiel", "btn_CreateBericht"))
+        TC.Click("btn_CreateReport")
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "Fahrtenbuch_*.pdf")(0))
+        Assert.Contains("Eva Meier", t)
+        Assert.Contains("Hansen", t)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub TripReportAndOverview()
+        Choose(315, 0, 1)
+        TC.Answer(Fill("edt_Toern", "Ostsee", "btn_CreateBericht"))
+        TC.Click("btn_CreateReport")
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "T*rn_*.pdf")(0))
+        Assert.Contains("Kiel", t)
+        Assert.Contains("Heiligenhafen", t)
+
+        Choose(314, 0, 1)
+        TC.Answer(Fill("edt_Toern", "Ostsee", "btn_CreateBericht"))
+        TC.Click("btn_CreateReport")
+        Assert.Contains("Albatros", Pdf(WaitForReport(fx.Temp, "T*bersicht_*.pdf")(0)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>The slide show button shows only with a licence that allows it (the test shows it by its own call).</summary>
+    <Fact>
+    Public Sub LegAndTripReportAsSlideShow()
+        Assert.False(TC.Run(Function() TC.Main.btn_Diashow.Visible))
+        TC.Run(Sub() TC.Main.btn_Diashow.Visible = True)
+        Dim target As String = TripCon.m_Tools.DirExportDiashow
+        Choose(311, 1)
+        TC.Answer(Fill("btn_CreateBericht"))
+        TC.Click("btn_Diashow")
+        Assert.True(WaitForReport(target, "*.jpg").Length >= 2)
+
+        Choose(315, 0, 1)
+        TC.Answer(Fill("edt_Toern", "Ostsee", "btn_CreateBericht"))
+        TC.Click("btn_Diashow")
+        Assert.True(WaitForReport(target, "*.jpg").Length >= 3)
+        TC.Run(Sub() TC.Main.btn_Diashow.Visible = False)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub MistakesAreShown()
+        TC.Answer(TripConHarness.Close(DialogResult.OK), TripConHarness.Result(1), TripConHarness.Result(1))
+        ' no trip for a leg report
+        Choose(311)
+        TC.Click("btn_CreateReport")
+        ' one trip for a trip overview
+        Choose(314, 0)
+        TC.Click("btn_CreateReport")
+        ' two ships for a trip overview
+        fx.Search(fx.Data.From1.AddDays(-11))
+        Choose(314, 1, 2)
+        TC.Click("btn_CreateReport")
+        fx.Search(fx.Data.From1.AddDays(-1))
+        Assert.Equal(3, TC.Seen.Count)
+        Assert.StartsWith("MessageBoxForm", TC.Seen(0))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID._76119), TC.Seen(1))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID._76120), TC.Seen(2))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+#End Region
+
+#Region "crew and fuel report"
+    <Fact>
+    Public Sub CrewReportFromThePersons()
+        TC.Answer(Sub(f As Form)
+                      Dim p As TripCon.frmPersons = CType(f, TripCon.frmPersons)
+                      p.lst_Ship.SelectedIndex = 0
+                      p.lst_Skipper.SelectedIndex = 0
+                      p.btn_CreateReport.PerformClick()
+                  End Sub)
+        ClickLater(TC.Main.tab_Configuration, "btn_EdtPersons")
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "CrewReport_*.pdf")(0))
+        Assert.Contains("Hansen", t)
+        TC.Run(Sub() Application.OpenForms.OfType(Of TripCon.frmPersons).Single().Close())
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub FuelReportFromTheRefuelling()
+        TC.Answer(Sub(f As Form)
+                      Dim s As TripCon.frmSchiffe2 = CType(f, TripCon.frmSchiffe2)
+                      s.lst_Schiffe.SelectedItem = s.lst_Schiffe.Items.Cast(Of DC_Ship).First(Function(x) x.ShipName = "Albatros")
+                      s.btn_Refueling.PerformClick()
+                  End Sub,
+                  Fill("btn_CreateReport"),
+                  Fill("btn_CreateBericht"))
+        ClickLater(TC.Main.tab_Configuration, "btn_EdtSchiffsdaten")
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "CrewReport_*.pdf")(0))
+        Assert.Contains("Albatros", t)
+        TC.Run(Sub()
+                   Application.OpenForms.OfType(Of TripCon.frm_Refueling).Single().Close()
+                   Application.OpenForms.OfType(Of TripCon.frmSchiffe2).Single().Close()
+               End Sub)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+#End Region
+
+End Class
