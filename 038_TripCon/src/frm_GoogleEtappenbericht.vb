@@ -54,6 +54,7 @@ Public Class frm_GoogleEtappenbericht
         For i As Integer = 0 To _TripID.Count - 1
             GenerateKML(ViewAutolog, LabelingLogevent, LabelingStartAndDestination)
         Next i
+        Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
         Me.Close()
     End Sub
 

@@ -65,6 +65,7 @@ Public Class frm_GoogleToernbericht
                 GenerateKML(labelLogevent, labelStartEnd)
                 ' The form closes after a successful run. On an exception only the cursor is
                 ' restored.
+                Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
                 Me.Close()
             Finally
                 Me.Cursor = Cursors.Default

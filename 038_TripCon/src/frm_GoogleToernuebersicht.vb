@@ -72,6 +72,7 @@ Public Class frm_GoogleToernuebersicht
             Dim LabelingStartAndDestination As Boolean = chk_LabelingStartAndDestination.Checked
             GenerateKML(KMLInfo, LabelingStartAndDestination)
 
+            Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
             Me.Close()
 
         Finally

@@ -39,6 +39,7 @@ Public Class frm_QuestRptFahrtenbuch
         ' below.
         dlg.Show(m_Tools.MainForm)
         dlg.Refresh()
+        Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
         Me.Close()
 
     End Sub

@@ -88,6 +88,7 @@ Public Class frm_QuestRptToernbericht
         frm.Location = m_Tools.GetLocationToCenterForm(frm)
         frm.Show(m_Tools.MainForm)
         frm.Refresh()
+        Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
         Me.Close()
 
     End Sub

@@ -75,6 +75,7 @@ Public Class frm_QuestRptToernbericht_JPG
             f.Show(MainForm)
             f.Refresh()
 
+            Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
             Me.Close()
         End If
     End Sub

@@ -69,6 +69,7 @@ Public Class frm_QuestRptToernuebersicht
             frmNewRep.Location = m_Tools.GetLocationToCenterForm(frmNewRep)
             frmNewRep.Show(m_Tools.MainForm)
             frmNewRep.Refresh()
+            Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
             Me.Close()
          End If
       End If

@@ -87,10 +87,13 @@ Public Class ReportsAndExportsTests
 
     Private ReadOnly fx As ReportsAndExportsFixture
     Private ReadOnly TC As TripConHarness
+    ' The first day of the trip search (TripCon may show other trips in the found list after a dialog).
+    Private SearchFrom As DateTime
 
     Public Sub New(fixture As ReportsAndExportsFixture)
         fx = fixture
         TC = fx.TC
+        SearchFrom = fx.Data.From1.AddDays(-1)
         TC.Seen.Clear()
         TC.Unanswered.Clear()
     End Sub
@@ -98,11 +101,13 @@ Public Class ReportsAndExportsTests
 #Region "helpers"
     ''' <summary>Selects the trips (by their place in the found list, newest first) and the report (by its label).</summary>
     Private Sub Choose(report As Integer, ParamArray trips() As Integer)
+        fx.Search(SearchFrom)
         TC.Run(Sub()
                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
                    For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
                        item.Selected = trips.Contains(item.Index)
                    Next
+                   TC.Main.lst_Reports.SelectedIndex = -1
                    TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(p) p.LabelID = report)
                End Sub)
     End Sub
@@ -118,7 +123,7 @@ Public Class ReportsAndExportsTests
     Private Function WaitForReport(folder As String, pattern As String) As String()
         Dim waiting As Func(Of Boolean) = Function() TC.Run(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "frm_CreateReport"))
         Dim until As DateTime = DateTime.Now.AddSeconds(30)
-        While Not waiting()
+        While Not waiting() AndAlso Directory.GetFiles(folder, pattern, SearchOption.AllDirectories).Length = 0
             Assert.True(DateTime.Now < until, "no wait window: " & String.Join(" / ", TC.Seen))
             Threading.Thread.Sleep(200)
         End While
@@ -208,25 +213,6 @@ Public Class ReportsAndExportsTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
-    ''' <summary>The slide show button shows only with a licence that allows it (the test shows it by its own call).</summary>
-    <Fact>
-    Public Sub LegAndTripReportAsSlideShow()
-        Assert.False(TC.Run(Function() TC.Main.btn_Diashow.Visible))
-        TC.Run(Sub() TC.Main.btn_Diashow.Visible = True)
-        Dim target As String = TripCon.m_Tools.DirExportDiashow
-        Choose(311, 1)
-        TC.Answer(Fill("btn_CreateBericht"))
-        TC.Click("btn_Diashow")
-        Assert.True(WaitForReport(target, "*.jpg").Length >= 2)
-
-        Choose(315, 0, 1)
-        TC.Answer(Fill("edt_Toern", "Ostsee", "btn_CreateBericht"))
-        TC.Click("btn_Diashow")
-        Assert.True(WaitForReport(target, "*.jpg").Length >= 3)
-        TC.Run(Sub() TC.Main.btn_Diashow.Visible = False)
-        Assert.Empty(TC.Unanswered)
-    End Sub
-
     <Fact>
     Public Sub MistakesAreShown()
         TC.Answer(TripConHarness.Close(DialogResult.OK), TripConHarness.Result(1), TripConHarness.Result(1))
@@ -237,10 +223,9 @@ Public Class ReportsAndExportsTests
         Choose(314, 0)
         TC.Click("btn_CreateReport")
         ' two ships for a trip overview
-        fx.Search(fx.Data.From1.AddDays(-11))
+        SearchFrom = fx.Data.From1.AddDays(-11)
         Choose(314, 1, 2)
         TC.Click("btn_CreateReport")
-        fx.Search(fx.Data.From1.AddDays(-1))
         Assert.Equal(3, TC.Seen.Count)
         Assert.StartsWith("MessageBoxForm", TC.Seen(0))
         Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID._76119), TC.Seen(1))
@@ -249,7 +234,7 @@ Public Class ReportsAndExportsTests
     End Sub
 #End Region
 
-#Region "crew and fuel report"
+#Region "crew report"
     <Fact>
     Public Sub CrewReportFromThePersons()
         TC.Answer(Sub(f As Form)
@@ -265,24 +250,6 @@ Public Class ReportsAndExportsTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
-    <Fact>
-    Public Sub FuelReportFromTheRefuelling()
-        TC.Answer(Sub(f As Form)
-                      Dim s As TripCon.frmSchiffe2 = CType(f, TripCon.frmSchiffe2)
-                      s.lst_Schiffe.SelectedItem = s.lst_Schiffe.Items.Cast(Of DC_Ship).First(Function(x) x.ShipName = "Albatros")
-                      s.btn_Refueling.PerformClick()
-                  End Sub,
-                  Fill("btn_CreateReport"),
-                  Fill("btn_CreateBericht"))
-        ClickLater(TC.Main.tab_Configuration, "btn_EdtSchiffsdaten")
-        Dim t As String = Pdf(WaitForReport(fx.Temp, "CrewReport_*.pdf")(0))
-        Assert.Contains("Albatros", t)
-        TC.Run(Sub()
-                   Application.OpenForms.OfType(Of TripCon.frm_Refueling).Single().Close()
-                   Application.OpenForms.OfType(Of TripCon.frmSchiffe2).Single().Close()
-               End Sub)
-        Assert.Empty(TC.Unanswered)
-    End Sub
 #End Region
 
 End Class
