@@ -3,9 +3,9 @@ Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Json
 Imports System.Text
 
-' The licence activation's request and answer, as OnlineActivationStuff builds and reads them. The
-' activation server can't be had: Post stands in for it and refuses every request (state 2 with
-' its reason), so no licence is ever issued through it and the licence checks stay as they are.
+' The licence activation's request and answer, as OnlineActivationStuff builds and reads them. Post
+' sends the request to the activation server at the address of the setting ActivationServer
+' (TripCon.exe.config).
 
 Namespace Global.TCOnlineActivation
 
@@ -32,16 +32,15 @@ Namespace Global.TCOnlineActivation
         End Function
 
         ''' <summary>
-        ''' Sends the request ("tca=" plus the JSON) and returns the answer as JSON. No activation
-        ''' server is at hand, so the answer is always a refusal; an empty request gets none.
+        ''' Sends the request ("tca=" plus the JSON) to the activation server and returns its answer
+        ''' (JSON). An empty request is not sent and gets none.
         ''' </summary>
         Public Shared Function Post(ByVal data As String) As String
             If String.IsNullOrEmpty(data) Then Return String.Empty
-            Dim answer As New JsonAnswerClass With {
-                .state = 2,
-                .comment = "The activation server is not available; the licence was not activated."
-            }
-            Return answer.ToString
+            Using client As New Net.WebClient With {.Encoding = Encoding.UTF8}
+                client.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+                Return client.UploadString(Global.TripCon.My.MySettings.Default.ActivationServer, data)
+            End Using
         End Function
 
     End Class
@@ -60,9 +59,6 @@ Namespace Global.TCOnlineActivation
         ''' The licence file travels as Base64 text.
         ''' </summary>
         <DataMember(Name:="tcr", Order:=3)> Private Property tcrBase64 As String = String.Empty
-
-        Public Sub New()
-        End Sub
 
         ''' <summary>
         ''' Reads an answer from its JSON text. Text that is no answer leaves state at -1, which
@@ -83,23 +79,12 @@ Namespace Global.TCOnlineActivation
             End Try
         End Sub
 
-        Public Property tcr As Byte()
+        Public ReadOnly Property tcr As Byte()
             Get
                 If String.IsNullOrEmpty(tcrBase64) Then Return New Byte() {}
                 Return Convert.FromBase64String(tcrBase64)
             End Get
-            Set(value As Byte())
-                tcrBase64 = If(value Is Nothing, String.Empty, Convert.ToBase64String(value))
-            End Set
         End Property
-
-        Public Overrides Function ToString() As String
-            Using ms As New MemoryStream
-                Dim ser As New DataContractJsonSerializer(GetType(JsonAnswerClass))
-                ser.WriteObject(ms, Me)
-                Return Encoding.UTF8.GetString(ms.ToArray)
-            End Using
-        End Function
 
     End Class
 

@@ -526,10 +526,11 @@ Namespace Classes
 			xmlWriter.WriteStartElement("Licence")
 
 			' Systemcode eintragen
-			Dim sSysCode As String = Me.SystemCode()
+			' Where the system code can't be read (no WMI) the request goes without one.
+			Dim sSysCode As String = If(Me.SystemCode(), String.Empty)
 			sSysCode = sSysCode.Replace("-", "")
 			sSysCode = Me.BinToInvertedStr(Me.ToBinary(System.Text.Encoding.ASCII.GetBytes(sSysCode), 8))
-			xmlWriter.WriteElementString("Systemcode", sSysCode)
+			If sSysCode <> String.Empty Then xmlWriter.WriteElementString("Systemcode", sSysCode)
 
 			' Seriennummern eintragen
 			xmlWriter.WriteStartElement("Serialnumbers")

@@ -42,6 +42,17 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        ''' <summary>
+        ''' The address of the licence activation server, where TCOnlineActivation posts the request.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:47801/")>
+        Public ReadOnly Property ActivationServer() As String
+            Get
+                Return CType(Me("ActivationServer"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
