@@ -26,9 +26,11 @@ Public Class frm_Lizenzverwaltung
     ''' <summary>
     ''' Closing is cancelled and the form only hidden, so the instance and its list survive. Load
     ''' fires only on the first Show, so serials from the license and the request file are not read
-    ''' again when the form is reopened.
+    ''' again when the form is reopened. A modal one (ShowDialog, disposed by its caller) closes:
+    ''' under Mono a modal form hidden instead leaves its owner disabled.
     ''' </summary>
     Private Sub frm_Lizenzverwaltung_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Me.Modal Then Return
         e.Cancel = True
         Me.Hide()
     End Sub

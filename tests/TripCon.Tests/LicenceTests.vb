@@ -1,0 +1,153 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector.def
+Imports TripCon
+Imports TripCon.Classes
+Imports Xunit
+
+''' <summary>
+''' TripCon started once, unlicensed (no system code under Mono, no licence file), with its setting
+''' ActivationServer pointed at the activation server's stand-in on 127.0.0.1.
+''' </summary>
+Public NotInheritable Class LicenceFixture
+    Implements IDisposable
+
+    Public ReadOnly TC As New TripConHarness()
+    Private ReadOnly Server As HttpListener
+    ''' <summary>Where licence management writes the request file.</summary>
+    Public ReadOnly RequestFile As String = Path.GetFullPath(Path.Combine(OBLEVIO.Common.SpecialFolders.GetSpecialFolder(OBLEVIO.Common.SpecialFolders.eSpecialFolder.UserFolder), "TripCon.tca"))
+
+    Public Sub New()
+        Dim free As New TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim address As String = String.Format("http://127.0.0.1:{0}/", CType(free.LocalEndpoint, IPEndPoint).Port)
+        free.Stop()
+        Server = ActivationServer.Server.Start(address)
+        Global.TripCon.My.MySettings.Default("ActivationServer") = address
+        File.Delete(RequestFile)
+        ' A new user closes the quick start (no ship is stored yet).
+        TC.Answer(Sub(f As Form) f.Close())
+        TC.Start()
+        Dim until As Date = Date.Now.AddSeconds(60)
+        Do Until TC.Seen.Count > 0 OrElse Date.Now > until
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+        Server.Stop()
+        File.Delete(RequestFile)
+    End Sub
+End Class
+
+''' <summary>
+''' Licence management and the licence gates of an unlicensed TripCon, through frmMain as the program joins them.
+''' </summary>
+<Collection("CommonAppData")>
+Public Class LicenceTests
+    Implements IClassFixture(Of LicenceFixture)
+
+    Private ReadOnly F As LicenceFixture
+    Private ReadOnly TC As TripConHarness
+
+    Public Sub New(Fixture As LicenceFixture)
+        F = Fixture
+        TC = Fixture.TC
+    End Sub
+
+    ''' <summary>The text of a Mono MessageBox (it draws its text itself), then OK.</summary>
+    Private Shared Function ReadMessage(Into As List(Of String)) As Action(Of Form)
+        Return Sub(f As Form)
+                   Into.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                   f.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    ''' <summary>Licence management from its button on the System tab.</summary>
+    Private Sub OpenLicenceManagement()
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
+        TC.Click("it_Lizenzverwaltung")
+    End Sub
+
+    <Fact>
+    Public Sub UnlicensedTitleBarAndGatedItems()
+        Assert.Contains(TT.GetText(eLabelID.LID_TitleBarCaptionTCBasic).Split("{"c)(0), TC.Run(Function() TC.Main.Text))
+
+        ' The slide show report is hidden, on its tab in front.
+        Assert.False(TC.Run(Function()
+                                Dim p As Control = TC.Main.btn_Diashow.Parent
+                                Do Until TypeOf p Is TabPage
+                                    p = p.Parent
+                                Loop
+                                TC.Main.TabControl1.SelectedTab = CType(p, TabPage)
+                                Return TC.Main.btn_Diashow.Visible
+                            End Function))
+
+        ' The NMEA import of a trip tells of the missing licence.
+        Dim seen As Integer = TC.Seen.Count
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub() TC.Main.it_DefaultNMEA.PerformClick())
+        Assert.Contains(TT.GetText(eLabelID.Dialog_MissingLicence), TC.Seen(seen))
+    End Sub
+
+    <Fact>
+    Public Sub LicenceManagementShowsTheUnlicensedState()
+        Dim state As String() = Nothing
+        TC.Answer(Sub(f As Form)
+                      Dim lic As frm_Lizenzverwaltung = CType(f, frm_Lizenzverwaltung)
+                      state = {lic.lbl_SystemCode.Text, lic.pnl_LicInf.Controls.Count.ToString()}
+                      lic.btn_Close.PerformClick()
+                  End Sub)
+        OpenLicenceManagement()
+
+        Assert.Equal({"", "0"}, state)
+        Assert.False(m_Tools.lic.TCBasis)
+        ' Closed, it hands the main window back.
+        Assert.True(TC.Run(Function() TC.Main.Enabled))
+    End Sub
+
+    ''' <summary>
+    ''' The harmless mistakes the dialog checks, then a request sent to the activation server, which refuses it. No
+    ''' key is made: the basic serial entry is put into the list by the test's own call.
+    ''' </summary>
+    <Fact>
+    Public Sub RequestIsCheckedWrittenAndRefusedByTheServer()
+        Dim seen As Integer = TC.Seen.Count
+        Dim messages As New List(Of String)
+        TC.Answer(Sub(f As Form)
+                      Dim lic As frm_Lizenzverwaltung = CType(f, frm_Lizenzverwaltung)
+                      lic.edt_SerialNumber.Text = "12345"
+                      lic.btn_AddSerialNumber.PerformClick()
+                      lic.edt_SerialNumber.Text = "AAAAA-QQQQQ-QQQQQ"
+                      lic.btn_AddSerialNumber.PerformClick()
+                      lic.edt_EMail.Text = "skipper.example.org"
+                      lic.btn_GenerateLizenzanforderung.PerformClick()
+                      lic.edt_EMail.Text = "skipper@example.org"
+                      lic.btn_GenerateLizenzanforderung.PerformClick()
+                      lic.pnl_LicInf.AddItem(New DV_SerialNumber With {.Option = eOption.TCBasis, .SerialNumber = "BASIC-SERIAL-OF-THE-TEST"}, Nothing)
+                      lic.btn_GenerateLizenzanforderung.PerformClick()
+                      lic.btn_Close.PerformClick()
+                  End Sub,
+                  TripConHarness.Result(1),
+                  TripConHarness.Result(1),
+                  TripConHarness.Result(1),
+                  ReadMessage(messages))
+        OpenLicenceManagement()
+
+        Assert.Contains(TT.GetText(eLabelID.idVersionDetectionSerialError), TC.Seen(seen + 1))
+        Assert.Contains(TT.GetText(eLabelID.LicenseDlgEmailError), TC.Seen(seen + 2))
+        Assert.Contains(TT.GetText(eLabelID.idNoBasicVersion), TC.Seen(seen + 3))
+        Assert.True(File.Exists(F.RequestFile))
+        Dim refusal As String = Assert.Single(messages)
+        Assert.StartsWith(TT.GetText(eLabelID.idActionNotCompleted), refusal)
+        Assert.Contains("skipper@example.org", refusal)
+        Assert.Contains("AAAAA-QQQQQ-QQQQQ", refusal)
+        Assert.Contains("BASIC-SERIAL-OF-THE-TEST", refusal)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+End Class
