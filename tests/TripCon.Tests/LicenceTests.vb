@@ -151,3 +151,48 @@ Public Class LicenceTests
     End Sub
 
 End Class
+
+''' <summary>
+''' TripCon started as a program with a licence order (*.tcl) on its command line, as a new user would: the quick start
+''' closed (Escape), licence management opens with the order's serial numbers. Seen through the X windows' names
+''' (xwininfo, xdotool).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class LicenceCommandLineTests
+
+    Private Shared Function X(Program As String, Arguments As String) As String
+        Dim p As Process = Process.Start(New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim output As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return output
+    End Function
+
+    <Fact>
+    Public Sub TclFileOnTheCommandLineOpensLicenceManagement()
+        Using TC As New TripConHarness()
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "tcl-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Dim tcl As String = Path.Combine(folder, "order.tcl")
+            File.WriteAllText(tcl, "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf & "<tcl>" & vbLf &
+                              "  <email>skipper@example.org</email>" & vbLf &
+                              "  <Serialnumber name=""TCLogbook"">AAAAA-QQQQQ-QQQQQ</Serialnumber>" & vbLf & "</tcl>" & vbLf)
+            Dim tripcon As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(ExInstAppTests.Bin, "TripCon.exe"), tcl)) With {.UseShellExecute = False, .WorkingDirectory = folder})
+            Try
+                Dim windows As String = String.Empty
+                Dim until As Date = Date.Now.AddSeconds(90)
+                Do Until windows.Contains("""AAAAA-QQQQQ-QQQQQ""") OrElse Date.Now > until OrElse tripcon.HasExited
+                    Threading.Thread.Sleep(2000)
+                    windows = X("xwininfo", "-root -tree")
+                    If windows.Contains("""frm QuickStart") Then X("xdotool", "key Escape")
+                Loop
+                Assert.Contains("""AAAAA-QQQQQ-QQQQQ""", windows)
+                Assert.Contains("""Logbook""", windows)
+            Finally
+                If Not tripcon.HasExited Then tripcon.Kill()
+                tripcon.WaitForExit()
+                Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
+End Class
