@@ -208,6 +208,8 @@ Public NotInheritable Class TripConHarness
                     Next
                 End Sub)
         End If
+        ' ends TripCon's thread, so that other tests may show their forms on theirs
+        If Ui IsNot Nothing Then Ui.Invoke(Sub() Application.ExitThread()) : Ui = Nothing
         Current = Nothing
         If Directory.Exists(Company) Then Directory.Delete(Company, True)
         If Directory.Exists(Aside) Then Directory.Move(Aside, Company)
