@@ -1041,6 +1041,9 @@ Public Class Form1
 
     Private Sub LogInfo(ByVal value As String)
 
+        ' The uninstall removes the installation folder and its log once no file is left in it (under Linux
+        ' the running program's own files go as well): nothing is logged after that.
+        If InstallDir <> String.Empty AndAlso Not Directory.Exists(InstallDir) Then Exit Sub
         Using sw As New IO.StreamWriter(Path.Combine(InstallDir, Application.ProductName & ".log"), True)
             Dim s As String = String.Format("{0:yyyy.MM.dd HH:mm:ss}|{1}", DateTime.Now, value)
             sw.WriteLine(s)
