@@ -181,8 +181,9 @@ Public Class frm_Main
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_CopyToClipboard.Click
-        ' Selects everything so the whole report is copied, then clears the selection again.
-        txt.SelectAll()
+        ' Selects everything so the whole report is copied, then clears the selection again. (Under Mono,
+        ' SelectAll selects nothing the first time after AppendText; Select from 0 over the length does.)
+        txt.Select(0, txt.TextLength)
         txt.Copy()
         txt.SelectionLength = 0
     End Sub

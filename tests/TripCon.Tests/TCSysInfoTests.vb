@@ -60,6 +60,21 @@ Public Class TCSysInfoTests
         Assert.Equal("Standard-Benutzer hat keinen Schreibzugriff", result.Text)
     End Sub
 
+    <Fact>
+    Public Sub CopiesTheWholeReportToTheClipboard()
+        Main.Show()
+        Dim txt As TextBoxBase = Find(Of TextBoxBase)("txt")
+        For i As Integer = 1 To 100
+            Application.DoEvents()
+            If txt.Text.Contains("TotalPhysicalMemory") Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+
+        Find(Of Button)("btn_CopyToClipboard").PerformClick()
+        Assert.Equal(txt.Text.Replace(vbCrLf, vbLf), Clipboard.GetText().Replace(vbCrLf, vbLf))
+        Assert.Equal(0, txt.SelectionLength)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Main.Dispose()
         If Directory.Exists(Company) Then Directory.Delete(Company, True)
