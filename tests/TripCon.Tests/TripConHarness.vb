@@ -71,7 +71,16 @@ Public NotInheritable Class TripConHarness
     Public Sub Run(Action As Action)
         EnsureUiThread()
         Current = Me
-        Ui.Invoke(Action)
+        Dim r As IAsyncResult = Ui.BeginInvoke(Action)
+        If Not r.AsyncWaitHandle.WaitOne(120000) Then
+            Ui.BeginInvoke(Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   f.DialogResult = DialogResult.Cancel
+                               Next
+                           End Sub)
+            Throw New TimeoutException("TripCon did not finish: " & String.Join(", ", Seen))
+        End If
+        Ui.EndInvoke(r)
     End Sub
 
     Public Function Run(Of T)(Func As Func(Of T)) As T
@@ -92,9 +101,20 @@ Public NotInheritable Class TripConHarness
         Run(Sub() Application.DoEvents())
     End Sub
 
-    ''' <summary>Clicks a control of frmMain (found by name) on TripCon's thread.</summary>
+    ''' <summary>
+    ''' Clicks a button of frmMain (found by name) on TripCon's thread, after bringing its tab to the front as a user
+    ''' would (a button that can't be selected, e.g. disabled, ignores the click).
+    ''' </summary>
     Public Sub Click(Name As String)
-        Run(Sub() CType(Find(Of Control)(Name), Object).PerformClick())
+        Run(Sub()
+                Dim c As Control = Find(Of Control)(Name)
+                Dim p As Control = c.Parent
+                Do While p IsNot Nothing
+                    If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+                    p = p.Parent
+                Loop
+                CType(c, Object).PerformClick()
+            End Sub)
     End Sub
 
     ''' <summary>A control of frmMain by its name (also inside containers).</summary>
@@ -111,7 +131,14 @@ Public NotInheritable Class TripConHarness
                 h.Seen.Add(Describe(f))
                 If h.Steps.Count > 0 Then
                     Dim stepOf As Action(Of Form) = h.Steps.Dequeue()
-                    f.BeginInvoke(Sub() stepOf(f))
+                    f.BeginInvoke(Sub()
+                                      Try
+                                          stepOf(f)
+                                      Catch ex As Exception
+                                          h.Unanswered.Add(Describe(f) & " (" & ex.Message & ")")
+                                          f.DialogResult = DialogResult.Cancel
+                                      End Try
+                                  End Sub)
                 ElseIf f.GetType().Name = "frm_QuickStart" Then
                     f.BeginInvoke(Sub() f.Close())
                 Else
@@ -125,6 +152,9 @@ Public NotInheritable Class TripConHarness
 
     Private Shared Function Describe(f As Form) As String
         Dim texts As New List(Of String) From {f.GetType().Name, f.Text}
+        ' Mono's MessageBox draws its text itself.
+        Dim message As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        If message IsNot Nothing Then texts.Add(CStr(message.GetValue(f)))
         AddTexts(f, texts)
         Return String.Join(" | ", texts.Where(Function(s) Not String.IsNullOrEmpty(s)))
     End Function
@@ -164,27 +194,23 @@ Public NotInheritable Class TripConHarness
         Return Sub(f As Form) Buttons(f).First(Function(b) b.Name = NameOrText OrElse b.Text = NameOrText).PerformClick()
     End Function
 
-    ''' <summary>A file dialog (open or save): the file name given, then OK.</summary>
+    ''' <summary>A file dialog (open or save): the file name typed in, then its open/save button.</summary>
     Public Shared Function FileName(Name As String) As Action(Of Form)
         Return Sub(f As Form)
-                   Dim dialog As FileDialog = FindFileDialog(f)
-                   dialog.FileName = Name
-                   f.DialogResult = DialogResult.OK
+                   Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+                   CType(f.AcceptButton, Button).PerformClick()
                End Sub
     End Function
 
-    Private Shared Function FindFileDialog(f As Form) As FileDialog
-        For Each fi As FieldInfo In f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-            If GetType(FileDialog).IsAssignableFrom(fi.FieldType) Then Return CType(fi.GetValue(f), FileDialog)
-        Next
-        Throw New InvalidOperationException("no file dialog: " & Describe(f))
+    Private Shared Function Buttons(c As Control) As IEnumerable(Of Button)
+        Return Controls(Of Button)(c)
     End Function
 
-    Private Shared Function Buttons(c As Control) As IEnumerable(Of Button)
-        Dim list As New List(Of Button)
+    Private Shared Function Controls(Of T As Control)(c As Control) As List(Of T)
+        Dim list As New List(Of T)
         For Each child As Control In c.Controls
-            If TypeOf child Is Button Then list.Add(CType(child, Button))
-            list.AddRange(Buttons(child))
+            If TypeOf child Is T Then list.Add(CType(child, T))
+            list.AddRange(Controls(Of T)(child))
         Next
         Return list
     End Function
