@@ -434,7 +434,9 @@ Partial Public Class frmMain
         End If
 
         ' GoExit is set before Application.Exit, which raises FormClosing again. With GoExit true,
-        ' that second pass skips both prompts.
+        ' that second pass skips both prompts and does not call Application.Exit once more (Mono's
+        ' has no guard against that).
+        If GoExit Then Exit Sub
         GoExit = True
         Application.Exit()
     End Sub

@@ -384,7 +384,7 @@ Partial Public Class frmMain
         oldbackupdbs.AddRange(Directory.GetFiles(DirBackupTrip, String.Format("TripCon_{0}_*.tcdb", PreName)))
 
         For Each fn As String In oldbackupdbs
-          If fn <> backupdb Then
+          If Path.GetFullPath(fn) <> Path.GetFullPath(backupdb) Then
             File.Delete(fn)
           End If
         Next

@@ -48,18 +48,26 @@ Public NotInheritable Class TripConHarness
     Private Shared Ui As Control
     Private Shared WithEvents Tick As Windows.Forms.Timer
     Private Shared Current As TripConHarness
+    Private Shared ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
 
     Private Shared Sub EnsureUiThread()
         If Ui IsNot Nothing Then Return
         Dim ready As New ManualResetEventSlim()
         Dim t As New Thread(Sub()
+                                ' Mono's WindowsFormsSynchronizationContext posts to the thread of the process's first
+                                ' control, which may be another test's; TripCon's BackgroundWorkers report back here.
+                                WindowsFormsSynchronizationContext.AutoInstall = False
+                                SynchronizationContext.SetSynchronizationContext(New UiContext())
                                 Ui = New Control()
                                 Ui.CreateControl()
-                                Dim h As IntPtr = Ui.Handle
                                 Tick = New Windows.Forms.Timer With {.Interval = 100}
                                 Tick.Start()
                                 ready.Set()
-                                Application.Run()
+                                ' Messages are pumped only while an action runs: Mono's X11 driver hangs when two
+                                ' threads read the display at once, and other tests show their forms on their own thread.
+                                For Each a As Action In Work.GetConsumingEnumerable()
+                                    a()
+                                Next
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
@@ -67,12 +75,42 @@ Public NotInheritable Class TripConHarness
         ready.Wait()
     End Sub
 
-    ''' <summary>Runs an action on TripCon's thread and waits for it (dialogs it opens are answered meanwhile).</summary>
+    Private NotInheritable Class UiContext
+        Inherits SynchronizationContext
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            Ui.BeginInvoke(d, state)
+        End Sub
+
+        Public Overrides Sub Send(d As SendOrPostCallback, state As Object)
+            Ui.Invoke(d, state)
+        End Sub
+
+        Public Overrides Function CreateCopy() As SynchronizationContext
+            Return Me
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Runs an action on TripCon's thread and waits for it; dialogs it opens are answered meanwhile, and the messages
+    ''' it leaves (e.g. a Shown) are handled before it returns.
+    ''' </summary>
     Public Sub Run(Action As Action)
         EnsureUiThread()
         Current = Me
-        Dim r As IAsyncResult = Ui.BeginInvoke(Action)
-        If Not r.AsyncWaitHandle.WaitOne(120000) Then
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        Work.Add(Sub()
+                     Try
+                         Action()
+                         Application.DoEvents()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        If Not done.Wait(120000) Then
             Ui.BeginInvoke(Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
                                    f.DialogResult = DialogResult.Cancel
@@ -80,8 +118,20 @@ Public NotInheritable Class TripConHarness
                            End Sub)
             Throw New TimeoutException("TripCon did not finish: " & String.Join(", ", Seen))
         End If
-        Ui.EndInvoke(r)
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    ''' <summary>Lets TripCon run (its timers, threads reporting back) until the condition holds; False after the seconds.</summary>
+    Public Function WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 30) As Boolean
+        Return Run(Function()
+                       Dim sw As Stopwatch = Stopwatch.StartNew()
+                       Do Until Condition() OrElse sw.Elapsed.TotalSeconds > Seconds
+                           Application.DoEvents()
+                           Thread.Sleep(20)
+                       Loop
+                       Return Condition()
+                   End Function)
+    End Function
 
     Public Function Run(Of T)(Func As Func(Of T)) As T
         Dim result As T
@@ -91,14 +141,13 @@ Public NotInheritable Class TripConHarness
 
     ''' <summary>Creates and shows frmMain and waits until its Shown has run.</summary>
     Public Sub Start()
-        Dim shown As New ManualResetEventSlim()
+        Dim shown As Boolean = False
         Run(Sub()
                 Main = New TripCon.frmMain()
-                AddHandler Main.Shown, Sub() shown.Set()
+                AddHandler Main.Shown, Sub() shown = True
                 Main.Show()
             End Sub)
-        If Not shown.Wait(120000) Then Throw New TimeoutException("frmMain was not shown")
-        Run(Sub() Application.DoEvents())
+        If Not WaitFor(Function() shown, 120) Then Throw New TimeoutException("frmMain was not shown")
     End Sub
 
     ''' <summary>

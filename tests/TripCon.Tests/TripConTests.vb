@@ -1,4 +1,6 @@
+Imports System.Diagnostics
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 Imports OBLEVIO.DBConnector.def
 Imports TripCon
@@ -126,6 +128,82 @@ Public Class TripConTests
 
         Assert.Contains("Anwenderhandbuch.pdf", TC.Seen.Last())
         Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub CloseAnsweredNoKeepsTheProgramOpen()
+        TC.Start()
+        TC.Answer(TripConHarness.Result(2))
+        TC.Run(Sub() TC.Main.Close())
+
+        Assert.True(TC.Run(Function() TC.Main.Visible))
+        Assert.Contains("ReallyClose", TC.Seen.Last())
+    End Sub
+
+    ' Closing ends the process, so these start the program itself: its window gets the close request a window
+    ' manager sends (through the native stand-in's PostMessage), a question is answered with its first button.
+    <DllImport("libOBLEVIOWin32.so")>
+    Private Shared Function PostMessage(hwnd As IntPtr, msg As Integer, wparam As IntPtr, lparam As IntPtr) As Integer
+    End Function
+
+    Private Shared Function Window(Name As String) As IntPtr
+        For i As Integer = 1 To 300
+            Dim xdo As New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & Name & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim found As String = Process.Start(xdo).StandardOutput.ReadToEnd().Trim()
+            If found <> String.Empty Then Return New IntPtr(Long.Parse(found.Split(CChar(vbLf))(0)))
+            Threading.Thread.Sleep(200)
+        Next
+        Throw New TimeoutException(Name)
+    End Function
+
+    Private Shared Sub FirstButton(Question As String)
+        Window(Question)
+        Threading.Thread.Sleep(500)
+        Process.Start(New ProcessStartInfo("xdotool", "key Return") With {.UseShellExecute = False}).WaitForExit()
+    End Sub
+
+    Private Function CloseProgram(OpenTrip As Boolean) As Process
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(ExInstAppTests.Bin, "TripCon.exe") & """") With {.UseShellExecute = False}
+        info.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(TripConHarness.DataDir, "reg")
+        Dim app As Process = Process.Start(info)
+        Try
+            If Not OpenTrip Then PostMessage(Window("QuickStart 0001"), &H10, IntPtr.Zero, IntPtr.Zero)
+            PostMessage(Window("TitleBarCaption"), &H10, IntPtr.Zero, IntPtr.Zero)
+            FirstButton("ReallyClose")
+            If OpenTrip Then FirstButton("TripIsOpen")
+            Assert.True(app.WaitForExit(60000))
+        Finally
+            If Not app.HasExited Then app.Kill()
+        End Try
+        Return app
+    End Function
+
+    <Fact>
+    Public Sub ClosesTheProgramWithABackupOnClose()
+        CloseProgram(False)
+
+        Assert.Single(Directory.GetFiles(Path.Combine(TripConHarness.DataDir, "Backup"), "TripCon_Closed_*.tcdb"))
+    End Sub
+
+    <Fact>
+    Public Sub ClosesTheProgramKeepingTheOpenTrip()
+        Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+        Dim ship As New DC_Ship With {.ShipName = "Aurora", .Number = "GER 1", .Active = eActive.active}
+        dbc.Ships.Insert(ship, True)
+        Dim trip As New DV_Trip With {.Ship = ship, .Territory = New DV_ParamValue(), .Skipper = New DC_Person(),
+                                      .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = Date.UtcNow, .ToDZ = Date.UtcNow}
+        dbc.Trips.Insert(trip, True)
+        Dim open As DV_Config = dbc.Config.GetConfig(TConfig.OpenTrip)
+        open.I = trip.ID
+        dbc.Config.Update(open, True)
+        dbc.CloseConnection()
+
+        CloseProgram(True)
+
+        dbc = New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+        Assert.Equal(trip.ID, dbc.Config.GetConfig(TConfig.OpenTrip).I)
+        dbc.CloseConnection()
+        Assert.Single(Directory.GetFiles(Path.Combine(TripConHarness.DataDir, "Backup"), "TripCon_Closed_*.tcdb"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
