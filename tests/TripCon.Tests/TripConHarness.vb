@@ -7,8 +7,9 @@ Imports System.Windows.Forms
 ''' TripCon (038) started in this process as the program joins it. The data folder
 ''' (CommonApplicationData\OBLEVIO GmbH\TripCon, /usr/share under Mono) gets the empty database and the default
 ''' settings that ship in the program folder, as 021's CheckNeededFiles copies them; a folder found there is put
-''' aside and back (test classes join the collection "CommonAppData"). Start creates frmMain on one STA thread with
-''' a message loop and shows it, so its Load and Shown run. Run acts on that thread; the modal dialogs the program
+''' aside and back (test classes join the collection "CommonAppData"). Start creates frmMain on TripCon's own STA thread
+''' (one for the process, as TripCon's module state lives on it; it handles messages only while Run or WaitFor acts)
+''' and shows it, so its Load and Shown run. Run acts on that thread; the modal dialogs the program
 ''' opens (DialogBox, MessageBox, file dialogs, its own forms) are answered in turn by the steps given to Answer.
 ''' A dialog with no step left is cancelled and listed in Unanswered; the quick start that opens while no ship
 ''' is stored is closed unless a step is given for it.
@@ -283,8 +284,6 @@ Public NotInheritable Class TripConHarness
                     Next
                 End Sub)
         End If
-        ' ends TripCon's thread, so that other tests may show their forms on theirs
-        If Ui IsNot Nothing Then Ui.Invoke(Sub() Application.ExitThread()) : Ui = Nothing
         Current = Nothing
         If Directory.Exists(Company) Then Directory.Delete(Company, True)
         If Directory.Exists(Aside) Then Directory.Move(Aside, Company)
