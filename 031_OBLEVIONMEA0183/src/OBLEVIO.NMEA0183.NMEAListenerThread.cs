@@ -141,8 +141,20 @@ namespace OBLEVIO.NMEA0183
 			return addListener(new UDPListener(id, port, comment));
 		}
 
+		/// <summary>
+		/// A source already listened to (same kind and name, i.e. port or address) is added once;
+		/// the known listener is returned, as the program adds its stored sources at each init.
+		/// </summary>
 		private INMEAReader addListener(INMEAReader reader)
 		{
+			lock (_listeners)
+			{
+				INMEAReader known = _listeners.Find(r => r.GetType() == reader.GetType() && r.Name == reader.Name);
+				if (known != null)
+				{
+					return known;
+				}
+			}
 			reader.OnDataArrival += Handle_DataArrival;
 			reader.OnTimeout += Handle_Timeout;
 			lock (_listeners)

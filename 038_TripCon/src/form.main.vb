@@ -425,7 +425,7 @@ Partial Public Class frmMain
                                     Case True
                                         LastAutoValue.WindTS = dbl_speedtrue.Value * m_Tools.KnToKmh
                                     Case Else
-                                        Select Case m_Tools.UnitWindspeed = eLabelID.bft
+                                        Select Case m_Tools.UnitWindspeed = eLabelID.ms
                                             Case True
                                                 LastAutoValue.WindTS = dbl_speedtrue.Value * m_Tools.KnToMs
                                             Case Else
@@ -445,7 +445,7 @@ Partial Public Class frmMain
                                     Case True
                                         LastAutoValue.WindQS = dbl_speed.Value * m_Tools.KnToKmh
                                     Case Else
-                                        Select Case m_Tools.UnitWindspeed = eLabelID.bft
+                                        Select Case m_Tools.UnitWindspeed = eLabelID.ms
                                             Case True
                                                 LastAutoValue.WindQS = dbl_speed.Value * m_Tools.KnToMs
                                             Case Else

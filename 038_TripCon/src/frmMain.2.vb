@@ -353,7 +353,7 @@ Partial Public Class frmMain
 
         AddHandler NMEA_Stuff.nmea.AddInfo, AddressOf Handle_AddInfo
 
-        NMEA_Stuff.nmea.InitNMEAListeners()
+        NMEA_Stuff.NMEAThreadHandler.InitNMEAListeners()
 
         ' Passing Me.Handle forces the window handle to exist at this point.
         NMEA_Stuff.nmea.StartThread(Me.Handle)

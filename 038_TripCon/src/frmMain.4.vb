@@ -677,13 +677,12 @@ Partial Public Class frmMain
         If LabelID > 0 Then
             ' The displayed depth is converted from the currently checked reference to the new
             ' one. The checkmarks must therefore change only after the arithmetic. With no depth
-            ' value, neither the checkmarks nor the caption change, but the choice is still saved.
+            ' value the arithmetic keeps Nothing, and the choice still applies and is saved.
             Dim Tiefe As System.Nullable(Of Double) = clive.ILWassertiefe.Value
-            If Tiefe.HasValue Then
                 Select Case LabelID
                     Case eLabelID.Depth_Keel
                         If it_WTSurface.Checked Then
-                            Tiefe = CalcWaterDepth.Tiefgang
+                            Tiefe = Tiefe - CalcWaterDepth.Tiefgang
                         ElseIf it_WTTransducer.Checked Then
                             ' Example with Tiefgang 2.0 and EinbautiefeSensor 0.5: a transducer
                             ' reading of 10.0 becomes 10.0 - 1.5 = 8.5 below the keel.
@@ -721,7 +720,6 @@ Partial Public Class frmMain
                         it_WTKeel.Checked = False
                         it_WTSurface.Checked = False
                 End Select
-            End If
             ' Choosing the reference that is already checked matches no branch, so the value is
             ' written back unchanged.
             clive.ILWassertiefe.Value = Tiefe
