@@ -71,6 +71,12 @@ Public Class NMEALiveDataTests
         TC = Fixture.TC
     End Sub
 
+    ''' <summary>A button of the System tab, clicked as the user does: the tab first.</summary>
+    Private Sub ClickOnSystemTab(Name As String)
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
+        TC.Click(Name)
+    End Sub
+
     Private Shared Function Instruments() As String()
         Dim utc As Date = Date.UtcNow
         Return {NMEAFixture.Sentence(String.Format("GPRMC,{0:HHmmss},A,5430.000,N,01015.000,E,6.5,123.0,{0:ddMMyy},,,A", utc)),
@@ -121,6 +127,55 @@ Public Class NMEALiveDataTests
                    TripCon.CalcWaterDepth.Tiefgang = 0
                    TripCon.CalcWaterDepth.EinbautiefeSensor = 0
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SourceDialogAddsATcpSourceRefusesAWrongPortAndRemovesIt()
+        Dim server As New TcpListener(IPAddress.Loopback, 0)
+        server.Start()
+        Dim port As Integer = CType(server.LocalEndpoint, IPEndPoint).Port
+        Dim accepted = server.AcceptTcpClientAsync()
+        Dim dlg As TripCon.frm_DataSource = Nothing
+        Dim rows As Integer
+        TC.Answer(Sub(f As Form)
+                      dlg = CType(f, TripCon.frm_DataSource)
+                      rows = dlg.lv_Sources.Items.Count
+                      dlg.rb_TCP.Checked = True
+                      dlg.edt_IPAddress.Text = "127.0.0.1"
+                      dlg.edt_Port.Text = "70000"
+                      dlg.btn_Add.PerformClick()
+                      dlg.edt_Port.Text = port.ToString()
+                      dlg.btn_Add.PerformClick()
+                      dlg.btn_Close.PerformClick()
+                  End Sub, TripConHarness.Result(1))
+        ClickOnSystemTab("btn_ConfigNMEA")
+
+        Assert.Equal(rows + 1, TC.Run(Function() dlg.lv_Sources.Items.Count))
+        Assert.Single(TC.Seen, Function(s) s.StartsWith("DialogBox"))
+        Assert.Contains(TripCon.db.getTCPConnections(), Function(c) c.IPAddress = "127.0.0.1" AndAlso c.Port = port)
+        ' the listener connects to the peer, and what it sends reaches the console
+        Assert.True(accepted.Wait(10000))
+        Using peer As TcpClient = accepted.Result
+            Dim data As Byte() = Text.Encoding.ASCII.GetBytes(NMEAFixture.Sentence("YXMTW,11.0,C") & vbCrLf)
+            Dim until As Date = Now.AddSeconds(10)
+            While Now < until AndAlso TC.Run(Function() TC.Main.clive.ILWassertemperatur.Value) <> 11.0
+                peer.GetStream().Write(data, 0, data.Length)
+                Thread.Sleep(300)
+            End While
+        End Using
+        Assert.Equal(11.0, TC.Run(Function() TC.Main.clive.ILWassertemperatur.Value))
+
+        TC.Answer(Sub(f As Form)
+                      dlg = CType(f, TripCon.frm_DataSource)
+                      Dim item = dlg.lv_Sources.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text.Contains(port.ToString()))
+                      item.Selected = True
+                      dlg.btn_Remove.PerformClick()
+                      dlg.btn_Close.PerformClick()
+                  End Sub)
+        ClickOnSystemTab("btn_ConfigNMEA")
+        Assert.DoesNotContain(TripCon.db.getTCPConnections(), Function(c) c.Port = port)
+        Assert.DoesNotContain(TC.Run(Function() TripCon.NMEA_Stuff.nmea.getListeners()), Function(l) l.Name.Contains(port.ToString()))
+        server.Stop()
     End Sub
 
 End Class
