@@ -1,6 +1,8 @@
 Imports System.Drawing
 Imports System.IO
 Imports System.Net
+Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Windows.Forms
 Imports OBLEVIO.DBConnector.def
 Imports Xunit
@@ -81,6 +83,7 @@ Public Class CamerasAndLiveReportTests
     ''' <summary>Chooses a source from the menu and takes a snapshot now with the capture button.</summary>
     Private Function SnapshotFrom(Source As String) As Boolean
         TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
                    Dim item As ToolStripItem = TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source)
                    item.PerformClick()
                    ControlTest.Click(TC.Main.clive.btn_CapturePicture, 10, 15)
@@ -124,5 +127,106 @@ Public Class CamerasAndLiveReportTests
         Assert.True(F.MobotixRequests > before)
         Assert.Equal(64, TC.Run(Function() TC.Main.clive.pic_Image.Image.Width))
         TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+    End Sub
+
+    ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
+    <Fact>
+    Public Sub LiveReportConfigKeepsTheLiveReportGate()
+        Assert.False(TC.Run(Function() TripCon.m_Tools.lic.AllowLivereport))
+        TC.Answer(Sub(f As Form)
+                      TripConHarness.Press("btn_ConfigureFTPServer")(f)
+                      f.DialogResult = DialogResult.Cancel
+                  End Sub, TripConHarness.Close(DialogResult.OK))
+        TC.Click("btn_ConfigLivereport")
+        Assert.Contains(TC.Seen, Function(s) s.StartsWith("frm_LiveReportConfig"))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.LicenceDoesNotAllowLiveReport), TC.Seen.Last())
+        Assert.DoesNotContain(TC.Seen, Function(s) s.StartsWith("frm_LiveReportCustomFTP"))
+    End Sub
+
+    ''' <summary>Runs a command and waits for it.</summary>
+    Private Shared Sub Shell(File As String, Args As String)
+        Using p As Process = Process.Start(New ProcessStartInfo(File, Args) With {.UseShellExecute = False, .RedirectStandardError = True})
+            p.StandardError.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The custom FTP target's dialog, as the Live Report settings open it: its test against an FTPS peer on
+    ''' 127.0.0.1 (port 21; its own certificate trusted) writes and removes the lock file; OK keeps the
+    ''' address; a wrong address fails the test and the dialog stays open.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomFtpTargetIsTestedAgainstAnFtpsServerAndAWrongAddressFails()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "tcftp-" & Guid.NewGuid().ToString("N"))
+        Dim root As String = Path.Combine(dir, "root")
+        Directory.CreateDirectory(root)
+        Dim key As String = Path.Combine(dir, "key.pem"), crt As String = Path.Combine(dir, "cert.pem")
+        Shell("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=127.0.0.1 -addext subjectAltName=IP:127.0.0.1 -keyout {0} -out {1}", key, crt))
+        File.AppendAllText(key, File.ReadAllText(crt))
+        Dim cert As New X509Certificate2(crt)
+        ' TripCon's own certificate check stays; it trusts the test's own certificate as well (no store to add it to here).
+        Dim check As Security.RemoteCertificateValidationCallback = ServicePointManager.ServerCertificateValidationCallback
+        ServicePointManager.ServerCertificateValidationCallback = Function(s, c, chain, errors) c.GetCertHashString() = cert.Thumbprint OrElse check(s, c, chain, errors)
+        Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("{0} {1} 21 {2}",
+            Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ftps_server.py"), root, key)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        server.BeginErrorReadLine()
+        Try
+            For i As Integer = 1 To 50
+                Try
+                    Using c As New TcpClient("127.0.0.1", 21)
+                    End Using
+                    Exit For
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim fill As Func(Of String, Action(Of Form)) =
+                Function(address) Sub(f As Form)
+                                      Dim frm As TripCon.frm_LiveReportCustomFTP = CType(f, TripCon.frm_LiveReportCustomFTP)
+                                      With frm.Uc_AskForFTPInformation1
+                                          .chk_Anonymous.Checked = False
+                                          .edt_IPAddress.Text = address
+                                          .edt_Username.Text = "tripcon"
+                                          .edt_Password.Text = "secret"
+                                          .rb_PassiveMode.Checked = True
+                                      End With
+                                      If address = "127.0.0.1" Then
+                                          frm.btn_OK.PerformClick()
+                                      Else
+                                          frm.btn_TestFTP.PerformClick()
+                                          f.DialogResult = DialogResult.Cancel
+                                      End If
+                                  End Sub
+            Dim result As DialogResult
+            TC.Answer(fill("127.0.0.1"))
+            TC.Run(Sub()
+                       Using frm As New TripCon.frm_LiveReportCustomFTP
+                           result = frm.ShowDialog()
+                       End Using
+                   End Sub)
+            Assert.True(DialogResult.OK = result, String.Join(" ;; ", TC.Seen.Skip(1)))
+            Assert.Empty(TC.Unanswered)
+            Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
+            Assert.Empty(Directory.GetFiles(root))
+
+            ' The harmless mistake: an address where no server answers.
+            Dim seen As Integer = TC.Seen.Count
+            TC.Answer(fill("127.0.0.2"), TripConHarness.Close(DialogResult.OK), TripConHarness.Close(DialogResult.OK))
+            TC.Run(Sub()
+                       Using frm As New TripCon.frm_LiveReportCustomFTP
+                           result = frm.ShowDialog()
+                       End Using
+                   End Sub)
+            Assert.Equal(DialogResult.Cancel, result)
+            Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_LiveReportCustomFTP_TestFailed_Text), TC.Seen.Last())
+            Assert.Equal(3, TC.Seen.Count - seen)
+            Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
+        Finally
+            server.Kill()
+            server.WaitForExit()
+            ServicePointManager.ServerCertificateValidationCallback = check
+            Directory.Delete(dir, True)
+        End Try
     End Sub
 End Class
