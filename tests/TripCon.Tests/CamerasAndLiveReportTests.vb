@@ -154,10 +154,10 @@ Public Class CamerasAndLiveReportTests
     ''' <summary>
     ''' The custom FTP target's dialog, as the Live Report settings open it: its test against an FTPS peer on
     ''' 127.0.0.1 (port 21; its own certificate trusted) writes and removes the lock file; OK keeps the
-    ''' address; a wrong address fails the test and the dialog stays open.
+    ''' address, and the upload queue's thread sends a queued entry there; a wrong address fails the test.
     ''' </summary>
     <Fact>
-    Public Sub CustomFtpTargetIsTestedAgainstAnFtpsServerAndAWrongAddressFails()
+    Public Sub CustomFtpTargetIsTestedAndUploadedToOnAnFtpsServerAndAWrongAddressFails()
         Dim dir As String = Path.Combine(Path.GetTempPath(), "tcftp-" & Guid.NewGuid().ToString("N"))
         Dim root As String = Path.Combine(dir, "root")
         Directory.CreateDirectory(root)
@@ -209,6 +209,19 @@ Public Class CamerasAndLiveReportTests
             Assert.Empty(TC.Unanswered)
             Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
             Assert.Empty(Directory.GetFiles(root))
+
+            ' The upload queue's thread sends a queued entry's files to the custom FTP target under its lock file.
+            Dim upload As String = Path.Combine(dir, "entry.xml")
+            File.WriteAllText(upload, "<entry/>")
+            Dim job As New TripCon.th_AutoUpload.TAutoupload(1, Now, "Event", "Text", TripCon.th_AutoUpload.eUploadTarget.CustomFTP)
+            job.AddFile(upload)
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.SendToCustomFTP = True
+                       TripCon.th_AutoUpload.Add(job)
+                   End Sub)
+            Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+            Assert.Equal("<entry/>", File.ReadAllText(Path.Combine(root, "entry.xml")))
+            Assert.False(File.Exists(Path.Combine(root, "lock")))
 
             ' The harmless mistake: an address where no server answers.
             Dim seen As Integer = TC.Seen.Count
