@@ -694,6 +694,8 @@ Module db
             Dim Ret As Integer
             If myTrim(obj.Number) = String.Empty Then
                 Ret = ERR_SCHIFFSNUMMER_FEHLT
+            ElseIf AlreadyExists(obj.Number, obj.ID) Then
+                Ret = ERR_SCHIFFSNUMMER_NICHT_EINZIGARTIG
             Else
                 Ret = 0
             End If

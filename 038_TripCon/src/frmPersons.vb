@@ -94,7 +94,9 @@ Public Class frmPersons
     Private Sub frmPersons_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so this instance and its combo contents live on, and the
         ' constructor's setup runs once.
-        e.Cancel = True
+        ' A modal close goes ahead (it keeps the instance as well), so the windows ShowDialog disabled
+        ' are enabled again.
+        e.Cancel = Not Modal
         Me.Hide()
     End Sub
 

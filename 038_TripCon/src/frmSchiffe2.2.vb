@@ -40,10 +40,11 @@ Partial Public Class frmSchiffe2
             MainForm.InitVideoDevices()
         End If
 
-        ' Closing is always cancelled and the form only hidden, so the same instance and its field
-        ' values are reused the next time it is shown. This is reached after a successful save,
-        ' after discarding, and when nothing changed.
-        e.Cancel = True
+        ' The form is only hidden, so the same instance and its field values are reused the next
+        ' time it is shown; a modal close goes ahead (it keeps the instance as well), so the windows
+        ' ShowDialog disabled are enabled again. This is reached after a successful save, after
+        ' discarding, and when nothing changed.
+        e.Cancel = Not Modal
         Hide()
 
         m_Tools.StopDauerSubFunction(String.Format("{0} --> {1}.frmSchiffe2_FormClosing", m_Tools.IIf(Of String)(Not IsNothing(sender), sender.ToString(), "[Sender is Nothing]"), Me.Name))

@@ -6,7 +6,9 @@ Public Class frm_AddNewEngine
   Private Sub frm_AddNewEngine_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     ' Closing never destroys the form, it only hides it, so the caller can show the same instance
     ' again with its ParamForm and ExitAfterSave settings kept.
-    e.Cancel = True
+    ' A modal close goes ahead (it keeps the instance as well), so the windows ShowDialog disabled
+    ' are enabled again.
+    e.Cancel = Not Modal
     Me.Hide()
   End Sub
 

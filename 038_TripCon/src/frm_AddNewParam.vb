@@ -21,7 +21,9 @@ Public Class frm_AddNewParam
     Private Sub frm_AddNewParam_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so the same instance can be shown again and _LastID stays
         ' readable after the dialog is gone.
-        e.Cancel = True : Me.Hide()
+        ' A modal close goes ahead (it keeps the instance as well), so the windows ShowDialog disabled
+        ' are enabled again.
+        e.Cancel = Not Modal : Me.Hide()
     End Sub
 
     Private Sub frm_AddNewParam_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

@@ -14,7 +14,9 @@ Public Class frm_AddNewSail
 
     Private Sub frm_AddNewSail_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing only hides the form, so the instance can be reused.
-        e.Cancel = True : Me.Hide()
+        ' A modal close goes ahead (it keeps the instance as well), so the windows ShowDialog disabled
+        ' are enabled again.
+        e.Cancel = Not Modal : Me.Hide()
     End Sub
 
     Private Sub frm_AddNewSail_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

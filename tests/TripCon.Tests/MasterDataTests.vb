@@ -1,0 +1,175 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector.def
+Imports Xunit
+
+''' <summary>One TripCon start for all master data tests (ships, persons, selection lists, configuration).</summary>
+Public Class MasterDataFixture
+    Implements IDisposable
+
+    Public ReadOnly TC As New TripConHarness()
+
+    Public Sub New()
+        TC.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' 038 TripCon: the master data dialogs as a new user opens them from the System tab (issue 10).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class MasterDataTests
+    Implements IClassFixture(Of MasterDataFixture)
+
+    Private ReadOnly TC As TripConHarness
+
+    Public Sub New(f As MasterDataFixture)
+        TC = f.TC
+        TC.Seen.Clear()
+        TC.Unanswered.Clear()
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
+    End Sub
+
+#Region "helpers"
+    ''' <summary>Clicks a control as a user can: only while it is visible and enabled (OfficeButtons too).</summary>
+    Private Shared Sub Hit(c As Control)
+        Assert.True(c.Visible AndAlso c.Enabled, c.Name & " cannot be clicked")
+        If TypeOf c Is Button Then
+            CType(c, Button).PerformClick()
+        Else
+            c.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>A text edit DialogBox: types the text and presses the button with result n.</summary>
+    Private Shared Function TypeAndResult(Text As String, n As Integer) As Action(Of Form)
+        Return Sub(f As Form)
+                   Dim t As TextBox = f.Controls.OfType(Of TextBox).First()
+                   t.Text = Text
+                   TripConHarness.Result(n)(f)
+               End Sub
+    End Function
+
+    Private Shared Function Item(Of T)(o As Object) As T
+        Return CType(CType(o, OBLEVIO.fbListBox.TImageItem).Item, T)
+    End Function
+
+    ''' <summary>Selects the entry of a list whose text is given.</summary>
+    Private Shared Sub Pick(l As ComboBox, Text As String)
+        l.SelectedIndex = l.Items.Cast(Of Object).ToList().FindIndex(Function(o) o.ToString() = Text)
+    End Sub
+
+    Private Function Ships() As List(Of DC_Ship)
+        Return TC.Run(Function() TripCon.db.DK_Ships.GetListeShips())
+    End Function
+
+    ''' <summary>Opens the ship dialog from the System tab; the step acts in it and ends it.</summary>
+    Private Sub InShips(Act As Action(Of TripCon.frmSchiffe2), ParamArray More() As Action(Of Form))
+        Dim steps As New List(Of Action(Of Form)) From {Acts(Act)}
+        steps.AddRange(More)
+        Open("btn_EdtSchiffsdaten", steps.ToArray())
+    End Sub
+
+    Private Failure As Exception
+
+    ''' <summary>A step that acts in a dialog; what fails in it is kept (Open throws it) and the dialog is hidden.</summary>
+    Private Function Acts(Of T As Form)(Act As Action(Of T)) As Action(Of Form)
+        ' A dialog's Shown may pump messages (DoEvents) before it has filled its lists; the act runs from
+        ' a timer a little later, from the dialog's own message loop, as a user's first click would.
+        Return Sub(f As Form)
+                   Dim later As New Timer With {.Interval = 300}
+                   AddHandler later.Tick, Sub()
+                                              later.Dispose()
+                                              Try
+                                                  Act(CType(f, T))
+                                              Catch ex As Exception
+                                                  If Failure Is Nothing Then Failure = ex
+                                                  f.Hide()
+                                              End Try
+                                          End Sub
+                   later.Start()
+               End Sub
+    End Function
+
+    ''' <summary>Clicks a System tab button; the steps answer the dialogs it opens in turn.</summary>
+    Private Sub Open(Button As String, ParamArray Steps() As Action(Of Form))
+        Failure = Nothing
+        TC.Answer(Steps)
+        TC.Click(Button)
+        If Failure IsNot Nothing Then Throw New Exception("in a dialog: " & Failure.ToString() & vbLf & "seen: " & String.Join(vbLf, TC.Seen))
+    End Sub
+
+    ''' <summary>Adds a new sailing ship with a main sail, an engine, a piece of equipment, a tank and a battery.</summary>
+    Private Sub AddShip(Name As String, Number As String)
+        InShips(Sub(s)
+                    Hit(s.btn_NewShip)
+                    s.edt_ShipNumber.Text = Number
+                    s.lst_AntriebType.SelectedIndex = 0
+                    s.lst_AddAntrieb.SelectedIndex = 0
+                    Hit(s.btn_AntriebAdd)
+                    s.lst_AntriebType.SelectedIndex = 2
+                    s.lst_AddAntrieb.SelectedIndex = 0
+                    Hit(s.btn_AntriebAdd)
+                    s.lst_AddEquip.SelectedIndex = 0
+                    Hit(s.btn_EquipAdd)
+                    s.edt_TankVol.Value = 200
+                    Hit(s.btn_TankAdd)
+                    s.edt_AkkuVol.Value = 90
+                    Hit(s.btn_AkkuAdd)
+                    Hit(s.btn_Save)
+                    Hit(s.btn_Close)
+                End Sub, TypeAndResult(Name, 1))
+    End Sub
+#End Region
+
+    <Fact>
+    Public Sub Ships_AddEditAndDeleteAShipWithItsDriveEquipmentTanksAndBatteries()
+        AddShip("Seeschwalbe", "D-4711")
+
+        Dim ship As DC_Ship = Ships().Single(Function(x) x.ShipName = "Seeschwalbe")
+        Assert.Equal("D-4711", ship.Number)
+        Assert.Equal(eAntriebsArt.SegelMomentor, ship.TypeOfDrive)
+        Dim sails = TC.Run(Function() TripCon.db.DK_ShipSails.GetListeShipSails(ship.ID))
+        Assert.Equal(eLabelID.Label_Antrieb_Gros, CType(sails.Single().SailNameReduced.SailTypeLabelID, eLabelID))
+        Assert.Single(TC.Run(Function() TripCon.db.DK_ShipEngine.GetListeShipEngines(ship.ID, 0)))
+        Assert.Single(TC.Run(Function() TripCon.db.DK_ShipConfig.GetListeShipConfigByShip(ship.ID)))
+        Dim res = TC.Run(Function() TripCon.db.DK_Reservoir.GetListeReservoirByShip(ship.ID))
+        Assert.Equal({200, 90}, res.Select(Function(r) CInt(r.Capacity)).OrderByDescending(Function(c) c).ToArray())
+
+        ' edit: the drive shows the sail and the engine; remove the sail, the catalogue offers it again
+        Dim offered As Boolean
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Change)
+                    Dim sail = s.lst_Antrieb.Items.Cast(Of Object).First(Function(o) TypeOf CType(o, OBLEVIO.fbListBox.TImageItem).Item Is DV_ShipSail)
+                    s.lst_Antrieb.ClearSelected()
+                    s.lst_Antrieb.SelectedItem = sail
+                    Hit(s.btn_AntriebRemove)
+                    Dim id As Integer = Item(Of DV_ShipSail)(sail).SailNameReduced.SailID
+                    offered = s.lst_AddAntrieb.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).Single(Function(i) TypeOf i.Item Is DC_SailReduced AndAlso CType(i.Item, DC_SailReduced).SailID = id).Enabled
+                    Assert.Equal(1, s.lst_Antrieb.Items.Count)
+                    s.edt_ShipType.Text = "Bavaria 32"
+                    Hit(s.btn_Save)
+                    Hit(s.btn_Close)
+                End Sub)
+        Assert.True(offered)
+        Assert.Empty(TC.Run(Function() TripCon.db.DK_ShipSails.GetListeShipSails(ship.ID)))
+        Assert.Single(TC.Run(Function() TripCon.db.DK_ShipEngine.GetListeShipEngines(ship.ID, 0)))
+        Assert.Equal("Bavaria 32", Ships().Single(Function(x) x.ID = ship.ID).ShipType)
+
+        ' delete
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Delete)
+                    Hit(s.btn_Close)
+                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+End Class
