@@ -91,3 +91,9 @@ int QueryPerformanceCounter(long long *count)
     *count = (long long)ts.tv_sec * 1000000000LL + ts.tv_nsec;
     return 1;
 }
+
+/* There are no GDI device contexts to draw in: selecting a font into one gives no previous object
+   and deleting succeeds. A path is shown as it is (no ellipsis fitted to a width). */
+void *SelectObject(void *hdc, void *obj) { return 0; }
+int DeleteObject(void *obj) { return 1; }
+int PathCompactPath(void *hdc, char *path, int width) { return 1; }

@@ -172,4 +172,65 @@ Public Class MasterDataTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+    <Fact>
+    Public Sub Ships_ANumberInUseOrAnEmptyNumberIsRefused()
+        AddShip("Kormoran", "D-0815")
+        ' a second ship with the same number: the save is refused with the general save error
+        InShips(Sub(s)
+                    Hit(s.btn_NewShip)
+                    s.edt_ShipNumber.Text = "D-0815"
+                    Assert.Equal(1, s.lst_AntriebType.Items.Count) ' a motor boat is offered engines only
+                    s.lst_AntriebType.SelectedIndex = 0
+                    s.lst_AddAntrieb.SelectedIndex = 0
+                    Hit(s.btn_AntriebAdd)
+                    Hit(s.btn_Save)
+                    s.edt_ShipNumber.Text = ""
+                    Hit(s.btn_Save)
+                    Hit(s.btn_Abort)
+                    Hit(s.btn_Close)
+                End Sub, TypeAndResult("Möwe", 2), TripConHarness.Result(1), TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.DoesNotContain(Ships(), Function(x) x.ShipName = "Möwe")
+        Assert.Single(Ships(), Function(x) x.Number = "D-0815")
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub Configuration_UnitsAreStoredAndTheShownValuesFollow()
+        Open("btn_ConfigUnits", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                               c.lst_Distance.SelectedIndex = 1
+                                                               c.lst_Temperature.SelectedIndex = 1
+                                                               c.lst_WindSpeed.SelectedIndex = 3
+                                                               Hit(c.btn_Close)
+                                                           End Sub))
+        Assert.Equal(eLabelID.Unit_Distance_km, TC.Run(Function() TripCon.m_Tools.UnitDistance))
+        Assert.Equal(eLabelID.Unit_Temperatur_F, TC.Run(Function() TripCon.m_Tools.UnitTemperatur))
+        Assert.Equal(eLabelID.Unit_WindSpeed_kn, TC.Run(Function() TripCon.m_Tools.UnitWindspeed))
+        Assert.Equal(TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID.Unit_Distance_km)), TC.Run(Function() CStr(CType(TC.Main.clive, Object).ILTriplog.Unit)))
+        ' and back: the dialog shows the stored units
+        Dim shown As Integer()
+        Open("btn_ConfigUnits", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                               shown = {c.lst_Distance.SelectedIndex, c.lst_Temperature.SelectedIndex, c.lst_WindSpeed.SelectedIndex}
+                                                               c.lst_Distance.SelectedIndex = 0
+                                                               c.lst_Temperature.SelectedIndex = 0
+                                                               Hit(c.btn_Close)
+                                                           End Sub))
+        Assert.Equal({1, 1, 3}, shown)
+        Assert.Equal(eLabelID.Unit_Distance_nm, TC.Run(Function() TripCon.m_Tools.UnitDistance))
+    End Sub
+
+    <Fact>
+    Public Sub Persons_AddAPersonThroughTheListDialog()
+        Open("btn_EdtPersons", Acts(Of TripCon.frmPersons)(Sub(p)
+                                                          Hit(p.btn_AddPerson)
+                                                          p.Close()
+                                                      End Sub),
+             Acts(Of TripCon.frm_AddPerson)(Sub(a)
+                                                a.edt_FirstName.Text = "Hein"
+                                                a.edt_LastName.Text = "Blöd"
+                                                Hit(a.btn_Save)
+                                            End Sub))
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Persons.GetListePersons(eActive.active)), Function(x) x.LastName = "Blöd" AndAlso x.FirstName = "Hein")
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
 End Class
