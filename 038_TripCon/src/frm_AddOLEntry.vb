@@ -91,7 +91,7 @@ Public Class frm_AddOLEntry
       If Not BestehendeLogs.Contains(logentry.ToString) Then
         ' This same format string is used in ShowItem and btn_Accept_Click. All three must stay
         ' identical to the keys of NMEABundles, or the lookups silently miss.
-        Dim key = String.Format("{0:yyyyMMddhhmmss}", logentry.CreateDZ)
+        Dim key = String.Format("{0:yyyyMMddHHmmss}", logentry.CreateDZ)
 
         ' With no bundles at all, every unlogged point is listed. With bundles, only points that
         ' have a bundle are listed.
@@ -183,7 +183,7 @@ Public Class frm_AddOLEntry
     End If
 
     'Wind, Wetter, Wasserstand, Wassertemperatur
-    Dim key = String.Format("{0:yyyyMMddhhmmss}", ti.CreateDZ)
+    Dim key = String.Format("{0:yyyyMMddHHmmss}", ti.CreateDZ)
     If (NMEABundles IsNot Nothing) AndAlso NMEABundles.ContainsKey(key) Then
       Dim bundle = NMEABundles(key)
       Me.SetWaterTemparature(bundle)
@@ -560,7 +560,7 @@ Public Class frm_AddOLEntry
 
         Dim log = DirectCast(item, DV_TrackInfo)
 
-        Dim key = String.Format("{0:yyyyMMddhhmmss}", log.CreateDZ)
+        Dim key = String.Format("{0:yyyyMMddHHmmss}", log.CreateDZ)
 
         ' One DV_Log object is reused for every checked point. Its ID is kept in templateID and
         ' set to 0 so Insert writes a new row.

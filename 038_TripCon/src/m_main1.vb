@@ -147,7 +147,7 @@ Partial Module m_main1
                 ' times get no new bundle.
                 Dim existingPositions As New List(Of String)
                 For Each w As DV_TrackInfo In lst
-                    Dim s As String = String.Format("{0:yyyyMMddhhmmss}", w.CreateDZ)
+                    Dim s As String = String.Format("{0:yyyyMMddHHmmss}", w.CreateDZ)
                     If existingPositions.Contains(s) = False Then
                         existingPositions.Add(s)
                     End If
@@ -214,7 +214,7 @@ Partial Module m_main1
                                         ' This key must use the same format string as the keys
                                         ' built from existing points above. Otherwise the
                                         ' duplicate check on the next line never matches.
-                                        lastDate = String.Format("{0:yyyyMMddhhmmss}", rmc.UTCTime)
+                                        lastDate = String.Format("{0:yyyyMMddHHmmss}", rmc.UTCTime)
                                         ' If a time repeats, lastDate still names the earlier
                                         ' bundle. The following sentences then fill only fields of
                                         ' that bundle that are still empty. If the time exists
