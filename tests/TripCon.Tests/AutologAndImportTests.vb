@@ -6,7 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' TripCon started once with a ship, a territory and a trip of 1 June 2026 from 00:00 to 23:00 (UTC) with its
-''' skipper as crew, and one track point of the trip already stored at 12:10:05.
+''' skipper as crew, and one track point of the trip already stored at 12:10:05; a second trip open now, and a UDP NMEA
+''' source on 127.0.0.1.
 ''' </summary>
 Public Class TripFixture
     Implements IDisposable
@@ -14,6 +15,8 @@ Public Class TripFixture
     Public ReadOnly TC As New TripConHarness()
     Public Shared ReadOnly TripStart As New Date(2026, 6, 1, 0, 0, 0, DateTimeKind.Utc)
     Public ReadOnly Trip As DV_Trip
+    Public ReadOnly OpenTrip As DV_Trip
+    Public ReadOnly Port As Integer = NMEAFixture.FreeUdpPort()
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "AutologAndImportTests")
 
     Public Sub New()
@@ -28,12 +31,33 @@ Public Class TripFixture
             .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = TripStart, .ToDZ = TripStart.AddHours(23)}
         dbc.Trips.Insert(Trip, True)
         dbc.Crew.Insert(New DV_Crew() With {.Person = skipper, .TripID = Trip.ID}, False)
-        Dim stored As New DV_TrackInfo With {.TripID = Trip.ID, .Latitude = 54.5, .Longitude = 10.25, .CreateDZ = TripStart.AddHours(12).AddSeconds(605)}
+        Dim stored As New DV_TrackInfo With {.TripID = Trip.ID, .Latitude = 54.5 * 60, .Longitude = 10.25 * 60, .CreateDZ = TripStart.AddHours(12).AddSeconds(605)}
         dbc.TrackInfo.Insert(stored, False)
+        OpenTrip = New DV_Trip With {.Ship = ship, .Skipper = skipper, .Status = eStatus.Manuell, .Territory = Trip.Territory,
+            .FromLocation = "Laboe", .ToLocation = "Kiel", .FromDZ = Date.UtcNow, .ToDZ = Date.UtcNow}
+        dbc.Trips.Insert(OpenTrip, True)
+        Dim open As DV_Config = dbc.Config.GetConfig(TConfig.OpenTrip)
+        open.I = OpenTrip.ID
+        dbc.Config.Update(open, True)
+        dbc.NmeaUdpConnections.Insert(Port)
         dbc.Commit()
         dbc.CloseConnection()
         TC.Start()
     End Sub
+
+    ''' <summary>Sends the sentences to the UDP source until the condition, read on TripCon's thread, holds.</summary>
+    Public Function SendUntil(Sentences As IEnumerable(Of String), Condition As Func(Of Boolean)) As Boolean
+        Dim data As Byte() = Text.Encoding.ASCII.GetBytes(String.Join(vbCrLf, Sentences) & vbCrLf)
+        Using u As New Net.Sockets.UdpClient()
+            Dim until As Date = Now.AddSeconds(20)
+            While Now < until
+                u.Send(data, data.Length, New Net.IPEndPoint(Net.IPAddress.Loopback, Port))
+                Threading.Thread.Sleep(300)
+                If TC.Run(Condition) Then Return True
+            End While
+        End Using
+        Return False
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         TC.Dispose()
@@ -112,6 +136,15 @@ Public Class AutologAndImportTests
 
         Assert.Empty(TC.Unanswered)
         Assert.Contains(TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID.LID_ImportNoValidData)), TC.Seen.Last())
+    End Sub
+
+    <Fact>
+    Public Sub WritesTheTrackLogOfTheOpenTripFromTheNmeaSource()
+        Assert.Equal(F.OpenTrip.ID, TC.Run(Function() TC.Main._ActiveTrip.ID))
+        Assert.True(F.SendUntil({Rmc(Date.UtcNow, "5430.000")}, Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID).Count > 0))
+        Dim point = TC.Run(Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID)(0))
+        Assert.Equal(54.5 * 60, point.Latitude, 1)
+        Assert.Equal(6.5, point.Speed.Value, 1)
     End Sub
 
 End Class
