@@ -143,7 +143,7 @@ Public Class frm_AISInfo
     lvi.SubItems(1).Text = entry.Vessel
     lvi.SubItems(2).Text = entry.CallSign
     lvi.SubItems(3).Text = m_Tools.FormatLatitude(entry.Latitude)
-    lvi.SubItems(4).Text = m_Tools.FormatLatitude(entry.Longitude)
+    lvi.SubItems(4).Text = m_Tools.FormatLongitude(entry.Longitude)
     With lvi.SubItems(5)
       .Text = m_Tools.GetRichtung(entry.Course)
     End With
@@ -210,6 +210,8 @@ Public Class frm_AISInfo
         osm.addAisEntry(pair.Value)
       Next
 
+    Else
+      initLiveNMEAData()
     End If
     OsmViewControl1.setDocumentText(osm.ToString())
     OsmViewControl1.Refresh()

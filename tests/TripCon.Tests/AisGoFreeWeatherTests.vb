@@ -1,0 +1,117 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector
+Imports OBLEVIO.DBConnector.def
+Imports Xunit
+
+''' <summary>
+''' 038 TripCon, issue 13: the AIS window, the GoFree plotters and the weather tab, through frmMain as the
+''' program joins them (one TripCon start for the class).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class AisGoFreeWeatherTests
+    Implements IClassFixture(Of AisGoFreeWeatherTests.Started)
+
+    ''' <summary>TripCon started once for the tests of this class.</summary>
+    Public Class Started
+        Implements IDisposable
+        Public ReadOnly TC As New TripConHarness()
+        Public Trip As DV_Trip
+        ''' <summary>A ship, its skipper and a trip left open at the last run, so TripCon starts with it open.</summary>
+        Public Sub New()
+            Dim dbc As New DatabaseConnectorBase(TC.Database)
+            Dim ship As New DC_Ship With {.ShipName = "Seeschwalbe", .Active = eActive.Active}
+            dbc.Ships.Insert(ship, True)
+            Dim skipper As New DC_Person With {.FirstName = "Hanna", .LastName = "Kapitän", .Active = eActive.Active}
+            dbc.Persons.Insert(skipper, False, True)
+            Trip = New DV_Trip With {.Ship = ship, .Skipper = skipper, .Territory = New DV_ParamValue(),
+                                     .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = Date.UtcNow.AddHours(-1), .ToDZ = Date.UtcNow.AddHours(-1)}
+            dbc.Trips.Insert(Trip, True)
+            Dim open As DV_Config = dbc.Config.GetConfig(TConfig.OpenTrip)
+            open.I = Trip.ID
+            dbc.Config.Update(open, True)
+            dbc.CloseConnection()
+            TC.Start()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            TC.Dispose()
+        End Sub
+    End Class
+
+    Private ReadOnly TC As TripConHarness
+
+    Public Sub New(Fixture As Started)
+        TC = Fixture.TC
+        TC.Seen.Clear()
+        TC.Unanswered.Clear()
+    End Sub
+
+    ' Type 1 position report (MMSI 211000001, 54°30' N, 10°30' E, 12.3 kn, 90°) and the two parts of
+    ' type 5 static data (MMSI 211000005, TEST VESSEL bound for KIEL).
+    Private Const Ais1 As String = "!AIVDM,1,1,,A,139>Jh@01sPh4;0O;nH3Q2lt0000,0*2E"
+    Private Const Ais5a As String = "!AIVDM,2,1,3,A,539>Ji@29E44@48<001@E=B1HE=<Dh000000,0*10"
+    Private Const Ais5b As String = "!AIVDM,2,2,3,A,000T1@5225Q8?6BjAC00000000000000000,2*78"
+
+    Private Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 10)
+        Dim until As Date = Date.Now.AddSeconds(Seconds)
+        While Not Condition() AndAlso Date.Now < until
+            Thread.Sleep(50)
+        End While
+        Assert.True(Condition(), "timed out")
+    End Sub
+
+    Private Function OpenForm(Of T As Form)() As T
+        Return TC.Run(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault())
+    End Function
+
+    Private Shared Function Ctl(Of T As Control)(Parent As Control, Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>The text the map view shows (the stand-in map lists the page's ships).</summary>
+    Private Function MapText(frm As Form) As String
+        Dim map As Control = Ctl(Of Control)(frm, "OsmViewControl1")
+        Return TC.Run(Function() CStr(map.GetType().GetField("_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(map)))
+    End Function
+
+    Private Shared Function FreePort() As Integer
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    <Fact>
+    Public Sub AisButtonShowsLiveTargetsFromAPeerAndCopiesTheMap()
+        Dim port As Integer = FreePort()
+        TripCon.NMEA_Stuff.nmea.addUdpListener(913, port, "AIS peer")
+        Using peer As New UdpClient()
+            For Each s As String In {Ais1, Ais5a, Ais5b}
+                Dim b As Byte() = Encoding.ASCII.GetBytes(s & vbCrLf)
+                peer.Send(b, b.Length, "127.0.0.1", port)
+            Next
+        End Using
+        WaitFor(Function() TripCon.NMEA_Stuff.NMEAData.AIVDM.getBasicData().Count >= 2)
+
+        TC.Run(Sub() Ctl(Of Button)(TC.Main.clive, "btn_AISInfo").PerformClick())
+        Dim frm As TripCon.frm_AISInfo = OpenForm(Of TripCon.frm_AISInfo)()
+        Dim rows As String() = TC.Run(Function() Ctl(Of ListView)(frm, "lv").Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray())
+        Assert.Contains(rows, Function(r) r.StartsWith("211000001|") AndAlso r.Contains("12.3 kn"))
+        Assert.Contains(rows, Function(r) r.StartsWith("211000005|TEST VESSEL|DABC|") AndAlso r.Contains("KIEL"))
+
+        Assert.Contains("Sender: TEST VESSEL (MMSI 211000005)", MapText(frm))
+        Assert.Contains("Seeschwalbe", MapText(frm))
+
+        TC.Answer(TripConHarness.Close(DialogResult.OK))
+        TC.Run(Sub() Ctl(Of Button)(frm, "btn_CreateImage").PerformClick())
+        Assert.True(TC.Run(Function() Clipboard.ContainsImage()))
+        Assert.Single(TC.Seen)
+        TC.Run(Sub() frm.Close())
+    End Sub
+
+End Class
