@@ -423,7 +423,7 @@ namespace OBLEVIO.NMEA0183
 			try
 			{
 				AbstractNMEAData data = parse(type, sentence);
-				if (this.DataProcessed != null)
+				if (data != null && this.DataProcessed != null)
 				{
 					this.DataProcessed(this, new NMEAListenerEventArgs(type, data));
 				}
@@ -583,9 +583,8 @@ namespace OBLEVIO.NMEA0183
 					return new TPINMIS(sentence);
 				case eNMEADataType.VDM:
 					{
-						AIVDM d = new AIVDM(sentence);
-						_connection.AIVDM.add(d);
-						return d;
+						// A fragment is handed on once its message is whole, as the merged sentence.
+						return _connection.AIVDM.add(new AIVDM(sentence));
 					}
 				case eNMEADataType.VDO:
 					{

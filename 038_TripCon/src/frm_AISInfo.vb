@@ -226,9 +226,9 @@ Public Class frm_AISInfo
   End Sub
 
   Private Sub frm_AISInfo_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-    ' A user close only hides the form, so FormClosed and the handler removal run only for other
-    ' close reasons.
-    If e.CloseReason = CloseReason.UserClosing Then
+    ' A user close only hides the live (modeless) form, so FormClosed and the handler removal run
+    ' only for other close reasons; a logged entry's dialog closes.
+    If e.CloseReason = CloseReason.UserClosing AndAlso Not Me.Modal Then
       e.Cancel = True
       Me.Hide()
     End If

@@ -21,6 +21,7 @@ Public Class AisGoFreeWeatherTests
         Implements IDisposable
         Public ReadOnly TC As New TripConHarness()
         Public Trip As DV_Trip
+        Public Skipper As DC_Person
         ''' <summary>A ship, its skipper and a trip left open at the last run, so TripCon starts with it open.</summary>
         Public Sub New()
             Dim dbc As New DatabaseConnectorBase(TC.Database)
@@ -28,6 +29,7 @@ Public Class AisGoFreeWeatherTests
             dbc.Ships.Insert(ship, True)
             Dim skipper As New DC_Person With {.FirstName = "Hanna", .LastName = "Kapitän", .Active = eActive.Active}
             dbc.Persons.Insert(skipper, False, True)
+            Me.Skipper = skipper
             Trip = New DV_Trip With {.Ship = ship, .Skipper = skipper, .Territory = New DV_ParamValue(),
                                      .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = Date.UtcNow.AddHours(-1), .ToDZ = Date.UtcNow.AddHours(-1)}
             dbc.Trips.Insert(Trip, True)
@@ -43,9 +45,11 @@ Public Class AisGoFreeWeatherTests
     End Class
 
     Private ReadOnly TC As TripConHarness
+    Private ReadOnly Fixture As Started
 
     Public Sub New(Fixture As Started)
         TC = Fixture.TC
+        Me.Fixture = Fixture
         TC.Seen.Clear()
         TC.Unanswered.Clear()
     End Sub
@@ -65,7 +69,7 @@ Public Class AisGoFreeWeatherTests
     End Sub
 
     Private Function OpenForm(Of T As Form)() As T
-        Return TC.Run(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault())
+        Return TC.Run(Function() Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Visible))
     End Function
 
     Private Shared Function Ctl(Of T As Control)(Parent As Control, Name As String) As T
@@ -98,7 +102,10 @@ Public Class AisGoFreeWeatherTests
         End Using
         WaitFor(Function() TripCon.NMEA_Stuff.NMEAData.AIVDM.getBasicData().Count >= 2)
 
-        TC.Run(Sub() Ctl(Of Button)(TC.Main.clive, "btn_AISInfo").PerformClick())
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   Ctl(Of Button)(TC.Main.clive, "btn_AISInfo").PerformClick()
+               End Sub)
         Dim frm As TripCon.frm_AISInfo = OpenForm(Of TripCon.frm_AISInfo)()
         Dim rows As String() = TC.Run(Function() Ctl(Of ListView)(frm, "lv").Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray())
         Assert.Contains(rows, Function(r) r.StartsWith("211000001|") AndAlso r.Contains("12.3 kn"))
@@ -112,6 +119,58 @@ Public Class AisGoFreeWeatherTests
         Assert.True(TC.Run(Function() Clipboard.ContainsImage()))
         Assert.Single(TC.Seen)
         TC.Run(Sub() frm.Close())
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired Enterprise licence (NMEA and
+    ''' weather allowed, MFD control not), and puts the state back.
+    ''' </summary>
+    Private Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.Enterprise12, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AisOfALoggedEntryComesFromTheStoredRawData()
+        Dim port As Integer = FreePort()
+        TripCon.NMEA_Stuff.nmea.addUdpListener(914, port, "AIS peer")
+        Dim stored As Func(Of Integer) = Function() TripCon.db.getAISInfo(Date.UtcNow.AddHours(-2), Date.UtcNow.AddMinutes(1)).Count
+        Licensed(Sub()
+                     Using peer As New UdpClient()
+                         Dim b As Byte() = Encoding.ASCII.GetBytes(Ais5a & vbCrLf & Ais5b & vbCrLf)
+                         peer.Send(b, b.Length, "127.0.0.1", port)
+                     End Using
+                     WaitFor(Function() stored() >= 1)
+                 End Sub)
+        ' The entry of the trip, at 54°30' N 10°30' E (positions are kept in minutes).
+        Dim entry As New DV_Log With {.Trip = Fixture.Trip, .LogWriter = Fixture.Skipper, .TripDZ = Date.UtcNow, .Position = New DC_VPosition With {.Latitude = 3270, .Longitude = 630}}
+        Dim dbc As New DatabaseConnectorBase(TC.Database)
+        dbc.Logentries.Insert(entry, False, True)
+        Dim log As DV_Log = TC.Run(Function() TripCon.db.DK_Log.GetLog(entry.ID))
+
+        Dim rows As String() = Nothing
+        TC.Answer(Sub(f As Form)
+                      rows = Ctl(Of ListView)(f, "lv").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(0).Text & "|" & i.SubItems(1).Text).ToArray()
+                      f.Close()
+                  End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
+                   TC.Main.ReviewEntry(log)
+                   Ctl(Of Button)(TC.Main.ViewConsole, "btn_AISInfo").PerformClick()
+               End Sub)
+        Assert.StartsWith("frm_AISInfo", TC.Seen.Last())
+        Assert.Equal({"211000005|TEST VESSEL"}, rows)
+        Assert.True(TC.Run(Function() TC.Main.Enabled), "main window left disabled")
     End Sub
 
 End Class
