@@ -325,13 +325,26 @@ Partial Public Class frmMain
     End Sub
 
     Sub Handle_JsonConnectionClosed(sender As Object, e As EventArgs)
-        ' Requires m_Tools.SelectedMFD to be set. One synchronous reconnect attempt is made, with
-        ' no retry after a failure.
+        ' Requires m_Tools.SelectedMFD to be set. One synchronous reconnect attempt is made; after a
+        ' failure tmrGoFreeReconnect tries again in the background.
         m_Tools.LogInfo(String.Format("Die Verbindung {0}:{1} wurde getrennt. Versuche reconnect ...", m_Tools.SelectedMFD.IP, m_Tools.SelectedMFD.getPort(eService.Json)), m_Tools.eLogInfoType.info, 0)
         If (m_Tools.SelectedMFD.openJsonConnection) Then
             m_Tools.LogInfo("   ... die Verbindung wurde wiederhergestellt.", m_Tools.eLogInfoType.info, 0)
         Else
             m_Tools.LogInfo("   ... die Verbindung konnte nicht wiederhergestellt werden.", m_Tools.eLogInfoType.error, 0)
+            BeginInvoke(New MethodInvoker(AddressOf tmrGoFreeReconnect.Start))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Connects the selected plotter anew each interval until its websocket is open again.
+    ''' </summary>
+    Private Sub tmrGoFreeReconnect_Tick(sender As Object, e As EventArgs) Handles tmrGoFreeReconnect.Tick
+        If m_Tools.SelectedMFD Is Nothing OrElse m_Tools.SelectedMFD.isJsonOpened Then
+            tmrGoFreeReconnect.Stop()
+        Else
+            m_Tools.DisconnectMFD()
+            m_Tools.GoFreeReconnect()
         End If
     End Sub
 

@@ -3,6 +3,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
 Imports System.Threading
+Imports System.Threading.Tasks
 Imports System.Windows.Forms
 Imports OBLEVIO.DBConnector
 Imports OBLEVIO.DBConnector.def
@@ -171,6 +172,126 @@ Public Class AisGoFreeWeatherTests
         Assert.StartsWith("frm_AISInfo", TC.Seen.Last())
         Assert.Equal({"211000005|TEST VESSEL"}, rows)
         Assert.True(TC.Run(Function() TC.Main.Enabled), "main window left disabled")
+    End Sub
+
+    ''' <summary>
+    ''' A plotter's navigation websocket on ip:2053: takes every client, answers the handshake and keeps the
+    ''' text frames it gets; Drop closes the clients it holds.
+    ''' </summary>
+    Private Class PlotterPeer
+        Private ReadOnly Server As TcpListener
+        Public ReadOnly Clients As New Concurrent.ConcurrentBag(Of TcpClient)
+        Public ReadOnly Texts As New Concurrent.ConcurrentQueue(Of String)
+
+        Public Sub New(Ip As String)
+            Server = New TcpListener(IPAddress.Parse(Ip), 2053)
+            Server.Start()
+            Dim t As New Thread(AddressOf AcceptAll) With {.IsBackground = True}
+            t.Start()
+        End Sub
+
+        Private Sub AcceptAll()
+            Try
+                While True
+                    Dim client As TcpClient = Server.AcceptTcpClient()
+                    Clients.Add(client)
+                    Dim t As New Thread(Sub() Serve(client)) With {.IsBackground = True}
+                    t.Start()
+                End While
+            Catch ex As SocketException
+            End Try
+        End Sub
+
+        Private Sub Serve(client As TcpClient)
+            Try
+                Dim stream As NetworkStream = client.GetStream()
+                Dim buffer(4095) As Byte
+                Dim n As Integer = stream.Read(buffer, 0, buffer.Length)
+                Dim request As String = Encoding.ASCII.GetString(buffer, 0, n)
+                Dim key As String = request.Split({vbCrLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("Sec-WebSocket-Key:", StringComparison.OrdinalIgnoreCase)).Split(":"c)(1).Trim()
+                Dim accept As String = Convert.ToBase64String(System.Security.Cryptography.SHA1.Create().ComputeHash(Encoding.ASCII.GetBytes(key & "258EAFA5-E914-47DA-95CA-C5AB0DC85B11")))
+                Dim response As Byte() = Encoding.ASCII.GetBytes("HTTP/1.1 101 Switching Protocols" & vbCrLf & "Upgrade: websocket" & vbCrLf & "Connection: Upgrade" & vbCrLf & "Sec-WebSocket-Accept: " & accept & vbCrLf & vbCrLf)
+                stream.Write(response, 0, response.Length)
+                ' Client frames are masked: 2 header bytes, 4 mask bytes, then the (short) payload.
+                n = stream.Read(buffer, 0, buffer.Length)
+                While n > 0
+                    Dim length As Integer = buffer(1) And &H7F
+                    Texts.Enqueue(Encoding.UTF8.GetString(Enumerable.Range(0, length).Select(Function(i) CByte(buffer(6 + i) Xor buffer(2 + i Mod 4))).ToArray()))
+                    n = stream.Read(buffer, 0, buffer.Length)
+                End While
+            Catch ex As Exception
+            End Try
+        End Sub
+
+        Public Sub Drop()
+            For Each c As TcpClient In Clients
+                c.Close()
+            Next
+        End Sub
+
+        Public Sub [Stop]()
+            Server.Stop()
+            Drop()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub PlottersFoundArePickedConnectedShownAndReconnected()
+        Dim first As New PlotterPeer("127.0.0.1")
+        Dim second As New PlotterPeer("127.0.0.2")
+        ' The second plotter's NMEA 0183 service (port 10110 of a plotter added by address).
+        Dim nmeaServer As New TcpListener(IPAddress.Parse("127.0.0.2"), 10110)
+        nmeaServer.Start()
+        Dim nmeaClient As Task(Of TcpClient) = nmeaServer.AcceptTcpClientAsync()
+        Try
+            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
+                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.1", "00:11:22:33:44:55")
+                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.2", "00:11:22:33:44:66")
+                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
+                                                                        End Function)
+            ' The search's result, as GoFree hands it to the handlers InitGoFree joined.
+            TC.Answer(Sub(f As Form)
+                          Ctl(Of ListBox)(f, "lst_Devices").SelectedIndex = 1
+                          TripConHarness.Press("btn_OK")(f)
+                      End Sub)
+            TC.Run(Sub()
+                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
+                       handlers.DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+                   End Sub)
+            Assert.StartsWith("frm_MFDSelection", TC.Seen.Single())
+            Assert.Equal("127.0.0.2", TripCon.m_Tools.SelectedMFD.IP)
+            Assert.Equal("00:11:22:33:44:66", TC.Run(Function() TripCon.m_Tools.GoFreePreferredMacAddress))
+            Assert.True(TC.Run(Function() TripCon.m_Tools.UsingGoFree))
+            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            Assert.True(nmeaClient.Wait(10000), "the plotter's NMEA service was not connected")
+
+            ' The plotter panel opens the plotter's screen; steering it needs the MFD-control licence.
+            TC.Answer(TripConHarness.Close(DialogResult.OK))
+            TC.Run(Sub() TC.Main.clive.pnl_GoFree.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(TC.Main.clive.pnl_GoFree, {EventArgs.Empty}))
+            Dim control As TripCon.frm_MFDControl = OpenForm(Of TripCon.frm_MFDControl)()
+            Assert.Same(control, TripCon.m_Tools.MFDVideoForm)
+            TC.Run(Sub() Ctl(Of Button)(control, "btn_Page").PerformClick())
+            Assert.Equal(2, TC.Seen.Count)
+            Assert.StartsWith("MessageBoxForm", TC.Seen.Last())
+
+            ' The plotter drops the websocket: TripCon connects again at once, and the timer does while it stays closed.
+            Dim before As Integer = second.Clients.Count
+            second.Drop()
+            WaitFor(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            before = second.Clients.Count
+            TC.Run(Sub() TripCon.m_Tools.SelectedMFD.closeJsonConnection())
+            TC.Run(Sub() TC.Main.tmrGoFreeReconnect.Start())
+            WaitFor(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            WaitFor(Function() Not TC.Run(Function() TC.Main.tmrGoFreeReconnect.Enabled))
+        Finally
+            first.Stop()
+            second.Stop()
+            nmeaServer.Stop()
+            TC.Run(Sub()
+                       TripCon.m_Tools.DisconnectMFD()
+                       TripCon.m_Tools.goFree.DisconnectAllDevices()
+                   End Sub)
+        End Try
     End Sub
 
 End Class
