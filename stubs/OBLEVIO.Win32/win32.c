@@ -91,3 +91,9 @@ int QueryPerformanceCounter(long long *count)
     *count = (long long)ts.tv_sec * 1000000000LL + ts.tv_nsec;
     return 1;
 }
+
+/* The ANSI name of FindWindowEx, as the barometer thread of 038 declares it. */
+void *FindWindowExA(void *parent, void *childAfter, const char *className, const char *windowName)
+{
+    return FindWindowEx(parent, childAfter, className, windowName);
+}

@@ -123,15 +123,15 @@ Public Class AisGoFreeWeatherTests
     End Sub
 
     ''' <summary>
-    ''' Runs an action with the licence's state set in this process to an unexpired Enterprise licence (NMEA and
-    ''' weather allowed, MFD control not), and puts the state back.
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence (NMEA,
+    ''' weather and MFD control allowed), and puts the state back.
     ''' </summary>
     Private Sub Licensed(Action As Action)
         Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
         Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
         Dim oldExpiry As Object = expiry.GetValue(lic)
-        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.Enterprise12, String.Empty}}
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
         expiry.SetValue(lic, Date.Today.AddDays(30))
         Try
             Action()
@@ -292,6 +292,36 @@ Public Class AisGoFreeWeatherTests
                        TripCon.m_Tools.goFree.DisconnectAllDevices()
                    End Sub)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub WeatherListFillsFromImportFolderAndSavesAReport()
+        Dim importDir As String = Path.Combine(TripConHarness.DataDir, "Import", "Weather")
+        Directory.CreateDirectory(importDir)
+        File.WriteAllText(Path.Combine(importDir, "Seewetter.txt"), "Westliche Ostsee: West 5.")
+        Dim list As ListBox = TC.Find(Of ListBox)("lst_WEWeather")
+        Dim names As Func(Of String()) = Function() TC.Run(Function() list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).Select(Function(i) CType(i.Item, DC_Weather).Filename).ToArray())
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Weather)
+        TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
+        Assert.Contains("Seewetter.txt", names())
+
+        ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
+        Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
+        TC.Run(Sub() list.SelectedIndex = Array.IndexOf(names(), "Seewetter.txt"))
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
+        Assert.Equal(1, TC.Seen.Count)
+        Assert.Equal(0, stored())
+        Licensed(Sub()
+                     TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
+                     Assert.Equal(1, stored())
+                     TC.Run(Sub()
+                                list.SelectedIndex = -1
+                                TC.Main.btn_WESave.PerformClick()
+                            End Sub)
+                 End Sub)
+        Assert.Equal(1, stored())
+        Assert.Equal(1, TC.Seen.Count)
     End Sub
 
 End Class
