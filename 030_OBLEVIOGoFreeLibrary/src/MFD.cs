@@ -153,10 +153,10 @@ namespace OBLEVIO.GoFreeLibrary
 
 		private void OnJsonConnectionClosed(object sender, EventArgs e)
 		{
-			// Subscribers are told first; the socket is then released so a later open starts a
-			// fresh one.
-			this.JsonConnectionClosed?.Invoke(sender, e);
+			// The socket is released first, so a subscriber that opens the connection again gets a
+			// fresh one that stays.
 			closeJsonConnection();
+			this.JsonConnectionClosed?.Invoke(sender, e);
 		}
 
 		private void OnJsonError(object sender, SuperSocket.ClientEngine.ErrorEventArgs e)

@@ -159,7 +159,15 @@ int SetSystemTime(const SYSTEMTIME *st)
     return fclose(fp) == 0;
 }
 
-/* The ANSI name of FindWindowEx, as the barometer thread of 038 declares it. */
+/* The other user32 calls on TripCon's way. There is no Windows message queue or window manager to
+   command here: a message sent is not delivered (0), a window is not animated (FALSE, the form shows
+   it as usual), the machine is not shut down (FALSE); releasing the mouse capture succeeds. */
+long SendMessage(void *hwnd, unsigned int msg, void *wparam, void *lparam) { return 0; }
+long SendMessageA(void *hwnd, unsigned int msg, void *wparam, void *lparam) { return 0; }
+long SendMessageW(void *hwnd, unsigned int msg, void *wparam, void *lparam) { return 0; }
+int ReleaseCapture(void) { return 1; }
+int AnimateWindow(void *hwnd, unsigned int time, unsigned int flags) { return 0; }
+int ExitWindowsEx(unsigned int flags, unsigned int reason) { return 0; }
 void *FindWindowExA(void *parent, void *childAfter, const char *className, const char *windowName)
 {
     return FindWindowEx(parent, childAfter, className, windowName);

@@ -61,12 +61,12 @@ Public Class AisGoFreeWeatherTests
     Private Const Ais5a As String = "!AIVDM,2,1,3,A,539>Ji@29E44@48<001@E=B1HE=<Dh000000,0*10"
     Private Const Ais5b As String = "!AIVDM,2,2,3,A,000T1@5225Q8?6BjAC00000000000000000,2*78"
 
-    Private Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 10)
+    Private Shared Sub WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 10, <Runtime.CompilerServices.CallerLineNumber> Optional Line As Integer = 0)
         Dim until As Date = Date.Now.AddSeconds(Seconds)
         While Not Condition() AndAlso Date.Now < until
             Thread.Sleep(50)
         End While
-        Assert.True(Condition(), "timed out")
+        Assert.True(Condition(), "timed out at line " & Line)
     End Sub
 
     Private Function OpenForm(Of T As Form)() As T
@@ -256,7 +256,8 @@ Public Class AisGoFreeWeatherTests
                       End Sub)
             TC.Run(Sub()
                        Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
-                       handlers.DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+                       ' Only this TripCon's handler: the module's GoFree outlives the main windows of earlier test classes.
+                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
                    End Sub)
             Assert.StartsWith("frm_MFDSelection", TC.Seen.Single())
             Assert.Equal("127.0.0.2", TripCon.m_Tools.SelectedMFD.IP)
@@ -281,7 +282,7 @@ Public Class AisGoFreeWeatherTests
             before = second.Clients.Count
             TC.Run(Sub() TripCon.m_Tools.SelectedMFD.closeJsonConnection())
             TC.Run(Sub() TC.Main.tmrGoFreeReconnect.Start())
-            WaitFor(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            WaitFor(Function() TC.Run(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened()))
             WaitFor(Function() Not TC.Run(Function() TC.Main.tmrGoFreeReconnect.Enabled))
         Finally
             first.Stop()
@@ -307,7 +308,8 @@ Public Class AisGoFreeWeatherTests
 
         ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
         Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
-        TC.Run(Sub() list.SelectedIndex = Array.IndexOf(names(), "Seewetter.txt"))
+        Dim report As Integer = Array.IndexOf(names(), "Seewetter.txt")
+        TC.Run(Sub() list.SelectedIndex = report)
         TC.Answer(TripConHarness.Result(1))
         TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
         Assert.Equal(1, TC.Seen.Count)
