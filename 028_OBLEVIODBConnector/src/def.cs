@@ -3058,7 +3058,7 @@ namespace OBLEVIO.DBConnector
             metern = 80757,
             mmHG = 80758,
             mps = 80759,
-            ms = 80760,
+            ms = Unit_WindSpeed_ms,
             msg_Triplog_Waveband_closed = 80761,
             msg_bgwThread_ImportData = 80762,
             msg_errorWhileDeleting = 80763,

@@ -141,8 +141,20 @@ namespace OBLEVIO.NMEA0183
 			return addListener(new UDPListener(id, port, comment));
 		}
 
+		/// <summary>
+		/// A source already listened to (same kind and name, i.e. port or address) is added once;
+		/// the known listener is returned, as the program adds its stored sources at each init.
+		/// </summary>
 		private INMEAReader addListener(INMEAReader reader)
 		{
+			lock (_listeners)
+			{
+				INMEAReader known = _listeners.Find(r => r.GetType() == reader.GetType() && r.Name == reader.Name);
+				if (known != null)
+				{
+					return known;
+				}
+			}
 			reader.OnDataArrival += Handle_DataArrival;
 			reader.OnTimeout += Handle_Timeout;
 			lock (_listeners)
@@ -423,7 +435,7 @@ namespace OBLEVIO.NMEA0183
 			try
 			{
 				AbstractNMEAData data = parse(type, sentence);
-				if (this.DataProcessed != null)
+				if (data != null && this.DataProcessed != null)
 				{
 					this.DataProcessed(this, new NMEAListenerEventArgs(type, data));
 				}
@@ -583,9 +595,8 @@ namespace OBLEVIO.NMEA0183
 					return new TPINMIS(sentence);
 				case eNMEADataType.VDM:
 					{
-						AIVDM d = new AIVDM(sentence);
-						_connection.AIVDM.add(d);
-						return d;
+						// A fragment is handed on once its message is whole, as the merged sentence.
+						return _connection.AIVDM.add(new AIVDM(sentence));
 					}
 				case eNMEADataType.VDO:
 					{

@@ -7,8 +7,9 @@ Imports System.Windows.Forms
 ''' TripCon (038) started in this process as the program joins it. The data folder
 ''' (CommonApplicationData\OBLEVIO GmbH\TripCon, /usr/share under Mono) gets the empty database and the default
 ''' settings that ship in the program folder, as 021's CheckNeededFiles copies them; a folder found there is put
-''' aside and back (test classes join the collection "CommonAppData"). Start creates frmMain on one STA thread with
-''' a message loop and shows it, so its Load and Shown run. Run acts on that thread; the modal dialogs the program
+''' aside and back (test classes join the collection "CommonAppData"). Start creates frmMain on TripCon's own STA thread
+''' (one for the process, as TripCon's module state lives on it; it handles messages only while Run or WaitFor acts)
+''' and shows it, so its Load and Shown run. Run acts on that thread; the modal dialogs the program
 ''' opens (DialogBox, MessageBox, file dialogs, its own forms) are answered in turn by the steps given to Answer.
 ''' A dialog with no step left is cancelled and listed in Unanswered; the quick start that opens while no ship
 ''' is stored is closed unless a step is given for it.
@@ -48,18 +49,26 @@ Public NotInheritable Class TripConHarness
     Private Shared Ui As Control
     Private Shared WithEvents Tick As Windows.Forms.Timer
     Private Shared Current As TripConHarness
+    Private Shared ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
 
     Private Shared Sub EnsureUiThread()
         If Ui IsNot Nothing Then Return
         Dim ready As New ManualResetEventSlim()
         Dim t As New Thread(Sub()
+                                ' Mono's WindowsFormsSynchronizationContext posts to the thread of the process's first
+                                ' control, which may be another test's; TripCon's BackgroundWorkers report back here.
+                                WindowsFormsSynchronizationContext.AutoInstall = False
+                                SynchronizationContext.SetSynchronizationContext(New UiContext())
                                 Ui = New Control()
                                 Ui.CreateControl()
-                                Dim h As IntPtr = Ui.Handle
                                 Tick = New Windows.Forms.Timer With {.Interval = 100}
                                 Tick.Start()
                                 ready.Set()
-                                Application.Run()
+                                ' Messages are pumped only while an action runs: Mono's X11 driver hangs when two
+                                ' threads read the display at once, and other tests show their forms on their own thread.
+                                For Each a As Action In Work.GetConsumingEnumerable()
+                                    a()
+                                Next
                             End Sub)
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
@@ -67,12 +76,63 @@ Public NotInheritable Class TripConHarness
         ready.Wait()
     End Sub
 
-    ''' <summary>Runs an action on TripCon's thread and waits for it (dialogs it opens are answered meanwhile).</summary>
+    Private NotInheritable Class UiContext
+        Inherits SynchronizationContext
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            Ui.BeginInvoke(d, state)
+        End Sub
+
+        Public Overrides Sub Send(d As SendOrPostCallback, state As Object)
+            Ui.Invoke(d, state)
+        End Sub
+
+        Public Overrides Function CreateCopy() As SynchronizationContext
+            Return Me
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Runs an action on TripCon's thread and waits for it; dialogs it opens are answered meanwhile, and the messages
+    ''' it leaves (e.g. a Shown) are handled before it returns.
+    ''' </summary>
     Public Sub Run(Action As Action)
         EnsureUiThread()
         Current = Me
-        Ui.Invoke(Action)
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        Work.Add(Sub()
+                     Try
+                         Action()
+                         Application.DoEvents()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        If Not done.Wait(120000) Then
+            Ui.BeginInvoke(Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   f.DialogResult = DialogResult.Cancel
+                               Next
+                           End Sub)
+            Throw New TimeoutException("TripCon did not finish: " & String.Join(", ", Seen))
+        End If
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    ''' <summary>Lets TripCon run (its timers, threads reporting back) until the condition holds; False after the seconds.</summary>
+    Public Function WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 30) As Boolean
+        Return Run(Function()
+                       Dim sw As Stopwatch = Stopwatch.StartNew()
+                       Do Until Condition() OrElse sw.Elapsed.TotalSeconds > Seconds
+                           Application.DoEvents()
+                           Thread.Sleep(20)
+                       Loop
+                       Return Condition()
+                   End Function)
+    End Function
 
     Public Function Run(Of T)(Func As Func(Of T)) As T
         Dim result As T
@@ -82,19 +142,29 @@ Public NotInheritable Class TripConHarness
 
     ''' <summary>Creates and shows frmMain and waits until its Shown has run.</summary>
     Public Sub Start()
-        Dim shown As New ManualResetEventSlim()
+        Dim shown As Boolean = False
         Run(Sub()
                 Main = New TripCon.frmMain()
-                AddHandler Main.Shown, Sub() shown.Set()
+                AddHandler Main.Shown, Sub() shown = True
                 Main.Show()
             End Sub)
-        If Not shown.Wait(120000) Then Throw New TimeoutException("frmMain was not shown")
-        Run(Sub() Application.DoEvents())
+        If Not WaitFor(Function() shown, 120) Then Throw New TimeoutException("frmMain was not shown")
     End Sub
 
-    ''' <summary>Clicks a control of frmMain (found by name) on TripCon's thread.</summary>
+    ''' <summary>
+    ''' Clicks a button of frmMain (found by name) on TripCon's thread, after bringing its tab to the front as a user
+    ''' would (a button that can't be selected, e.g. disabled, ignores the click).
+    ''' </summary>
     Public Sub Click(Name As String)
-        Run(Sub() CType(Find(Of Control)(Name), Object).PerformClick())
+        Run(Sub()
+                Dim c As Control = Find(Of Control)(Name)
+                Dim p As Control = c.Parent
+                Do While p IsNot Nothing
+                    If TypeOf p Is TabPage Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+                    p = p.Parent
+                Loop
+                CType(c, Object).PerformClick()
+            End Sub)
     End Sub
 
     ''' <summary>A control of frmMain by its name (also inside containers).</summary>
@@ -111,7 +181,14 @@ Public NotInheritable Class TripConHarness
                 h.Seen.Add(Describe(f))
                 If h.Steps.Count > 0 Then
                     Dim stepOf As Action(Of Form) = h.Steps.Dequeue()
-                    f.BeginInvoke(Sub() stepOf(f))
+                    f.BeginInvoke(Sub()
+                                      Try
+                                          stepOf(f)
+                                      Catch ex As Exception
+                                          h.Unanswered.Add(Describe(f) & " (" & ex.Message & ")")
+                                          f.DialogResult = DialogResult.Cancel
+                                      End Try
+                                  End Sub)
                 ElseIf f.GetType().Name = "frm_QuickStart" Then
                     f.BeginInvoke(Sub() f.Close())
                 Else
@@ -125,6 +202,9 @@ Public NotInheritable Class TripConHarness
 
     Private Shared Function Describe(f As Form) As String
         Dim texts As New List(Of String) From {f.GetType().Name, f.Text}
+        ' Mono's MessageBox draws its text itself.
+        Dim message As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        If message IsNot Nothing Then texts.Add(CStr(message.GetValue(f)))
         AddTexts(f, texts)
         Return String.Join(" | ", texts.Where(Function(s) Not String.IsNullOrEmpty(s)))
     End Function
@@ -164,27 +244,23 @@ Public NotInheritable Class TripConHarness
         Return Sub(f As Form) Buttons(f).First(Function(b) b.Name = NameOrText OrElse b.Text = NameOrText).PerformClick()
     End Function
 
-    ''' <summary>A file dialog (open or save): the file name given, then OK.</summary>
+    ''' <summary>A file dialog (open or save): the file name typed in, then its open/save button.</summary>
     Public Shared Function FileName(Name As String) As Action(Of Form)
         Return Sub(f As Form)
-                   Dim dialog As FileDialog = FindFileDialog(f)
-                   dialog.FileName = Name
-                   f.DialogResult = DialogResult.OK
+                   Controls(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+                   CType(f.AcceptButton, Button).PerformClick()
                End Sub
     End Function
 
-    Private Shared Function FindFileDialog(f As Form) As FileDialog
-        For Each fi As FieldInfo In f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-            If GetType(FileDialog).IsAssignableFrom(fi.FieldType) Then Return CType(fi.GetValue(f), FileDialog)
-        Next
-        Throw New InvalidOperationException("no file dialog: " & Describe(f))
+    Private Shared Function Buttons(c As Control) As IEnumerable(Of Button)
+        Return Controls(Of Button)(c)
     End Function
 
-    Private Shared Function Buttons(c As Control) As IEnumerable(Of Button)
-        Dim list As New List(Of Button)
+    Private Shared Function Controls(Of T As Control)(c As Control) As List(Of T)
+        Dim list As New List(Of T)
         For Each child As Control In c.Controls
-            If TypeOf child Is Button Then list.Add(CType(child, Button))
-            list.AddRange(Buttons(child))
+            If TypeOf child Is T Then list.Add(CType(child, T))
+            list.AddRange(Controls(Of T)(child))
         Next
         Return list
     End Function
