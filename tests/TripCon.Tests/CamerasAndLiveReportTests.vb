@@ -1,0 +1,245 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Security.Cryptography.X509Certificates
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector.def
+Imports Xunit
+
+''' <summary>
+''' TripCon started once with two cameras stored in its database, as the camera dialog stores them: the webcam of
+''' the DirectShow stand-in ("Test Camera") and a Mobotix IP camera whose address is a local HTTP peer on 127.0.0.1.
+''' </summary>
+Public Class CamerasFixture
+    Implements IDisposable
+
+    Public ReadOnly TC As New TripConHarness()
+    Public ReadOnly Mobotix As New HttpListener()
+    Public MobotixRequests As Integer
+
+    Public Sub New()
+        Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+        Dim webcam As New DC_Camera With {.Name = "Test Camera", .Comment = "Webcam", .Type = eCameraType.WebCam}
+        dbc.Camera.Insert(webcam, True)
+        Dim mx As New DC_Camera With {.Name = "127.0.0.1", .Comment = "Mobotix", .Type = eCameraType.Mobotix}
+        dbc.Camera.Insert(mx, True)
+        dbc.CloseConnection()
+        ' The camera's picture: /cgi-bin/image.jpg on port 80 of its address.
+        Mobotix.Prefixes.Add("http://127.0.0.1:80/cgi-bin/")
+        Mobotix.Start()
+        Mobotix.BeginGetContext(AddressOf Serve, Nothing)
+        TC.Start()
+    End Sub
+
+    Private Sub Serve(ar As IAsyncResult)
+        Dim ctx As HttpListenerContext
+        Try
+            ctx = Mobotix.EndGetContext(ar)
+        Catch
+            Return
+        End Try
+        Mobotix.BeginGetContext(AddressOf Serve, Nothing)
+        If ctx.Request.Url.AbsolutePath = "/cgi-bin/image.jpg" Then
+            Threading.Interlocked.Increment(MobotixRequests)
+            Using bmp As New Bitmap(64, 48), g As Graphics = Graphics.FromImage(bmp), ms As New MemoryStream()
+                g.Clear(Color.SteelBlue)
+                bmp.Save(ms, Imaging.ImageFormat.Jpeg)
+                ctx.Response.ContentType = "image/jpeg"
+                ctx.Response.OutputStream.Write(ms.ToArray(), 0, CInt(ms.Length))
+            End Using
+        Else
+            ctx.Response.StatusCode = 404
+        End If
+        ctx.Response.Close()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+        Mobotix.Close()
+    End Sub
+End Class
+
+''' <summary>
+''' 038 TripCon cameras, snapshots and the Live Report uploads (issue 14).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class CamerasAndLiveReportTests
+    Implements IClassFixture(Of CamerasFixture)
+
+    Private ReadOnly F As CamerasFixture
+    Private ReadOnly TC As TripConHarness
+
+    Public Sub New(Fixture As CamerasFixture)
+        F = Fixture
+        TC = Fixture.TC
+    End Sub
+
+    ''' <summary>The picture source menu of the console (the picture box's context menu): its item texts.</summary>
+    Private Function SourceMenu() As List(Of String)
+        Return TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).Where(Function(i) i.Available).Select(Function(i) i.Text).ToList())
+    End Function
+
+    ''' <summary>Chooses a source from the menu and takes a snapshot now with the capture button.</summary>
+    Private Function SnapshotFrom(Source As String) As Boolean
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   Dim item As ToolStripItem = TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source)
+                   item.PerformClick()
+                   ControlTest.Click(TC.Main.clive.btn_CapturePicture, 10, 15)
+               End Sub)
+        Return TC.WaitFor(Function() TC.Main.clive.btn_TrashPicture.Enabled, 20)
+    End Function
+
+    <Fact>
+    Public Sub PictureSourceMenuListsTheCamerasAndTheClipboardScreenshot()
+        Dim items As List(Of String) = SourceMenu()
+        Assert.Contains("Webcam", items)
+        Assert.Contains("Mobotix", items)
+        ' The screenshot item shows while the clipboard holds a picture (the menu checks as it opens).
+        Dim shot As Boolean = TC.Run(Function()
+                                         ' Mono's clipboard reads the picture when asked for it: it stays undisposed.
+                                         Clipboard.SetImage(New Bitmap(8, 8))
+                                         Dim menu As ContextMenuStrip = TC.Main.clive.gbx_Picture.ContextMenuStrip
+                                         menu.Show(TC.Main, New Point(0, 0))
+                                         Dim visible As Boolean = menu.Items.Cast(Of ToolStripItem).Last().Available
+                                         menu.Close()
+                                         Return visible
+                                     End Function)
+        Assert.True(shot)
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotNowFromTheWebcamShowsOnTheConsoleAndIsDiscarded()
+        Assert.True(SnapshotFrom("Webcam"), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        ' Discarded with the trash button: the source menu is back and no snapshot is pending.
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.False(TC.Run(Function() TC.Main.clive.btn_TrashPicture.Enabled))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotNowFromTheMobotixCameraFetchesItsImageOverHttp()
+        Dim before As Integer = F.MobotixRequests
+        Assert.True(SnapshotFrom("Mobotix"), String.Join(", ", TC.Seen))
+        Assert.True(F.MobotixRequests > before)
+        Assert.Equal(64, TC.Run(Function() TC.Main.clive.pic_Image.Image.Width))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+    End Sub
+
+    ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
+    <Fact>
+    Public Sub LiveReportConfigKeepsTheLiveReportGate()
+        Assert.False(TC.Run(Function() TripCon.m_Tools.lic.AllowLivereport))
+        TC.Answer(Sub(f As Form)
+                      TripConHarness.Press("btn_ConfigureFTPServer")(f)
+                      f.DialogResult = DialogResult.Cancel
+                  End Sub, TripConHarness.Close(DialogResult.OK))
+        TC.Click("btn_ConfigLivereport")
+        Assert.Contains(TC.Seen, Function(s) s.StartsWith("frm_LiveReportConfig"))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.LicenceDoesNotAllowLiveReport), TC.Seen.Last())
+        Assert.DoesNotContain(TC.Seen, Function(s) s.StartsWith("frm_LiveReportCustomFTP"))
+    End Sub
+
+    ''' <summary>Runs a command and waits for it.</summary>
+    Private Shared Sub Shell(File As String, Args As String)
+        Using p As Process = Process.Start(New ProcessStartInfo(File, Args) With {.UseShellExecute = False, .RedirectStandardError = True})
+            p.StandardError.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The custom FTP target's dialog, as the Live Report settings open it: its test against an FTPS peer on
+    ''' 127.0.0.1 (port 21; its own certificate trusted) writes and removes the lock file; OK keeps the
+    ''' address, and the upload queue's thread sends a queued entry there; a wrong address fails the test.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomFtpTargetIsTestedAndUploadedToOnAnFtpsServerAndAWrongAddressFails()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "tcftp-" & Guid.NewGuid().ToString("N"))
+        Dim root As String = Path.Combine(dir, "root")
+        Directory.CreateDirectory(root)
+        Dim key As String = Path.Combine(dir, "key.pem"), crt As String = Path.Combine(dir, "cert.pem")
+        Shell("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=127.0.0.1 -addext subjectAltName=IP:127.0.0.1 -keyout {0} -out {1}", key, crt))
+        File.AppendAllText(key, File.ReadAllText(crt))
+        Dim cert As New X509Certificate2(crt)
+        ' TripCon's own certificate check stays; it trusts the test's own certificate as well (no store to add it to here).
+        Dim check As Security.RemoteCertificateValidationCallback = ServicePointManager.ServerCertificateValidationCallback
+        ServicePointManager.ServerCertificateValidationCallback = Function(s, c, chain, errors) c.GetCertHashString() = cert.Thumbprint OrElse check(s, c, chain, errors)
+        Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format("{0} {1} 21 {2}",
+            Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ftps_server.py"), root, key)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        server.BeginErrorReadLine()
+        Try
+            For i As Integer = 1 To 50
+                Try
+                    Using c As New TcpClient("127.0.0.1", 21)
+                    End Using
+                    Exit For
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim fill As Func(Of String, Action(Of Form)) =
+                Function(address) Sub(f As Form)
+                                      Dim frm As TripCon.frm_LiveReportCustomFTP = CType(f, TripCon.frm_LiveReportCustomFTP)
+                                      With frm.Uc_AskForFTPInformation1
+                                          .chk_Anonymous.Checked = False
+                                          .edt_IPAddress.Text = address
+                                          .edt_Username.Text = "tripcon"
+                                          .edt_Password.Text = "secret"
+                                          .rb_PassiveMode.Checked = True
+                                      End With
+                                      If address = "127.0.0.1" Then
+                                          frm.btn_OK.PerformClick()
+                                      Else
+                                          frm.btn_TestFTP.PerformClick()
+                                          f.DialogResult = DialogResult.Cancel
+                                      End If
+                                  End Sub
+            Dim result As DialogResult
+            TC.Answer(fill("127.0.0.1"))
+            TC.Run(Sub()
+                       Using frm As New TripCon.frm_LiveReportCustomFTP
+                           result = frm.ShowDialog()
+                       End Using
+                   End Sub)
+            Assert.True(DialogResult.OK = result, String.Join(" ;; ", TC.Seen.Skip(1)))
+            Assert.Empty(TC.Unanswered)
+            Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
+            Assert.Empty(Directory.GetFiles(root))
+
+            ' The upload queue's thread sends a queued entry's files to the custom FTP target under its lock file.
+            Dim upload As String = Path.Combine(dir, "entry.xml")
+            File.WriteAllText(upload, "<entry/>")
+            Dim job As New TripCon.th_AutoUpload.TAutoupload(1, Now, "Event", "Text", TripCon.th_AutoUpload.eUploadTarget.CustomFTP)
+            job.AddFile(upload)
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.SendToCustomFTP = True
+                       TripCon.th_AutoUpload.Add(job)
+                   End Sub)
+            Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+            Assert.Equal("<entry/>", File.ReadAllText(Path.Combine(root, "entry.xml")))
+            Assert.False(File.Exists(Path.Combine(root, "lock")))
+
+            ' The harmless mistake: an address where no server answers.
+            Dim seen As Integer = TC.Seen.Count
+            TC.Answer(fill("127.0.0.2"), TripConHarness.Close(DialogResult.OK), TripConHarness.Close(DialogResult.OK))
+            TC.Run(Sub()
+                       Using frm As New TripCon.frm_LiveReportCustomFTP
+                           result = frm.ShowDialog()
+                       End Using
+                   End Sub)
+            Assert.Equal(DialogResult.Cancel, result)
+            Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_LiveReportCustomFTP_TestFailed_Text), TC.Seen.Last())
+            Assert.Equal(3, TC.Seen.Count - seen)
+            Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
+        Finally
+            server.Kill()
+            server.WaitForExit()
+            ServicePointManager.ServerCertificateValidationCallback = check
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+End Class
