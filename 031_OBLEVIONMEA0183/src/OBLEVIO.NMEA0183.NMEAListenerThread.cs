@@ -435,7 +435,7 @@ namespace OBLEVIO.NMEA0183
 			try
 			{
 				AbstractNMEAData data = parse(type, sentence);
-				if (this.DataProcessed != null)
+				if (data != null && this.DataProcessed != null)
 				{
 					this.DataProcessed(this, new NMEAListenerEventArgs(type, data));
 				}
@@ -595,9 +595,8 @@ namespace OBLEVIO.NMEA0183
 					return new TPINMIS(sentence);
 				case eNMEADataType.VDM:
 					{
-						AIVDM d = new AIVDM(sentence);
-						_connection.AIVDM.add(d);
-						return d;
+						// A fragment is handed on once its message is whole, as the merged sentence.
+						return _connection.AIVDM.add(new AIVDM(sentence));
 					}
 				case eNMEADataType.VDO:
 					{

@@ -172,3 +172,9 @@ void *FindWindowExA(void *parent, void *childAfter, const char *className, const
 {
     return FindWindowEx(parent, childAfter, className, windowName);
 }
+
+/* There are no GDI device contexts to draw in: selecting a font into one gives no previous object
+   and deleting succeeds. A path is shown as it is (no ellipsis fitted to a width). */
+void *SelectObject(void *hdc, void *obj) { return 0; }
+int DeleteObject(void *obj) { return 1; }
+int PathCompactPath(void *hdc, char *path, int width) { return 1; }
