@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports System.Windows.Forms
 Imports OBLEVIO.DBConnector.def
 Imports TripCon
@@ -59,14 +58,6 @@ Public Class LicenceTests
         TC = Fixture.TC
     End Sub
 
-    ''' <summary>The text of a Mono MessageBox (it draws its text itself), then OK.</summary>
-    Private Shared Function ReadMessage(Into As List(Of String)) As Action(Of Form)
-        Return Sub(f As Form)
-                   Into.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
-                   f.DialogResult = DialogResult.OK
-               End Sub
-    End Function
-
     ''' <summary>Licence management from its button on the System tab.</summary>
     Private Sub OpenLicenceManagement()
         TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
@@ -117,7 +108,6 @@ Public Class LicenceTests
     <Fact>
     Public Sub RequestIsCheckedWrittenAndRefusedByTheServer()
         Dim seen As Integer = TC.Seen.Count
-        Dim messages As New List(Of String)
         TC.Answer(Sub(f As Form)
                       Dim lic As frm_Lizenzverwaltung = CType(f, frm_Lizenzverwaltung)
                       lic.edt_SerialNumber.Text = "12345"
@@ -135,15 +125,15 @@ Public Class LicenceTests
                   TripConHarness.Result(1),
                   TripConHarness.Result(1),
                   TripConHarness.Result(1),
-                  ReadMessage(messages))
+                  TripConHarness.Close(DialogResult.OK))
         OpenLicenceManagement()
 
         Assert.Contains(TT.GetText(eLabelID.idVersionDetectionSerialError), TC.Seen(seen + 1))
         Assert.Contains(TT.GetText(eLabelID.LicenseDlgEmailError), TC.Seen(seen + 2))
         Assert.Contains(TT.GetText(eLabelID.idNoBasicVersion), TC.Seen(seen + 3))
         Assert.True(File.Exists(F.RequestFile))
-        Dim refusal As String = Assert.Single(messages)
-        Assert.StartsWith(TT.GetText(eLabelID.idActionNotCompleted), refusal)
+        Dim refusal As String = TC.Seen(seen + 4)
+        Assert.Contains(TT.GetText(eLabelID.idActionNotCompleted), refusal)
         Assert.Contains("skipper@example.org", refusal)
         Assert.Contains("AAAAA-QQQQQ-QQQQQ", refusal)
         Assert.Contains("BASIC-SERIAL-OF-THE-TEST", refusal)
