@@ -47,6 +47,8 @@ Public Class frm_TripStart
         pnl_Crew.Controls.Remove(CType(JobInfo, Control))
         e.Cancel = True
         Me.Hide()
+        ' Mono enables the forms a modal dialog disabled only when it is closed, not when it is hidden.
+        Owner.Enabled = True
     End Sub
 
     Private Sub frmStartTrip_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
