@@ -96,6 +96,8 @@ Public Class frmPersons
         ' constructor's setup runs once.
         e.Cancel = True
         Me.Hide()
+        ' Mono enables the forms a modal dialog disabled only when it is closed, not when it is hidden.
+        If Owner IsNot Nothing Then Owner.Enabled = True
     End Sub
 
     Private Sub frmPersons_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

@@ -1885,7 +1885,8 @@ Public Class frm_LogNachtrag
 					_template.SetAllRecordTypeManual()
 				End If
 				_template.Status = def.eStatus.Dienst
-				Dim _LogDZ As Date = console.TripDZ
+				' The console shows the time in the program's time zone; the bounds and the entry are UTC.
+				Dim _LogDZ As Date = TimeZoneInfo.ConvertTimeToUtc(console.TripDZ, OBLEVIO.DBConnector.converter.defaultTimeZone)
 				' Both bounds are inclusive. An entry exactly at _MinDZ or _MaxDZ is accepted.
 				If _LogDZ >= _MinDZ And _LogDZ <= _MaxDZ Then
 					_template.TripDZ = _LogDZ

@@ -1,0 +1,345 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports OBLEVIO.DBConnector.def
+Imports Xunit
+
+''' <summary>One TripCon start for the trip and log entry tests: a sailing ship with two sails and an engine and two persons are stored first, through 028's connectors as TripCon wraps them.</summary>
+Public Class TripsAndLogFixture
+    Implements IDisposable
+
+    Public ReadOnly TC As New TripConHarness()
+
+    Public Sub New()
+        TC.Start()
+        TC.Run(Sub()
+                   Dim ship As New DC_Ship With {.ShipName = "Albatros", .Number = "GER 1", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Segelschiff}
+                   ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = TripCon.db.DK_Engine.GetListeEngine()(0)})
+                   TripCon.db.DK_Ships.Insert(ship)
+                   ' The first two sails of the catalogue: one with roller reefing, one without reefing.
+                   For Each sail In TripCon.db.DK_Sails.GetListeSegel().Take(2)
+                       TripCon.db.DK_ShipSails.Insert(New DV_ShipSail With {.ShipID = ship.ID, .Active = eActive.Active, .SailNameReduced = sail})
+                   Next
+                   For Each n As String In {"Anna", "Ben"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.FirstName = n, .LastName = "Kaul", .Active = eActive.Active, .Birthday = New Date(1980, 1, 1)}, False)
+                   Next
+                   TripCon.db.Commit()
+               End Sub)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+    End Sub
+End Class
+
+''' <summary>Issue 9: trips and log entries from TripCon's main window, through frmMain and the dialogs it opens.</summary>
+<Collection("CommonAppData")>
+Public Class TripsAndLogTests
+    Implements IClassFixture(Of TripsAndLogFixture)
+
+    Private ReadOnly TC As TripConHarness
+    Private ReadOnly Live As TripconConsole.uc_Console
+    Private ReadOnly View As TripconConsole.uc_Console
+
+    Public Sub New(f As TripsAndLogFixture)
+        TC = f.TC
+        Live = TC.Find(Of TripconConsole.uc_Console)("clive")
+        View = TC.Find(Of TripconConsole.uc_Console)("ViewConsole")
+        TC.Seen.Clear()
+        TC.Unanswered.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub StartsATripWithItsCrewAndEndsIt()
+        EnsureClosed()
+        StartTrip("Kiel", "Laboe")
+
+        Dim trip As DV_Trip = TC.Run(Function() TripCon.db.DK_Trips.GetTrip(OpenTrip()))
+        Assert.Equal("Kiel", trip.FromLocation)
+        Assert.Equal("Albatros", trip.Ship.ShipName)
+        Assert.Equal("Anna", trip.Skipper.FirstName)
+        Assert.Equal(2, TC.Run(Function() TripCon.db.DK_Crew.GetListeCrew(trip.ID).Count))
+        ' The main window is usable again once the start dialog is gone.
+        Assert.True(TC.Run(Function() TC.Main.TripIsOpen AndAlso TC.Main.Enabled))
+        Assert.Equal(2, TC.Run(Function() Live.lst_LivePersons.Items.Count))
+
+        ' the crew during the trip
+        TC.Answer(TripConHarness.Close(DialogResult.Cancel))
+        TC.Run(Sub() Press(Live.btn_CrewButton))
+        Assert.StartsWith("frm_CrewInfo", TC.Seen.Last())
+
+        TC.Answer(Sub(f As Form)
+                      Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
+                      c.edt_Zielort.Text = "Heiligenhafen"
+                      c.btn_EndTrip.PerformClick()
+                  End Sub)
+        TC.Run(Sub() Press(Live.btn_TripButton))
+
+        Assert.Equal(0, OpenTrip())
+        Assert.False(TC.Run(Function() TC.Main.TripIsOpen))
+        Assert.True(TC.Run(Function() TC.Main.Enabled))
+        Assert.Equal("Heiligenhafen", TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip.ID).ToLocation))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub WritesALogEntryFromTheConsoleWithItsValuesAndPicture()
+        EnsureOpen()
+        Dim trip As Integer = OpenTrip()
+        Dim before As Integer = Logs(trip).Count
+        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests.jpg")
+        Using b As New Drawing.Bitmap(8, 8)
+            b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+
+        ' the picture source menu: a picture file
+        TC.Answer(PickFile(jpg))
+        TC.Run(Sub() Live.gbx_Picture.ContextMenuStrip.Items(1).PerformClick())
+        TC.Run(Sub()
+                   Live.ILSpeed.Value = 5.5
+                   Live.ILLatitude.Value = 54.3
+                   Live.ILLongitude.Value = 10.15
+                   Live.Comment = "Reff ins Gross"
+                   Live.lst_Clouds.SelectedIndex = 1
+                   ' the sail without reefing is set, the engine runs; the roller reefed sail has its bar
+                   Dim antrieb As Control = Live.gbx_Antrieb.Controls.OfType(Of TripCon.Classes.LSSegel)().Single()
+                   Assert.Single(antrieb.Controls.OfType(Of OBLEVIO.fbProgressBar)())
+                   Dim combos As List(Of ComboBox) = antrieb.Controls.OfType(Of ComboBox)().ToList()
+                   combos(0).SelectedIndex = 0
+                   combos(1).SelectedIndex = 1
+                   Live.lst_LivePersons.SelectedIndex = 1
+                   Press(Live.btn_LiveWriteLogentry)
+               End Sub)
+
+        Dim l As DV_Log = Logs(trip).Last()
+        Assert.Equal(before + 1, Logs(trip).Count)
+        Assert.Equal(5.5, l.GroundSpeed.Value)
+        Assert.Equal(54.3, l.Position.Latitude)
+        Assert.Equal("Ben", l.LogWriter.FirstName)
+        Assert.True(l.Clouds.ID > 0)
+        TC.Run(Sub()
+                   Assert.Equal("Reff ins Gross", TripCon.db.DK_Comment.GetComment(l.ID).Comment)
+                   Assert.Equal({0, 100}, TripCon.db.DK_SetSails.GetListeSails(l.ID).Select(Function(s) s.SailPosPercent).OrderBy(Function(p) p).ToArray())
+                   Assert.Equal(eMotorStatus.Motor, TripCon.db.DK_EngineState.GetListeEngines(l.ID).Single().Power)
+                   Assert.Single(TripCon.db.DK_BinDat.GetListePictures(l.ID))
+               End Sub)
+        Tab("tab_Eintragungen")
+        Assert.Equal(before + 1, TC.Run(Function() View.Logentries.Count))
+        Tab("tab_Console")
+
+        ' Ctrl+S writes another entry; a second one inside the event dead time is ignored.
+        CtrlS()
+        CtrlS()
+        Assert.Equal(before + 2, Logs(trip).Count)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub BrowsesEditsAndDeletesEntriesInTheEntriesTab()
+        EnsureOpen()
+        Dim trip As Integer = OpenTrip()
+        For Each c As String In {"eins", "zwei", "drei"}
+            TC.Run(Sub()
+                       Live.Comment = c
+                       Press(Live.btn_LiveWriteLogentry)
+                   End Sub)
+        Next
+        Dim count As Integer = Logs(trip).Count
+        Tab("tab_Eintragungen")
+        TC.Run(Sub()
+                   Assert.Equal(count, View.Logentries.Count)
+                   Press(View.btnFirst)
+                   Assert.Equal(0, View.LogentryIndex)
+                   Press(View.btnNext)
+                   Assert.Equal(1, View.LogentryIndex)
+                   Press(View.btnLast)
+                   Assert.Equal(count - 1, View.LogentryIndex)
+                   Press(View.btnPrev)
+                   Assert.Equal(count - 2, View.LogentryIndex)
+                   Press(View.btnLast)
+                   ' the view menus of the units: each checks the one chosen
+                   For Each g As Control In {View.gbx_Speed, View.gbx_Wind, View.gbx_Wassertiefe, View.gbx_Course}
+                       Dim last As ToolStripMenuItem = g.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().Last()
+                       last.PerformClick()
+                       Assert.True(last.Checked, g.Name)
+                   Next
+               End Sub)
+
+        ' edit the last entry
+        TC.Answer(Sub(f As Form)
+                      Dim con As TripconConsole.uc_Console = CType(f.Controls.Find("console", True)(0), TripconConsole.uc_Console)
+                      Assert.Equal("drei", TripCon.db.DK_Comment.GetComment(Logs(trip).Last().ID).Comment)
+                      con.Comment = "drei, berichtigt"
+                      Press(con.btn_EditWriteLogentry)
+                      If f.Visible Then f.Close()
+                  End Sub)
+        TC.Run(Sub() Press(View.btn_EditLogEntry))
+        Assert.StartsWith("frm_LogNachtrag", TC.Seen.Last())
+        Assert.Equal("drei, berichtigt", TC.Run(Function() TripCon.db.DK_Comment.GetComment(Logs(trip).Last().ID).Comment))
+
+        ' the crew of the entry, in view style
+        TC.Answer(TripConHarness.Close(DialogResult.Cancel))
+        TC.Run(Sub() Press(View.btn_CrewButton))
+        Assert.StartsWith("frm_CrewInfo", TC.Seen.Last())
+
+        ' delete it
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub() Press(View.btn_DeleteLogEntry))
+        Assert.Equal(count - 1, Logs(trip).Count)
+        Assert.Equal(count - 1, TC.Run(Function() View.Logentries.Count))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub AddsAPastTripFindsItByPeriodAndDeletesIt()
+        EnsureClosed()
+        Dim day As Date = Date.Today.AddDays(-3)
+        TC.Answer(Sub(f As Form)
+                      Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
+                      t.edt_Startort.Text = "Eckernförde"
+                      t.edt_Zielort.Text = "Schleimünde"
+                      t.dtp_StartDate.Value = day : t.dtp_StartTime.Value = day.AddHours(9)
+                      t.dtp_ZielDate.Value = day : t.dtp_ZielTime.Value = day.AddHours(15)
+                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                      radios(0).PerformClick()
+                      radios(1).PerformClick()
+                      t.btn_SaveTrip.PerformClick()
+                      t.Close()
+                  End Sub)
+        Tab("tab_Auswertung")
+        TC.Run(Sub() TC.Main.it_AddTrip.PerformClick())
+
+        ' search by period
+        Dim trips As ListView = TC.Find(Of ListView)("lv_FoundTrips")
+        Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+        TC.Run(Sub()
+                   TC.Find(Of DateTimePicker)("dtp_From").Value = day.AddDays(-1)
+                   TC.Find(Of DateTimePicker)("dtp_To").Value = day.AddDays(1)
+                   Press(TC.Find(Of Button)("btn_SearchTrips"))
+               End Sub)
+        Dim found As ListViewItem = TC.Run(Function() trips.Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, DV_TripDetails).FromLocation = "Eckernförde"))
+        Dim trip As Integer = CType(found.Tag, DV_TripDetails).ID
+        TC.Run(Sub()
+                   trips.SelectedItems.Clear()
+                   found.Selected = True
+               End Sub)
+        ' the trip's own first entry is there
+        Assert.Equal(1, TC.Run(Function() entries.Items.Count))
+
+        ' without a chosen entry, a trip that has entries gets no entry without a model
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   entries.SelectedItems.Clear()
+                   TC.Main.it_AddLogAfter.PerformClick()
+               End Sub)
+        Assert.Equal("DialogBox | frmMain 0138", TC.Seen.Last())
+
+        ' view the trip
+        TC.Answer(TripConHarness.Close(DialogResult.Cancel))
+        TC.Run(Sub() TC.Main.it_ViewEditTrip.PerformClick())
+        Assert.StartsWith("frm_TripViewAddEdit", TC.Seen.Last())
+
+        ' delete it with the Delete key
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   trips.Focus()
+                   KeyDown(Keys.Delete)
+               End Sub)
+        Assert.DoesNotContain(TC.Run(Function() trips.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DV_TripDetails).ID).ToList()), Function(id) id = trip)
+        Assert.Equal(0, TC.Run(Function() CInt(TripCon.db.DK_Trips.GetTrip(trip).Active)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub RefusesASecondTripAndActionsThatNeedAClosedTrip()
+        EnsureOpen()
+        Dim trips As Integer = TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count)
+        TC.Seen.Clear()
+        TC.Answer(TripConHarness.Result(1), TripConHarness.Result(1))
+        TC.Run(Sub() TC.Main.it_AddTrip.PerformClick())
+        Tab("tab_Configuration")
+        Assert.False(TC.Run(Function() TC.Main.btn_DBCreateInitial.Enabled OrElse TC.Main.btn_DBCreateStamm.Enabled))
+        TC.Run(Sub() Press(TC.Main.btn_RestoreFromBackup))
+        Assert.Equal({"DialogBox | Dialog TripOpenEdit", "DialogBox | CloseTripBeforeAction"}, TC.Seen.Select(Function(s) s.Replace("_", " ")).ToArray())
+        Assert.True(TC.Run(Function() TC.Main.TripIsOpen))
+        Assert.Equal(trips, TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count))
+    End Sub
+
+#Region "steps"
+    Private Function OpenTrip() As Integer
+        Return TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
+    End Function
+
+    Private Function Logs(trip As Integer) As List(Of DV_Log)
+        Return TC.Run(Function() TripCon.db.DK_Log.GetListeLog(trip).OrderBy(Function(l) l.TripDZ).ToList())
+    End Function
+
+    ''' <summary>The console's trip button, answering frm_TripStart: places, the first person skipper, the second helmsman.</summary>
+    Private Sub StartTrip(From As String, [To] As String)
+        Tab("tab_Console")
+        TC.Answer(Sub(f As Form)
+                      Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                      s.edt_Startort.Text = From
+                      s.edt_Zielort.Text = [To]
+                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                      radios(0).PerformClick()
+                      radios(3).PerformClick()
+                      s.btn_StartTrip.PerformClick()
+                  End Sub)
+        TC.Run(Sub() Press(Live.btn_TripButton))
+    End Sub
+
+    Private Sub EnsureOpen()
+        If Not TC.Run(Function() TC.Main.TripIsOpen) Then StartTrip("Kiel", "Laboe")
+        Tab("tab_Console")
+    End Sub
+
+    Private Sub EnsureClosed()
+        If Not TC.Run(Function() TC.Main.TripIsOpen) Then Return
+        Tab("tab_Console")
+        TC.Answer(Sub(f As Form)
+                      Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
+                      c.edt_Zielort.Text = "Laboe"
+                      c.btn_EndTrip.PerformClick()
+                  End Sub)
+        TC.Run(Sub() Press(Live.btn_TripButton))
+        TC.Seen.Clear()
+    End Sub
+
+    Private Sub Tab(Name As String)
+        TC.Run(Sub() TC.Find(Of TabControl)("TabControl1").SelectedTab = TC.Find(Of TabPage)(Name))
+    End Sub
+
+    Private Sub CtrlS()
+        TC.Run(Sub() KeyDown(Keys.Control Or Keys.S))
+    End Sub
+
+    ''' <summary>A key pressed in frmMain (it previews its keys).</summary>
+    Private Sub KeyDown(k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TC.Main, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>A click as a user gives it, on a control that is shown and enabled (an OfficeButton is pressed with the mouse).</summary>
+    Private Shared Sub Press(c As Control)
+        Assert.True(c.Visible AndAlso c.Enabled, c.Name & " can't be clicked")
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        If TypeOf c Is OBLEVIO.OfficeButton Then
+            Dim m As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(c, {m})
+            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(c, {m})
+        Else
+            GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>Mono's open file dialog: the file name typed into its box, then its Open button.</summary>
+    Private Shared Function PickFile(Name As String) As Action(Of Form)
+        Return Sub(f As Form)
+                   Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+                   Dim dialog As FileDialog = CType(f.GetType().GetField("owner", flags).GetValue(f), FileDialog)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = Name
+                   CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+               End Sub
+    End Function
+#End Region
+
+End Class
