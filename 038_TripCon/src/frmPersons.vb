@@ -98,8 +98,6 @@ Public Class frmPersons
         ' are enabled again.
         e.Cancel = Not Modal
         Me.Hide()
-        ' Mono enables the forms a modal dialog disabled only when it is closed, not when it is hidden.
-        If Owner IsNot Nothing Then Owner.Enabled = True
     End Sub
 
     Private Sub frmPersons_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
