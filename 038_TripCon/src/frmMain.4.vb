@@ -325,13 +325,26 @@ Partial Public Class frmMain
     End Sub
 
     Sub Handle_JsonConnectionClosed(sender As Object, e As EventArgs)
-        ' Requires m_Tools.SelectedMFD to be set. One synchronous reconnect attempt is made, with
-        ' no retry after a failure.
+        ' Requires m_Tools.SelectedMFD to be set. One synchronous reconnect attempt is made; after a
+        ' failure tmrGoFreeReconnect tries again in the background.
         m_Tools.LogInfo(String.Format("Die Verbindung {0}:{1} wurde getrennt. Versuche reconnect ...", m_Tools.SelectedMFD.IP, m_Tools.SelectedMFD.getPort(eService.Json)), m_Tools.eLogInfoType.info, 0)
         If (m_Tools.SelectedMFD.openJsonConnection) Then
             m_Tools.LogInfo("   ... die Verbindung wurde wiederhergestellt.", m_Tools.eLogInfoType.info, 0)
         Else
             m_Tools.LogInfo("   ... die Verbindung konnte nicht wiederhergestellt werden.", m_Tools.eLogInfoType.error, 0)
+            BeginInvoke(New MethodInvoker(AddressOf tmrGoFreeReconnect.Start))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Connects the selected plotter anew each interval until its websocket is open again.
+    ''' </summary>
+    Private Sub tmrGoFreeReconnect_Tick(sender As Object, e As EventArgs) Handles tmrGoFreeReconnect.Tick
+        If m_Tools.SelectedMFD Is Nothing OrElse m_Tools.SelectedMFD.isJsonOpened Then
+            tmrGoFreeReconnect.Stop()
+        Else
+            m_Tools.DisconnectMFD()
+            m_Tools.GoFreeReconnect()
         End If
     End Sub
 
@@ -677,13 +690,12 @@ Partial Public Class frmMain
         If LabelID > 0 Then
             ' The displayed depth is converted from the currently checked reference to the new
             ' one. The checkmarks must therefore change only after the arithmetic. With no depth
-            ' value, neither the checkmarks nor the caption change, but the choice is still saved.
+            ' value the arithmetic keeps Nothing, and the choice still applies and is saved.
             Dim Tiefe As System.Nullable(Of Double) = clive.ILWassertiefe.Value
-            If Tiefe.HasValue Then
                 Select Case LabelID
                     Case eLabelID.Depth_Keel
                         If it_WTSurface.Checked Then
-                            Tiefe = CalcWaterDepth.Tiefgang
+                            Tiefe = Tiefe - CalcWaterDepth.Tiefgang
                         ElseIf it_WTTransducer.Checked Then
                             ' Example with Tiefgang 2.0 and EinbautiefeSensor 0.5: a transducer
                             ' reading of 10.0 becomes 10.0 - 1.5 = 8.5 below the keel.
@@ -721,7 +733,6 @@ Partial Public Class frmMain
                         it_WTKeel.Checked = False
                         it_WTSurface.Checked = False
                 End Select
-            End If
             ' Choosing the reference that is already checked matches no branch, so the value is
             ' written back unchanged.
             clive.ILWassertiefe.Value = Tiefe
