@@ -112,13 +112,6 @@ Public Class ReportsAndExportsTests
                End Sub)
     End Sub
 
-    ''' <summary>Clicks a button of the main window without waiting, so the dialogs it opens can stay open while the test waits.</summary>
-    Private Sub ClickLater(tab As TabPage, name As String)
-        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = tab)
-        Dim b As Button = TC.Find(Of Button)(name)
-        TC.Main.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
-    End Sub
-
     ''' <summary>Waits until TripCon's wait window (frm_CreateReport) is gone; returns the files the report wrote (put aside).</summary>
     Private Function WaitForReport(folder As String, pattern As String) As String()
         Dim waiting As Func(Of Boolean) = Function() TC.Run(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = "frm_CreateReport"))
@@ -242,11 +235,17 @@ Public Class ReportsAndExportsTests
                       p.lst_Ship.SelectedIndex = 0
                       p.lst_Skipper.SelectedIndex = 0
                       p.btn_CreateReport.PerformClick()
+                      ' the persons stay open while the report is made
+                      Dim sw As Stopwatch = Stopwatch.StartNew()
+                      Do While Application.OpenForms.Cast(Of Form).Any(Function(x) x.Name = "frm_CreateReport") AndAlso sw.Elapsed.TotalMinutes < 3
+                          Application.DoEvents()
+                          Threading.Thread.Sleep(50)
+                      Loop
+                      p.Close()
                   End Sub)
-        ClickLater(TC.Main.tab_Configuration, "btn_EdtPersons")
+        TC.Click("btn_EdtPersons")
         Dim t As String = Pdf(WaitForReport(fx.Temp, "CrewReport_*.pdf")(0))
         Assert.Contains("Hansen", t)
-        TC.Run(Sub() Application.OpenForms.OfType(Of TripCon.frmPersons).Single().Close())
         Assert.Empty(TC.Unanswered)
     End Sub
 
