@@ -196,7 +196,7 @@ Public Class ExInstAppFormTests
     Private ReadOnly HadManufacturer As Boolean
 
     <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(argc As Integer, argv() As String) As Integer
+    Friend Shared Function mono_runtime_set_main_args(argc As Integer, argv() As String) As Integer
     End Function
 
     Public Sub New()

@@ -44,7 +44,10 @@ Public Class ReportsAndExportsFixture
         Environment.SetEnvironmentVariable("TMPDIR", Temp)
         ' The report programs run in TripCon's zone (W. Europe), as on the machines TripCon runs on.
         Environment.SetEnvironmentVariable("TZ", "Europe/Berlin")
-        mono_runtime_set_main_args(1, {Path.Combine(ExInstAppTests.Bin, "TripCon.exe")})
+        ' TripCon finds the report programs beside itself (AppPath: Application.StartupPath, the folder of
+        ' the program the process was started as). In the test process that is the test host's folder, so
+        ' Mono's command line is set to TripCon's program file, as when TripCon is started from bin/.
+        ExInstAppFormTests.mono_runtime_set_main_args(1, {Path.Combine(ExInstAppTests.Bin, "TripCon.exe")})
         TC.Start()
         Search(Data.From1.AddDays(-1))
     End Sub
@@ -59,18 +62,9 @@ Public Class ReportsAndExportsFixture
         TC.Click("btn_SearchTrips")
     End Sub
 
-    ''' <summary>
-    ''' TripCon finds the report programs beside itself (AppPath: Application.StartupPath, the folder of
-    ''' the program the process was started as). In the test process that is the test host's folder, so
-    ''' Mono's command line is set to TripCon's program file, as when TripCon is started from bin/.
-    ''' </summary>
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(argc As Integer, argv As String()) As Integer
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
         TC.Dispose()
-        mono_runtime_set_main_args(OldArgs.Length, OldArgs)
+        ExInstAppFormTests.mono_runtime_set_main_args(OldArgs.Length, OldArgs)
         Environment.SetEnvironmentVariable("TMPDIR", OldTemp)
         Environment.SetEnvironmentVariable("TZ", OldZone)
         Data.Dispose()
