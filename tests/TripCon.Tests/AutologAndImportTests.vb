@@ -17,7 +17,7 @@ Public Class TripFixture
     Public ReadOnly Trip As DV_Trip
     Public ReadOnly OpenTrip As DV_Trip
     Public ReadOnly Port As Integer = NMEAFixture.FreeUdpPort()
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "AutologAndImportTests")
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "AutologAndImportTests-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
         Directory.CreateDirectory(Folder)
@@ -47,10 +47,17 @@ Public Class TripFixture
 
     ''' <summary>Sends the sentences to the UDP source until the condition, read on TripCon's thread, holds.</summary>
     Public Function SendUntil(Sentences As IEnumerable(Of String), Condition As Func(Of Boolean)) As Boolean
-        Dim data As Byte() = Text.Encoding.ASCII.GetBytes(String.Join(vbCrLf, Sentences) & vbCrLf)
+        Return SendUntil(Function(i) Sentences, Condition)
+    End Function
+
+    ''' <summary>Sends the i-th sentences (i counting from 0) until the condition, read on TripCon's thread, holds.</summary>
+    Public Function SendUntil(Sentences As Func(Of Integer, IEnumerable(Of String)), Condition As Func(Of Boolean)) As Boolean
         Using u As New Net.Sockets.UdpClient()
-            Dim until As Date = Now.AddSeconds(20)
+            Dim until As Date = Now.AddSeconds(30)
+            Dim i As Integer = 0
             While Now < until
+                Dim data As Byte() = Text.Encoding.ASCII.GetBytes(String.Join(vbCrLf, Sentences(i)) & vbCrLf)
+                i += 1
                 u.Send(data, data.Length, New Net.IPEndPoint(Net.IPAddress.Loopback, Port))
                 Threading.Thread.Sleep(300)
                 If TC.Run(Condition) Then Return True
@@ -138,11 +145,124 @@ Public Class AutologAndImportTests
         Assert.Contains(TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID.LID_ImportNoValidData)), TC.Seen.Last())
     End Sub
 
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence (autolog,
+    ''' NMEA, multimedia allowed), and puts the state back.
+    ''' </summary>
+    Private Shared Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
+    End Sub
+
+    ''' <summary>A field left as the user leaves it (its Leave event).</summary>
+    Private Shared Sub LeaveField(c As Control)
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Instruments(Speed As Double, Course As Integer, Lat As String, WaterSpeed As Double, Depth As Double) As String()
+        Dim ci = Globalization.CultureInfo.InvariantCulture
+        Return {NMEAFixture.Sentence(String.Format(ci, "GPRMC,{0:HHmmss},A,{1},N,01015.000,E,{2:0.0},{3:0.0},{0:ddMMyy},,,A", Date.UtcNow, Lat, Speed, Course)),
+                NMEAFixture.Sentence(String.Format(ci, "VWVHW,,T,,M,{0:0.0},N,,K", WaterSpeed)),
+                NMEAFixture.Sentence(String.Format(ci, "SDDBT,,f,{0:0.0},M,,F", Depth))}
+    End Function
+
+    <Fact>
+    Public Sub AutologTabIsGoneUnlicensedAndEachTriggerWritesAnAutologEntry()
+        Dim m = TC.Main
+        Assert.False(TC.Run(Function() m.TabControl1.TabPages.Contains(m.tab_Autolog)))
+        Dim entries As Func(Of List(Of DV_Log)) = Function() TripCon.db.DK_Log.GetListeLog(F.OpenTrip.ID)
+        Dim entryOf As Func(Of eLogEvent, Func(Of Boolean)) = Function(ev) Function() entries().Any(Function(l) l.LogEvent IsNot Nothing AndAlso l.LogEvent.LabelID = CType(ev, eLabelID))
+        Dim modFactor As Integer = TC.Run(Function() TripCon.m_Tools.LogCalcGPSModFaktor)
+        Licensed(Sub()
+                     ' the tab as a licensed start loads it
+                     TC.Run(Sub()
+                                m.TabControl1.TabPages.Add(m.tab_Autolog)
+                                m.GetType().GetMethod("InitAutoLog", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m, Nothing)
+                                m.TabControl1.SelectedTab = m.tab_Autolog
+                                ' the distance counted on every tick (the setting at its lowest)
+                                TripCon.m_Tools.LogCalcGPSModFaktor = 1
+                            End Sub)
+                     Assert.True(F.SendUntil(Instruments(2.0, 123, "5430.000", 3.0, 20.0), Function() m.clive.ILSpeed.Value.GetValueOrDefault() = 2.0 AndAlso m.clive.ILWassertiefe.Value.GetValueOrDefault() = 20.0))
+                     TC.Run(Sub()
+                                m.edt_ALGroundSpeed.Value = 5 : LeaveField(m.edt_ALGroundSpeed) : m.chk_ALGroundSpeed.Checked = True
+                                m.edt_ALWaterSpeed.Value = 5 : LeaveField(m.edt_ALWaterSpeed) : m.chk_ALWaterSpeed.Checked = True
+                                m.lst_ALSpeedDelay.SelectedIndex = 1 : LeaveField(m.lst_ALSpeedDelay) : m.chk_ALSpeedDelay.Checked = True
+                                m.edt_ALWassertiefe.Value = 5 : LeaveField(m.edt_ALWassertiefe) : m.chk_ALWassertiefe.Checked = True
+                                m.edt_ALChangeCourse.Value = 30 : LeaveField(m.edt_ALChangeCourse) : m.chk_ALChangeCourse.Checked = True
+                                m.chk_KursMitteln.Checked = False
+                                m.edt_ALDistanz.Value = 1 : LeaveField(m.edt_ALDistanz) : m.chk_ALDistanz.Checked = True
+                                m.chk_ALRemoteFoto.Checked = True
+                                m.chk_ALInterval.Checked = False
+                                m.chk_AutoLog.Checked = True
+                            End Sub)
+                     Assert.Empty(TC.Unanswered)
+                     TC.Run(Sub()
+                                Assert.Equal(1, TripCon.db.DK_Config.GetConfig(TConfig.Autolog).I)
+                                Dim gs = TripCon.db.DK_Config.GetConfig(TConfig.ALGroundSpeed)
+                                Assert.Equal({1.0, 5.0}, {CDbl(gs.I), gs.F})
+                                Dim sd = TripCon.db.DK_Config.GetConfig(TConfig.ALSpeedDelay)
+                                Assert.Equal({1.0, 2.0}, {CDbl(sd.I), sd.F})
+                                Assert.Equal(1.0, TripCon.db.DK_Config.GetConfig(TConfig.ALDistanz).F)
+                                Assert.Equal(1, TripCon.db.DK_Config.GetConfig(TConfig.ALRemoteFoto).I)
+                            End Sub)
+
+                     ' a few seconds of steady values
+                     Dim steady As Date = Now.AddSeconds(3)
+                     F.SendUntil(Instruments(2.0, 123, "5430.000", 3.0, 20.0), Function() Now > steady)
+                     ' each limit passed in turn: ground speed up to 7 kn, down by 4 kn, water speed up to 5.2 kn,
+                     ' depth down to 4 m, course turned by 77 degrees, 1 nm sailed
+                     Assert.True(F.SendUntil(Instruments(7.0, 123, "5430.000", 3.0, 20.0), entryOf(eLogEvent.GroundSpeed)), "ground speed")
+                     Assert.True(F.SendUntil(Instruments(3.0, 123, "5430.000", 3.0, 20.0), entryOf(eLogEvent.SpeedDelay)), "speed drop")
+                     Assert.True(F.SendUntil(Instruments(3.0, 123, "5430.000", 5.2, 20.0), entryOf(eLogEvent.WaterSpeed)), "water speed")
+                     Assert.True(F.SendUntil(Instruments(3.0, 123, "5430.000", 5.2, 4.0), entryOf(eLogEvent.Wassertiefe)), "depth")
+                     Assert.True(F.SendUntil(Instruments(3.0, 200, "5430.000", 5.2, 4.0), entryOf(eLogEvent.Kurswechsel)), "course")
+                     ' (0.024 nm a send, as the plausibility check of the NMEA layer lets them, north and back)
+                     Dim sent As Integer
+                     Assert.True(F.SendUntil(Function(i)
+                                                 sent = i
+                                                 Return Instruments(3.0, 200, (5430 + 0.024 * Math.Max(0, 24 - Math.Abs(24 - i))).ToString("0.000", Globalization.CultureInfo.InvariantCulture), 5.2, 4.0)
+                                             End Function, Function() sent >= 48 AndAlso entryOf(eLogEvent.Distanz)()), "distance")
+                     Assert.All(TC.Run(entries), Sub(l) Assert.Equal("AutoLog", l.LogWriter.LastName))
+
+                     ' a remote photo: the XML of the import folder names its event, comment and picture
+                     ' (the import folder as the System tab's folder setting sets it: the default's backslashes
+                     ' don't reach the picture library under Mono)
+                     Dim dir As String = Path.Combine(F.Folder, "RemoteFoto")
+                     Directory.CreateDirectory(dir)
+                     Dim dirBefore As String = TC.Run(Function() TripCon.m_Tools.DirImportRemoteFoto)
+                     TC.Run(Sub() TripCon.m_Tools.DirImportRemoteFoto = dir & "/")
+                     Using bmp As New Drawing.Bitmap(64, 48)
+                         bmp.Save(Path.Combine(dir, "remote.jpg"), Drawing.Imaging.ImageFormat.Jpeg)
+                     End Using
+                     IO.File.WriteAllText(Path.Combine(dir, "remote.xml"), "<entry><logevent>Foto von Bord</logevent><comment>Delfine</comment><imagefile>remote.jpg</imagefile></entry>")
+                     Assert.True(F.SendUntil(Instruments(3.0, 200, "5430.000", 5.2, 4.0), Function() entries().Any(Function(l) l.LogEvent IsNot Nothing AndAlso l.LogEvent.Label = "Foto von Bord")), "remote photo")
+                     Dim photo = TC.Run(entries).First(Function(l) l.LogEvent.Label = "Foto von Bord")
+                     Assert.NotEmpty(TC.Run(Function() TripCon.db.DK_BinDat.GetListeBinDat(photo.ID)))
+                     Assert.Empty(Directory.GetFiles(dir))
+                     TC.Run(Sub() TripCon.m_Tools.DirImportRemoteFoto = dirBefore)
+                 End Sub)
+        TC.Run(Sub()
+                   m.chk_AutoLog.Checked = False
+                   m.TabControl1.TabPages.Remove(m.tab_Autolog)
+                   TripCon.m_Tools.LogCalcGPSModFaktor = modFactor
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub WritesTheTrackLogOfTheOpenTripFromTheNmeaSource()
         Assert.Equal(F.OpenTrip.ID, TC.Run(Function() TC.Main._ActiveTrip.ID))
-        Assert.True(F.SendUntil({Rmc(Date.UtcNow, "5430.000")}, Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID).Count > 0))
-        Dim point = TC.Run(Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID)(0))
+        Assert.True(F.SendUntil({Rmc(Date.UtcNow, "5430.000")}, Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID).Any(Function(p) p.Speed = 6.5)))
+        Dim point = TC.Run(Function() TripCon.db.DK_TrackInfo.GetListeTrackInfo(F.OpenTrip.ID).Last(Function(p) p.Speed = 6.5))
         Assert.Equal(54.5 * 60, point.Latitude, 1)
         Assert.Equal(6.5, point.Speed.Value, 1)
     End Sub
