@@ -93,15 +93,20 @@ Public Class AutologAndImportTests
 
     ''' <summary>The trip chosen in the trip list, then the trip menu's NMEA import of the file, unlicensed.</summary>
     Private Sub Import(FileName As String, ParamArray More() As Action(Of Form))
+        SelectTrip()
+        TC.Answer(TripConHarness.Result(1), TripConHarness.FileName(FileName))
+        TC.Answer(More)
+        TC.Run(Sub() TC.Main.it_DefaultNMEA.PerformClick())
+    End Sub
+
+    ''' <summary>The trip chosen in the trip list.</summary>
+    Private Sub SelectTrip()
         TC.Run(Sub()
                    TC.Main.dtp_From.Value = TripFixture.TripStart.AddDays(-1)
                    TC.Main.dtp_To.Value = TripFixture.TripStart.AddDays(1)
                End Sub)
         TC.Click("btn_SearchTrips")
         TC.Run(Sub() TC.Main.lv_FoundTrips.Items.Cast(Of ListViewItem).First(Function(i) CType(i.Tag, DV_TripDetails).ID = F.Trip.ID).Selected = True)
-        TC.Answer(TripConHarness.Result(1), TripConHarness.FileName(FileName))
-        TC.Answer(More)
-        TC.Run(Sub() TC.Main.it_DefaultNMEA.PerformClick())
     End Sub
 
     <Fact>
@@ -133,6 +138,76 @@ Public Class AutologAndImportTests
         Dim logs = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID))
         Assert.Equal(3, logs.Count)
         Assert.Equal(17.5, logs.OrderBy(Function(l) l.TripDZ).ElementAt(1).WaterTemp.Value, 1)
+    End Sub
+
+    ''' <summary>
+    ''' The trip menu's Magicplex import, unlicensed: the box's address is asked for (this machine, where an FTPS
+    ''' peer on port 21 serves the box's settings file and its card folder with a log), tested and kept; the card's
+    ''' log is listed, downloaded and imported, and its points make log entries.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsALogFromTheMagicplexBoxOverFtp()
+        Dim t0 As Date = TripFixture.TripStart
+        Dim dir As String = Path.Combine(F.Folder, "box")
+        Directory.CreateDirectory(Path.Combine(dir, "card"))
+        IO.File.WriteAllText(Path.Combine(dir, "settings_inuse.ini"), "[box]")
+        Dim logName As String = "log-" & Guid.NewGuid().ToString("N") & ".txt"
+        IO.File.WriteAllLines(Path.Combine(dir, "card", logName), {Rmc(t0.AddMinutes(20), "5431.000"), Rmc(t0.AddMinutes(21), "5431.100"), Rmc(t0.AddMinutes(22), "5431.200")})
+        Dim key As String = Path.Combine(F.Folder, "key.pem"), crt As String = Path.Combine(F.Folder, "cert.pem")
+        Using p As Process = Process.Start(New ProcessStartInfo("openssl", String.Format("req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=127.0.0.1 -keyout {0} -out {1}", key, crt)) With {.UseShellExecute = False, .RedirectStandardError = True})
+            p.StandardError.ReadToEnd()
+            p.WaitForExit()
+        End Using
+        Dim cert As New Security.Cryptography.X509Certificates.X509Certificate2(crt)
+        ' the box lets anyone in
+        Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-c ""import sys; from pyftpdlib.authorizers import DummyAuthorizer; from pyftpdlib.handlers import TLS_FTPHandler; from pyftpdlib.servers import FTPServer; a = DummyAuthorizer(); a.add_anonymous(sys.argv[1]); TLS_FTPHandler.certfile = sys.argv[2]; TLS_FTPHandler.keyfile = sys.argv[3]; TLS_FTPHandler.authorizer = a; FTPServer(('127.0.0.1', 21), TLS_FTPHandler).serve_forever()"" " &
+                                                                 String.Format("""{0}"" ""{1}"" ""{2}""", dir, crt, key)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        server.BeginErrorReadLine()
+        ' TripCon's own certificate check stays; it trusts the test's own certificate as well
+        Dim check As Net.Security.RemoteCertificateValidationCallback = Net.ServicePointManager.ServerCertificateValidationCallback
+        Net.ServicePointManager.ServerCertificateValidationCallback = Function(s, c, chain, errors) c.GetCertHashString() = cert.Thumbprint OrElse check(s, c, chain, errors)
+        Try
+            For i As Integer = 1 To 50
+                Try
+                    Using c As New Net.Sockets.TcpClient("127.0.0.1", 21)
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim listed As New List(Of String)
+            SelectTrip()
+            TC.Answer(TripConHarness.Result(1),
+                      Sub(frm As Form)
+                          Dim dlg = CType(frm, TripCon.frm_ImportMagicplex)
+                          dlg.edt_IPAddress.Text = "127.0.0.1"
+                          dlg.btn_OK.PerformClick()
+                      End Sub,
+                      Sub(frm As Form)
+                          Dim dlg = CType(frm, TripCon.frm_ImportFiles)
+                          listed.AddRange(dlg.lst_Files.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+                          dlg.lst_Files.SelectedIndex = 0
+                          dlg.btn_accept.PerformClick()
+                      End Sub,
+                      Sub(frm As Form)
+                          Dim dlg = CType(frm, TripCon.frm_AddOLEntry)
+                          For i As Integer = 0 To dlg.lst_Logdata.Items.Count - 1
+                              dlg.lst_Logdata.SetItemChecked(i, True)
+                          Next
+                          dlg.btn_Accept.PerformClick()
+                      End Sub)
+            TC.Run(Sub() TC.Main.it_Magicplex.PerformClick())
+
+            Assert.Empty(TC.Unanswered)
+            Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.MagicplexFTPIPAddress).S))
+            Assert.Single(listed)
+            Assert.Contains(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID)), Function(l) Date.SpecifyKind(l.TripDZ, DateTimeKind.Utc) = t0.AddMinutes(21))
+        Finally
+            server.Kill()
+            server.WaitForExit()
+            Net.ServicePointManager.ServerCertificateValidationCallback = check
+        End Try
     End Sub
 
     <Fact>
