@@ -135,7 +135,8 @@ Public Class AutologAndImportTests
 
         Assert.Empty(TC.Unanswered)
         Assert.Equal({t0.AddSeconds(605), t0.AddSeconds(640), t0.AddSeconds(675)}, listed.Select(Function(d) Date.SpecifyKind(d, DateTimeKind.Utc)).ToArray())
-        Dim logs = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID))
+        ' (the trip's entries of this import: the other imports' points lie later)
+        Dim logs = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID)).Where(Function(l) l.TripDZ < t0.AddMinutes(15)).ToList()
         Assert.Equal(3, logs.Count)
         Assert.Equal(17.5, logs.OrderBy(Function(l) l.TripDZ).ElementAt(1).WaterTemp.Value, 1)
     End Sub
@@ -162,6 +163,8 @@ Public Class AutologAndImportTests
         ' the box lets anyone in
         Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-c ""import sys; from pyftpdlib.authorizers import DummyAuthorizer; from pyftpdlib.handlers import TLS_FTPHandler; from pyftpdlib.servers import FTPServer; a = DummyAuthorizer(); a.add_anonymous(sys.argv[1]); TLS_FTPHandler.certfile = sys.argv[2]; TLS_FTPHandler.keyfile = sys.argv[3]; TLS_FTPHandler.authorizer = a; FTPServer(('127.0.0.1', 21), TLS_FTPHandler).serve_forever()"" " &
                                                                  String.Format("""{0}"" ""{1}"" ""{2}""", dir, crt, key)) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim serverLog As New Concurrent.ConcurrentQueue(Of String)
+        AddHandler server.ErrorDataReceived, Sub(o, e) serverLog.Enqueue(e.Data)
         server.BeginErrorReadLine()
         ' TripCon's own certificate check stays; it trusts the test's own certificate as well
         Dim check As Net.Security.RemoteCertificateValidationCallback = Net.ServicePointManager.ServerCertificateValidationCallback
@@ -183,6 +186,8 @@ Public Class AutologAndImportTests
                           Dim dlg = CType(frm, TripCon.frm_ImportMagicplex)
                           dlg.edt_IPAddress.Text = "127.0.0.1"
                           dlg.btn_OK.PerformClick()
+                          ' (a failed test leaves the dialog open for another address)
+                          If dlg.DialogResult <> DialogResult.OK Then dlg.DialogResult = DialogResult.Cancel
                       End Sub,
                       Sub(frm As Form)
                           Dim dlg = CType(frm, TripCon.frm_ImportFiles)
@@ -199,15 +204,56 @@ Public Class AutologAndImportTests
                       End Sub)
             TC.Run(Sub() TC.Main.it_Magicplex.PerformClick())
 
-            Assert.Empty(TC.Unanswered)
+            Assert.True(0 = TC.Unanswered.Count, String.Join(" ;; ", TC.Seen.Concat(serverLog)))
             Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.MagicplexFTPIPAddress).S))
             Assert.Single(listed)
             Assert.Contains(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID)), Function(l) Date.SpecifyKind(l.TripDZ, DateTimeKind.Utc) = t0.AddMinutes(21))
         Finally
-            server.Kill()
+            If Not server.HasExited Then server.Kill()
             server.WaitForExit()
             Net.ServicePointManager.ServerCertificateValidationCallback = check
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The trip menu's easy-logbook import, unlicensed: no removable drive holds the card, so its folder is
+    ''' chosen; its GPSLog file (dates 7168 days behind, as the logger writes them) is listed under its true
+    ''' date and imported into the trip, and its points make log entries.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportsAnEasyLogbookCardFolder()
+        Dim t0 As Date = TripFixture.TripStart
+        Dim card As String = Path.Combine(F.Folder, "sdcard")
+        Directory.CreateDirectory(card)
+        Dim logged As Date = t0.AddDays(-7168)
+        IO.File.WriteAllLines(Path.Combine(card, String.Format("GPSLog-{0:yyMMdd}.txt", logged)),
+                              {Rmc(logged.AddMinutes(25), "5432.000"), Rmc(logged.AddMinutes(26), "5432.100"), Rmc(logged.AddMinutes(27), "5432.200")})
+        Dim listed As New List(Of String)
+        SelectTrip()
+        TC.Answer(TripConHarness.Result(1), TripConHarness.Result(1),
+                  Sub(frm As Form)
+                      ' the folder dialog: the card's folder chosen
+                      Dim fbd As Object = frm.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+                      fbd.GetType().GetField("selectedPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(fbd, card)
+                      frm.DialogResult = DialogResult.OK
+                  End Sub,
+                  Sub(frm As Form)
+                      Dim dlg = CType(frm, TripCon.frm_ImportFiles)
+                      listed.AddRange(dlg.lst_Files.Items.Cast(Of Object).Select(Function(o) o.ToString()))
+                      dlg.btn_accept.PerformClick()
+                  End Sub,
+                  Sub(frm As Form)
+                      Dim dlg = CType(frm, TripCon.frm_AddOLEntry)
+                      For i As Integer = 0 To dlg.lst_Logdata.Items.Count - 1
+                          dlg.lst_Logdata.SetItemChecked(i, True)
+                      Next
+                      dlg.btn_Accept.PerformClick()
+                  End Sub)
+        TC.Run(Sub() TC.Main.it_EasyLogbook.PerformClick())
+
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal({"GPSLog-260601.txt"}, listed)
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(F.Trip.ID)), Function(l) Date.SpecifyKind(l.TripDZ, DateTimeKind.Utc) = t0.AddMinutes(26))
     End Sub
 
     <Fact>
