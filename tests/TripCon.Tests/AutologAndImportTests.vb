@@ -6,8 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' TripCon started once with a ship, a territory and a trip of 1 June 2026 from 00:00 to 23:00 (UTC) with its
-''' skipper as crew, and one track point of the trip already stored at 12:10:05; a second trip open now, and a UDP NMEA
-''' source on 127.0.0.1.
+''' skipper as crew, and one track point of the trip already stored at 12:10:05; a second trip open now, a UDP NMEA
+''' source on 127.0.0.1 and the redirection of the NMEA data to another UDP port of this machine.
 ''' </summary>
 Public Class TripFixture
     Implements IDisposable
@@ -17,6 +17,8 @@ Public Class TripFixture
     Public ReadOnly Trip As DV_Trip
     Public ReadOnly OpenTrip As DV_Trip
     Public ReadOnly Port As Integer = NMEAFixture.FreeUdpPort()
+    ''' <summary>The UDP port of this machine the NMEA data are redirected to (a stored setting).</summary>
+    Public ReadOnly RedirectPort As Integer = NMEAFixture.FreeUdpPort()
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "AutologAndImportTests-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
@@ -40,6 +42,10 @@ Public Class TripFixture
         open.I = OpenTrip.ID
         dbc.Config.Update(open, True)
         dbc.NmeaUdpConnections.Insert(Port)
+        Dim redirect As DV_Config = dbc.Config.GetConfig(TConfig.UdpRedirection)
+        redirect.I = 1
+        redirect.S = RedirectPort.ToString()
+        dbc.Config.Update(redirect, True)
         dbc.Commit()
         dbc.CloseConnection()
         TC.Start()
@@ -377,6 +383,16 @@ Public Class AutologAndImportTests
                    m.TabControl1.TabPages.Remove(m.tab_Autolog)
                    TripCon.m_Tools.LogCalcGPSModFaktor = modFactor
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RedirectsTheNmeaDataToTheStoredUdpPort()
+        Using peer As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Loopback, F.RedirectPort))
+            Dim received = peer.ReceiveAsync()
+            Dim sentence As String = NMEAFixture.Sentence("YXMTW,12.5,C")
+            Assert.True(F.SendUntil({sentence}, Function() received.IsCompleted))
+            Assert.Contains(sentence, Text.Encoding.ASCII.GetString(received.Result.Buffer))
+        End Using
     End Sub
 
     <Fact>

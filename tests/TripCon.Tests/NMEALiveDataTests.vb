@@ -130,7 +130,7 @@ Public Class NMEALiveDataTests
     End Sub
 
     <Fact>
-    Public Sub SourceDialogAddsATcpSourceRefusesAWrongPortAndRemovesIt()
+    Public Sub SourceDialogAddsATcpSourceRefusesAWrongPortOrAddressAndRemovesIt()
         Dim server As New TcpListener(IPAddress.Loopback, 0)
         server.Start()
         Dim port As Integer = CType(server.LocalEndpoint, IPEndPoint).Port
@@ -145,20 +145,25 @@ Public Class NMEALiveDataTests
                       dlg.edt_Port.Text = "70000"
                       dlg.btn_Add.PerformClick()
                       dlg.edt_Port.Text = port.ToString()
+                      dlg.edt_IPAddress.Text = "127.0.0."
+                      dlg.btn_Add.PerformClick()
+                      dlg.edt_IPAddress.Text = "127.0.0.1"
                       dlg.btn_Add.PerformClick()
                       dlg.btn_Close.PerformClick()
-                  End Sub, TripConHarness.Result(1))
+                  End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
         ClickOnSystemTab("btn_ConfigNMEA")
 
         Assert.Equal(rows + 1, TC.Run(Function() dlg.lv_Sources.Items.Count))
-        Assert.Single(TC.Seen, Function(s) s.StartsWith("DialogBox"))
+        Dim refused = TC.Seen.Where(Function(s) s.StartsWith("DialogBox")).ToList()
+        Assert.Equal(2, refused.Count)
+        Assert.Contains(TC.Run(Function() TripCon.m_Translation.TT.GetText(OBLEVIO.DBConnector.def.eLabelID.ERR_INVALID_IP)), refused(1))
         Assert.Contains(TripCon.db.getTCPConnections(), Function(c) c.IPAddress = "127.0.0.1" AndAlso c.Port = port)
         ' the listener connects to the peer, and what it sends reaches the console
         Assert.True(accepted.Wait(10000))
         Using peer As TcpClient = accepted.Result
             Dim data As Byte() = Text.Encoding.ASCII.GetBytes(NMEAFixture.Sentence("YXMTW,11.0,C") & vbCrLf)
             Dim until As Date = Now.AddSeconds(10)
-            While Now < until AndAlso TC.Run(Function() TC.Main.clive.ILWassertemperatur.Value) <> 11.0
+            While Now < until AndAlso TC.Run(Function() TC.Main.clive.ILWassertemperatur.Value.GetValueOrDefault()) <> 11.0
                 peer.GetStream().Write(data, 0, data.Length)
                 Thread.Sleep(300)
             End While
