@@ -233,4 +233,72 @@ Public Class MasterDataTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+    ''' <summary>The catalogue buttons of frm_AddPersonCerts/frm_AddPersonLanguageSkills: clicks the top one, closes as a click elsewhere does.</summary>
+    Private Function ChooseTop(Chosen As List(Of String)) As Action(Of Form)
+        Return Acts(Of Form)(Sub(f)
+                                 Dim b As Button = f.Controls(0).Controls.OfType(Of Button).OrderBy(Function(x) x.Top).First()
+                                 Chosen.Add(b.Text)
+                                 Hit(b)
+                                 f.Close()
+                             End Sub)
+    End Function
+
+    Private Shared Function PersonRow(p As TripCon.frmPersons, LastName As String) As ListViewItem
+        Return p.UcPersonListe1.lv_Persons.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = LastName)
+    End Function
+
+    Private Function Persons(Active As eActive) As List(Of DC_Person)
+        Return TC.Run(Function() TripCon.db.DK_Persons.GetListePersons(Active))
+    End Function
+
+    <Fact>
+    Public Sub Persons_EditWithSkillsUntickAndDeleteOneInUse()
+        TC.Run(Sub()
+                   For Each n As String In {"Kante", "Haken", "Leer"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.LastName = n, .FirstName = "Uwe", .Active = eActive.active, .Foto = New MemoryStream()}, True)
+                   Next
+               End Sub)
+        ' Haken sailed on a trip: he is in use
+        Dim haken As DC_Person = Persons(eActive.active).Single(Function(x) x.LastName = "Haken")
+        TC.Run(Sub() TripCon.db.DK_Crew.Insert(New DV_Crew With {.Person = haken, .TripID = 1}))
+
+        Dim certs As New List(Of String), langs As New List(Of String)
+        Dim shown As New List(Of String)
+        Open("btn_EdtPersons", Acts(Of TripCon.frmPersons)(Sub(p)
+                                                               Dim l = p.UcPersonListe1
+                                                               PersonRow(p, "Kante").Selected = True
+                                                               Hit(l.btn_EditPerson)
+                                                               shown.Add(PersonRow(p, "Kante").SubItems(2).Text)
+                                                               PersonRow(p, "Kante").Checked = False
+                                                               For Each n As String In {"Haken", "Leer"}
+                                                                   l.lv_Persons.SelectedItems.Clear()
+                                                                   PersonRow(p, n).Selected = True
+                                                                   Hit(l.btn_RemovePerson)
+                                                               Next
+                                                               shown.AddRange(l.lv_Persons.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                               p.Close()
+                                                           End Sub),
+             Acts(Of TripCon.frm_AddPerson)(Sub(a)
+                                                a.edt_Email.Text = "kante@example.org"
+                                                Hit(a.btn_Certifications)
+                                                Hit(a.btn_LanguageSkills)
+                                                Hit(a.btn_Save)
+                                            End Sub),
+             ChooseTop(certs), ChooseTop(langs), TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal("kante@example.org", shown(0))
+        Assert.Contains("Kante", shown)
+        Assert.DoesNotContain("Haken", shown)
+        Assert.DoesNotContain("Leer", shown)
+
+        ' Kante: edited and inactive; Haken, in use, keeps his row marked deleted; Leer is gone
+        Dim kante As DC_Person = Persons(eActive.inactive).Single(Function(x) x.LastName = "Kante")
+        Assert.Equal("kante@example.org", kante.Email)
+        Assert.Equal(certs, kante.certifications.Select(Function(c) c.ToString()))
+        Assert.Equal(langs, kante.languageSkills.Select(Function(c) c.ToString()))
+        Assert.DoesNotContain(Persons(eActive.active), Function(x) x.LastName = "Kante")
+        Assert.Contains(Persons(eActive.deleted), Function(x) x.LastName = "Haken")
+        Assert.DoesNotContain(Persons(eActive.deleted), Function(x) x.LastName = "Leer")
+    End Sub
+
 End Class
