@@ -301,4 +301,81 @@ Public Class MasterDataTests
         Assert.DoesNotContain(Persons(eActive.deleted), Function(x) x.LastName = "Leer")
     End Sub
 
+    ''' <summary>Presses an OfficeButton as a mouse click does (OB_Pressed on mouse down).</summary>
+    Private Shared Sub Press(b As OBLEVIO.OfficeButton)
+        Assert.True(b.Visible AndAlso b.Enabled, b.Name & " cannot be pressed")
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+        For Each m As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(m, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(b, {e})
+        Next
+    End Sub
+
+    ''' <summary>Opens a list's context menu (its Opening runs) and clicks its available entry.</summary>
+    Private Shared Sub MenuClick(l As Control)
+        Dim m As ContextMenuStrip = l.ContextMenuStrip
+        GetType(ContextMenuStrip).GetMethod("OnOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {New System.ComponentModel.CancelEventArgs()})
+        m.Items.Cast(Of ToolStripItem).Single(Function(i) i.Available AndAlso i.Enabled).PerformClick()
+    End Sub
+
+    Private Shared Function Values(l As ListBox) As List(Of DV_ParamValue)
+        Return l.Items.Cast(Of Object).Select(Function(o) Item(Of DV_ParamValue)(o)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SelectionLists_ReorderHideAddDeleteAndNewSailAndEngine()
+        Dim clouds As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID._neu_Par_Bewoelkung))
+        Dim drive As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID._Par_Antrieb))
+        Dim before As List(Of DV_ParamValue) = Nothing, moved As List(Of DV_ParamValue) = Nothing, added As List(Of DV_ParamValue) = Nothing
+        Open("btn_EdtParamValue", Acts(Of TripCon.frmParameter2)(Sub(p)
+                                                                     Pick(p.lst_Parameter, clouds)
+                                                                     before = Values(p.lst_PV)
+                                                                     ' the second value one up
+                                                                     p.lst_PV.SelectedIndex = 1
+                                                                     Press(p.btn_Previous)
+                                                                     ' hide the first value (now the second one)
+                                                                     p.lst_PV.SelectedIndex = 1
+                                                                     MenuClick(p.lst_PV)
+                                                                     moved = Values(p.lst_PV)
+                                                                     ' a new value, then deleted again
+                                                                     Hit(p.btn_NewParam)
+                                                                     added = Values(p.lst_PV)
+                                                                     p.lst_PV.SelectedIndex = added.FindIndex(Function(v) v.Label = "Nebelbank")
+                                                                     MenuClick(p.lst_PV)
+                                                                     ' catalogue: a sail and an engine
+                                                                     Pick(p.lst_Parameter, drive)
+                                                                     p.lst_PV.SelectedIndex = Values(p.lst_PV).FindIndex(Function(v) v.LabelID = eLabelID._Dim_Names_Segel OrElse v.LabelID = eLabelID._Dim_Names_Besegelung)
+                                                                     Hit(p.btn_NewAntrieb)
+                                                                     p.lst_PV.SelectedIndex = Values(p.lst_PV).FindIndex(Function(v) v.LabelID = eLabelID._Dim_Names_Motor)
+                                                                     Hit(p.btn_NewAntrieb)
+                                                                     Hit(p.btn_Close)
+                                                                 End Sub),
+             Acts(Of TripCon.frm_AddNewParam)(Sub(a)
+                                                  a.edt_Bezeichnung.Text = "Nebelbank"
+                                                  Hit(a.btn_Save)
+                                                  Hit(a.btn_Close)
+                                              End Sub),
+             Acts(Of TripCon.frm_AddNewSail)(Sub(a)
+                                                 a.edt_SailBezeichnung.Text = "Gennaker"
+                                                 Hit(a.btn_Save)
+                                                 Hit(a.btn_Close)
+                                             End Sub),
+             Acts(Of TripCon.frm_AddNewEngine)(Sub(a)
+                                                   a.edt_Bezeichnung.Text = "Volvo D1-30"
+                                                   a.edt_RevCounterMax.Value = 3600
+                                                   Hit(a.btn_AddMotor)
+                                                   Hit(a.Button1)
+                                               End Sub))
+        Assert.Empty(TC.Unanswered)
+        ' reordered, and stored in that order
+        Assert.Equal(before(1).ID, moved(0).ID)
+        Assert.Equal(before(0).ID, moved.Last().ID) ' hidden: last in the list, stored as deleted
+        Dim stored = TC.Run(Function() TripCon.db.DK_ParamValue.GetListeParamValue(eActive.active, OBLEVIO.DBConnector.def.TParameter.Bewoelkung))
+        Assert.Equal(before(1).ID, stored(0).ID)
+        Assert.DoesNotContain(stored, Function(v) v.ID = before(0).ID)
+        Assert.Contains(added, Function(v) v.Label = "Nebelbank")
+        Assert.DoesNotContain(stored, Function(v) v.Label = "Nebelbank")
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Sails.GetListeSegel()), Function(s) s.Sail = "Gennaker")
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Engine.GetListeEngine()), Function(x) x.Comment = "Volvo D1-30" AndAlso x.RevCounter.Maxi = 3600)
+    End Sub
+
 End Class
