@@ -378,4 +378,42 @@ Public Class MasterDataTests
         Assert.Contains(TC.Run(Function() TripCon.db.DK_Engine.GetListeEngine()), Function(x) x.Comment = "Volvo D1-30" AndAlso x.RevCounter.Maxi = 3600)
     End Sub
 
+    <Fact>
+    Public Sub Refuelling_TwoFullTanksGiveTheAverageAndOneIsDeleted()
+        AddShip("Tankwart", "D-2222")
+        Dim ship As DC_Ship = Ships().Single(Function(x) x.ShipName = "Tankwart")
+        Dim rows As New List(Of String())
+        Dim fill = Sub(r As TripCon.frm_Refueling, day As Integer, litres As Double, hours As Double)
+                       r.dtp_Date.Value = New Date(2026, 6, day)
+                       r.il_Quantity.Value = litres
+                       r.il_HoursOfMotoring.Value = hours
+                       r.chk_FullUp.Checked = True
+                       Hit(r.btn_Save)
+                   End Sub
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Refueling)
+                    Hit(s.btn_Close)
+                End Sub,
+                Acts(Of TripCon.frm_Refueling)(Sub(r)
+                                                   fill(r, 1, 40, 100)
+                                                   fill(r, 3, 30, 105)
+                                                   For Each i As ListViewItem In r.lv_RefuelOverview.Items
+                                                       rows.Add(i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text).ToArray())
+                                                   Next
+                                                   ' the older one deleted
+                                                   r.lv_RefuelOverview.Items(1).Selected = True
+                                                   Hit(r.btn_Delete)
+                                                   Hit(r.btn_Close)
+                                               End Sub),
+                TripConHarness.Result(1))
+        Assert.Empty(TC.Unanswered)
+        ' newest first; the second full tank gives 30 l over 5 h
+        Assert.Equal(2, rows.Count)
+        Assert.StartsWith(String.Format("{0:0.0} ", 6D), rows(0)(4))
+        Assert.Equal("", rows(1)(4))
+        Dim stored = TC.Run(Function() TripCon.db.DK_Refueling.GetListeRefueling(ship.ID))
+        Assert.Equal(30D, stored.Single().Quantity)
+    End Sub
+
 End Class
