@@ -3,8 +3,9 @@ Imports OBLEVIO.DBConnector.def
 ''' <summary>
 ''' First steps for a new user, shown at start while no ship is stored and from the System tab.
 ''' Each step's button runs the same System tab button of the main window, so the dialogs open
-''' just as they do from there; the tab is brought to the front first, since a button on a hidden
-''' tab takes no click.
+''' just as they do from there; the tab is brought to the front first. The click is raised on the
+''' button itself: while this dialog is modal, Mono also disables the main window, whose buttons
+''' then ignore PerformClick.
 ''' </summary>
 Public Class frm_QuickStart
 
@@ -37,7 +38,7 @@ Public Class frm_QuickStart
 
     Private Sub RunSystemButton(ByVal target As Button)
         MainForm.TabControl1.SelectedTab = MainForm.tab_Configuration
-        target.PerformClick()
+        Me.InvokeOnClick(target, EventArgs.Empty)
     End Sub
 
     Private Sub btn_StepShip_Click(sender As Object, e As EventArgs) Handles btn_StepShip.Click

@@ -416,4 +416,136 @@ Public Class MasterDataTests
         Assert.Equal(30D, stored.Single().Quantity)
     End Sub
 
+    Private Function Config(Name As String) As DV_Config
+        Return TC.Run(Function() TripCon.db.DK_Config.GetConfig(Name))
+    End Function
+
+    <Fact>
+    Public Sub Configuration_GeneralCamerasAndFoldersAreStored()
+        ' General: backup on close, backup reminder after 7 days, tank input in percent, barometer height
+        Dim onClose As Integer = Config(TConfig.BackupOnClose).I
+        Open("btn_ConfigAllgemein", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                   c.chk_DBAutoBackup.Checked = onClose <> 1
+                                                                   c.edt_BackupReminder.Value = 7
+                                                                   c.chk_BackupReminder.Checked = True
+                                                                   c.rb_TVITypePercent.Checked = True
+                                                                   c.chk_BarometerHeightNN.Checked = True
+                                                                   c.edt_BarometerHeightNN.Value = 12
+                                                                   ' the height is kept as the field is left
+                                                                   GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c.edt_BarometerHeightNN, {EventArgs.Empty})
+                                                                   Hit(c.btn_Close)
+                                                               End Sub))
+        Assert.Equal(If(onClose = 1, 0, 1), Config(TConfig.BackupOnClose).I)
+        Dim reminder As DV_Config = Config(TConfig.LastManualBackup)
+        Assert.Equal({"True", "7"}, {reminder.S, CStr(reminder.I)})
+        Assert.Equal(2, TC.Run(Function() TripCon.m_Tools.TankVolumeInputType))
+        Assert.Equal({1.0, 12.0}, {CDbl(Config(TConfig.BarometerHeightNN).I), Config(TConfig.BarometerHeightNN).F})
+
+        ' Cameras: a Mobotix IP camera added through frm_AddCamera, then removed
+        Dim listed As New List(Of String)
+        Open("btn_ConfigCameras", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                 c.it_CameraAdd.PerformClick()
+                                                                 listed.AddRange(c.lv_Camera.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(1).Text))
+                                                                 c.lv_Camera.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "127.0.0.9").Selected = True
+                                                                 c.it_CameraRemove.PerformClick()
+                                                                 Hit(c.btn_Close)
+                                                             End Sub),
+             Acts(Of TripCon.frm_AddCamera)(Sub(a)
+                                                a.rbtn_Mobotix.Checked = True
+                                                a.edt_IPAddress.Text = "127.0.0.9"
+                                                a.edt_Comment.Text = "Mast"
+                                                Hit(a.btn_Save)
+                                            End Sub))
+        Assert.Contains("127.0.0.9/Mast", listed)
+        Assert.DoesNotContain(TC.Run(Function() TripCon.db.DK_Camera.GetListeCamera()), Function(x) x.Name = "127.0.0.9")
+
+        ' Folders: the backup folder changed to a new one picked in the folder dialog
+        Dim backups As String = TC.Run(Function() TripCon.m_Tools.DirBackup)
+        Dim chosen As String = Path.Combine(backups.TrimEnd("\"c, "/"c), "Sicherungen")
+        Directory.CreateDirectory(chosen)
+        Open("btn_ConfigFolders", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                 c.rbtn_Backups.Checked = True
+                                                                 Hit(c.btn_ChangeDir)
+                                                                 Hit(c.btn_Close)
+                                                             End Sub),
+             Acts(Of Form)(Sub(f)
+                               ' Mono's folder dialog doesn't find the start folder written with a closing backslash:
+                               ' the user walks down from the file system's root
+                               Dim tree As TreeView = AllControls(f).OfType(Of TreeView).Single()
+                               Dim node As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "My Computer")
+                               node.Expand()
+                               Dim names As IEnumerable(Of String) = node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList()
+                               node = node.Nodes.Cast(Of TreeNode).First()
+                               For Each part As String In chosen.Split("/"c).Skip(1)
+                                   node.Expand()
+                                   names = node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList()
+                                   node = node.Nodes.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = part)
+                                   If node Is Nothing Then Throw New Exception(part & " not in " & String.Join(";", names))
+                               Next
+                               tree.SelectedNode = node
+                               CType(f.AcceptButton, Button).PerformClick()
+                           End Sub))
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal(chosen, TC.Run(Function() TripCon.m_Tools.DirBackup).TrimEnd("\"c, "/"c))
+        ' TripCon keeps these in its modules for the process: back as the next TripCon start expects them
+        TC.Run(Sub()
+                   TripCon.m_Tools.DirBackup = backups
+                   TripCon.m_Tools.TankVolumeInputType = 1
+               End Sub)
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    <Fact>
+    Public Sub QuickStart_AStepButtonOpensItsSystemDialog()
+        Dim unitsShown As Integer
+        Failure = Nothing
+        TC.Answer(Acts(Of TripCon.frm_QuickStart)(Sub(q)
+                                                      Hit(q.btn_StepUnits)
+                                                      Hit(q.btn_Close)
+                                                  End Sub),
+                  Acts(Of TripCon.frmConfig)(Sub(c)
+                                                 unitsShown = c.lst_Distance.Items.Count
+                                                 Hit(c.btn_Close)
+                                             End Sub))
+        TC.Run(Sub() TC.Main.it_QuickstartInfo.PerformClick())
+        If Failure IsNot Nothing Then Throw Failure
+        Assert.Equal({"frm_QuickStart", "frmConfig"}, TC.Seen.Select(Function(s) s.Split(" "c)(0)))
+        Assert.Equal(2, unitsShown) ' the units page: nautical miles and kilometres
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+End Class
+
+''' <summary>TripCon started when its backup reminder is on and the last manual backup is 30 days old (7 allowed).</summary>
+<Collection("CommonAppData")>
+Public Class BackupReminderTests
+    Implements IDisposable
+
+    Private ReadOnly TC As New TripConHarness()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BackupReminder_AtStartOffersTheBackupAndMakesIt()
+        Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+        Dim reminder As DV_Config = dbc.Config.GetConfig(TConfig.LastManualBackup)
+        reminder.S = "True"
+        reminder.I = 7
+        reminder.D = Date.UtcNow.AddDays(-30)
+        dbc.Config.Update(reminder, True)
+        dbc.CloseConnection()
+        Dim backup As String = Path.Combine(TripConHarness.DataDir, "Sicherung.tcdb")
+        TC.Answer(TripConHarness.Press("btn_CreateBackup"),
+                  TripConHarness.FileName(backup), TripConHarness.Result(1))
+        TC.Start()
+        Assert.Equal({"frm_BackupReminder", "DialogForm", "DialogBox"}, TC.Seen.Take(3).Select(Function(s) s.Split(" "c)(0)))
+        Assert.True(File.Exists(backup))
+        Assert.True(TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.LastManualBackup).D) > Date.UtcNow.AddDays(-1))
+    End Sub
+
 End Class
