@@ -91,9 +91,9 @@ Public Class uc_AddFoto
                 neueAufnahme.ShowDialog(Me)
                 If neueAufnahme.Image IsNot Nothing Then
                     Me.pPictureBinDat = neueAufnahme.Image
-                    ' Inside frm_EtappenFoto the snapshot closes the host dialog with OK instead
-                    ' of being previewed here.
-                    If String.Compare(Me.ParentForm.Name, "frm_EtappenFoto", True) = 0 Then
+                    ' Inside frm_AddPicture (the photo dialog, once frm_EtappenFoto) the snapshot closes
+                    ' the host dialog with OK instead of being previewed here.
+                    If String.Compare(Me.ParentForm.Name, "frm_AddPicture", True) = 0 Then
                         Me.ParentForm.DialogResult = Windows.Forms.DialogResult.OK
                     Else
                         ShowFoto()

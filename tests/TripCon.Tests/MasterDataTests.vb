@@ -517,6 +517,53 @@ Public Class MasterDataTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+    <Fact>
+    Public Sub Ships_APhotoFromAFileAndDeletingAShipInUseKeepsItForItsTrips()
+        AddShip("Fotogen", "D-3333")
+        Dim ship As DC_Ship = Ships().Single(Function(x) x.ShipName = "Fotogen")
+        Dim file As String = Path.Combine(TripConHarness.DataDir, "schiff.png")
+        Using bmp As New Drawing.Bitmap(64, 48)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        ' the ship sailed a trip
+        Dim trip As New DV_Trip With {.Ship = ship, .Skipper = New DC_Person(), .Territory = New DV_ParamValue(), .FromLocation = "Kiel", .ToLocation = "Laboe",
+                                      .FromDZ = Date.UtcNow.AddDays(-2), .ToDZ = Date.UtcNow.AddDays(-1)}
+        TC.Run(Sub() TripCon.db.DK_Trips.Insert(trip))
+        TC.Seen.Clear()
+
+        Dim shown As Boolean
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Change)
+                    Hit(s.btn_Schiffsfoto)
+                    Hit(s.btn_Save)
+                    Hit(s.btn_Close)
+                End Sub,
+                Acts(Of TripCon.frm_AddPicture)(Sub(p)
+                                                    ' the camera is a licensed option: unlicensed, its notice opens
+                                                    p.Uc_AddFoto1.rb_PicFromCamera.Checked = True
+                                                    Hit(p.Uc_AddFoto1.btn_AddPicture)
+                                                    p.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                                                    Hit(p.Uc_AddFoto1.btn_AddPicture)
+                                                    shown = p.Uc_AddFoto1.pic_Foto.Image IsNot Nothing
+                                                    Hit(p.btn_Save)
+                                                End Sub),
+                TripConHarness.Close(DialogResult.OK), TripConHarness.FileName(file))
+        Assert.Equal({"frmSchiffe2", "frm_AddPicture", "frm_MultiMediaMissing", "DialogForm"}, TC.Seen.Take(4).Select(Function(x) x.Split(" "c)(0)))
+        Assert.True(shown)
+        Assert.True(TC.Run(Function() TripCon.db.DK_Ships.GetShipImage(ship.ID).Length) > 0)
+
+        ' deleted: gone from the ship list, its trip still shows it
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Delete)
+                    Hit(s.btn_Close)
+                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+        Assert.Equal("Fotogen", TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip.ID).Ship.ShipName))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
 End Class
 
 ''' <summary>TripCon started when its backup reminder is on and the last manual backup is 30 days old (7 allowed).</summary>
