@@ -263,13 +263,15 @@ Public Class MasterDataTests
         TC.Run(Sub() TripCon.db.DK_Crew.Insert(New DV_Crew With {.Person = haken, .TripID = 1}))
 
         Dim certs As New List(Of String), langs As New List(Of String)
-        Dim shown As New List(Of String)
+        Dim shown As New List(Of String), skippersBefore As List(Of String) = Nothing, skippersAfter As List(Of String) = Nothing
         Open("btn_EdtPersons", Acts(Of TripCon.frmPersons)(Sub(p)
                                                                Dim l = p.UcPersonListe1
                                                                PersonRow(p, "Kante").Selected = True
                                                                Hit(l.btn_EditPerson)
                                                                shown.Add(PersonRow(p, "Kante").SubItems(2).Text)
+                                                               skippersBefore = p.lst_Skipper.Items.Cast(Of DC_Person).Select(Function(x) x.LastName).ToList()
                                                                PersonRow(p, "Kante").Checked = False
+                                                               skippersAfter = p.lst_Skipper.Items.Cast(Of DC_Person).Select(Function(x) x.LastName).ToList()
                                                                For Each n As String In {"Haken", "Leer"}
                                                                    l.lv_Persons.SelectedItems.Clear()
                                                                    PersonRow(p, n).Selected = True
@@ -290,6 +292,9 @@ Public Class MasterDataTests
         Assert.Contains("Kante", shown)
         Assert.DoesNotContain("Haken", shown)
         Assert.DoesNotContain("Leer", shown)
+        ' unticked, Kante is no longer offered as skipper
+        Assert.Contains("Kante", skippersBefore)
+        Assert.DoesNotContain("Kante", skippersAfter)
 
         ' Kante: edited and inactive; Haken, in use, keeps his row marked deleted; Leer is gone
         Dim kante As DC_Person = Persons(eActive.inactive).Single(Function(x) x.LastName = "Kante")
