@@ -219,6 +219,27 @@ Public Class ReportsAndExportsTests
         Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID._76120), TC.Seen(2))
         Assert.Empty(TC.Unanswered)
     End Sub
+
+    <Fact>
+    Public Sub SlideShowsOfLegAndTripReport()
+        ' The slide show is a licensed option (Pro, Complete, Multimedia): the test shows its button by its own call.
+        TC.Run(Sub() TC.Main.btn_Diashow.Visible = True)
+        Dim folder As String = TripCon.m_Tools.DirExportDiashow
+        Choose(311, 1)
+        TC.Answer(Fill("btn_CreateBericht"))
+        TC.Click("btn_Diashow")
+        Dim pages As String() = WaitForReport(folder, "*.jpg")
+        Assert.True(pages.Length >= 2)
+        Assert.Equal(&HD8, File.ReadAllBytes(pages(0))(1))
+        Assert.Contains(Directory.GetDirectories(folder), Function(d) d.EndsWith("_Kiel-Laboe"))
+
+        Choose(315, 0, 1)
+        TC.Answer(Fill("edt_Toern", "Ostsee", "btn_CreateBericht"))
+        TC.Click("btn_Diashow")
+        Assert.True(WaitForReport(folder, "*.jpg").Length >= 3)
+        Assert.Contains(Directory.GetDirectories(folder), Function(d) d.EndsWith("_Ostsee"))
+        Assert.Empty(TC.Unanswered)
+    End Sub
 #End Region
 
 #Region "crew report"
