@@ -60,6 +60,22 @@ namespace OBLEVIO.DBConnector
                     labels.Add((int)id, readable(f.Name));
                 }
             }
+            // the labels the programs use as file name extensions hold the extension
+            labels[(int)def.eLabelID.Filetype_JPG] = "jpg";
+            labels[(int)def.eLabelID.Filetype_BMP] = "bmp";
+            labels[(int)def.eLabelID.Filetype_BIN] = "bin";
+            labels[(int)def.eLabelID.Filetype_TXT] = "txt";
+            labels[(int)def.eLabelID.Filetype_TIF] = "tif";
+            labels[(int)def.eLabelID.Filetype_GIF] = "gif";
+            labels[(int)def.eLabelID.Filetype_PNG] = "png";
+            labels[(int)def.eLabelID.Filetype_WAV] = "wav";
+            labels[(int)def.eLabelID.Bildername_erweiterung] = "jpg";
+            labels[(int)def.eLabelID.Foto_DefaultFileExtension] = "jpg";
+            labels[(int)def.eLabelID.Foto_IconFileExtension] = "png";
+            labels[(int)def.eLabelID.EntityField_png] = "png";
+            labels[(int)def.eLabelID.GE_labelExtPng] = "png";
+            labels[(int)def.eLabelID.GE_labelExtKML] = "kml";
+            labels[(int)def.eLabelID.GEN_WP] = "png";
             Dictionary<string, int> count = new Dictionary<string, int>();
             foreach (queries.TemplateParamValue pv in queries.Insert_ParameterValue)
             {

@@ -466,7 +466,7 @@ Partial Public Class frmMain
                                            Format(tmpPictures(j).CreateDZ, "yyyyMMdd_HHmmss"),
                                            j + 1,
                                            m_Translation.TT.GetText(def.eLabelID.EntityField_png))
-                            tmpImage.Save(filename)
+                            tmpImage.Save(Path.GetFullPath(filename)) ' GDI+ takes the path as it is (Mono maps no backslashes there)
                             ExportCount += 1
                         Next
                     Catch ex As NullReferenceException

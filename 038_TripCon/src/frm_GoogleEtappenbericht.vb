@@ -45,7 +45,6 @@ Public Class frm_GoogleEtappenbericht
     End Sub
 
     Private Sub btn_CreateBericht_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_CreateBericht.Click
-        ' The form is closed afterwards and is never enabled again.
         Me.Enabled = False
         _ViewPic = True
         Dim ViewAutolog As Boolean = chk_ViewAutolog.Checked
@@ -221,9 +220,11 @@ Public Class frm_GoogleEtappenbericht
 
 
             Finally
-                ' Restores the cursor even when an exception leaves this method. The exception
-                ' itself is not caught here.
+                ' Restores the cursor and enables the form even when an exception leaves this
+                ' method (e.g. the saved folder can't be opened), so the form can be closed. The
+                ' exception itself is not caught here.
                 Me.Cursor = Cursors.Default
+                Me.Enabled = True
             End Try
 
         End If

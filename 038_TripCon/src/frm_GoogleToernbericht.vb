@@ -63,12 +63,13 @@ Public Class frm_GoogleToernbericht
                 Dim labelLogevent As Boolean = chk_LabelingLogevent.Checked
                 Dim labelStartEnd As Boolean = chk_LabelingStartAndDestination.Checked
                 GenerateKML(labelLogevent, labelStartEnd)
-                ' The form closes after a successful run. On an exception only the cursor is
-                ' restored.
+                ' The form closes after a successful run. On an exception the cursor is restored
+                ' and the form enabled, so it can be closed.
                 Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
                 Me.Close()
             Finally
                 Me.Cursor = Cursors.Default
+                Me.Enabled = True
             End Try
         End If
     End Sub

@@ -77,6 +77,7 @@ Public Class frm_GoogleToernuebersicht
 
         Finally
             Cursor = Cursors.Default
+            Me.Enabled = True ' also after an error (e.g. the saved folder can't be opened), so the form can be closed
         End Try
     End Sub
 

@@ -1271,6 +1271,8 @@ Partial Public Module m_Tools
             If Not TargetDir.EndsWith("\") Then
                 TargetDir &= "\"
             End If
+            ' Image.Save hands the path to GDI+ as it is (Mono maps no backslashes there): the full path.
+            TargetDir = Path.GetFullPath(TargetDir)
             Dim Ass As Assembly = Assembly.GetExecutingAssembly
             If Not File.Exists(TargetDir & "Autolog." & TT.GetText(49907)) Then
                 Dim img As Image = GetImageFromStream(Ass.GetManifestResourceStream(MainForm.GetType.Namespace & ".Autolog.png"))

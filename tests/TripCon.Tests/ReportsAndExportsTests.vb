@@ -242,6 +242,77 @@ Public Class ReportsAndExportsTests
     End Sub
 #End Region
 
+#Region "Google Earth"
+    ''' <summary>
+    ''' Saves the chosen report's Google Earth export in the export folder through its dialog; returns the folder it
+    ''' wrote (its name ends with the given text). Mono can't open a folder (Process.Start): the dialog is then left
+    ''' open, enabled, and closed by the user (here by the harness).
+    ''' </summary>
+    Private Function SaveForGoogleEarth(ending As String, ParamArray names() As String) As String
+        TC.Answer(Sub(f As Form)
+                      Try
+                          Fill(names)(f)
+                      Catch ex As System.ComponentModel.Win32Exception
+                      End Try
+                      ' after the error the user closes the dialog
+                      If f.Visible Then CType(f.Controls.Find("btn_Close", True)(0), Button).PerformClick()
+                  End Sub)
+        TC.Click("btn_GoogleEarth")
+        Assert.False(TC.Run(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name.StartsWith("frm_Google"))))
+        Dim saved As String = Directory.GetDirectories(TripCon.m_Tools.DirExportGoogleEarth).Single(Function(d) d.EndsWith(ending))
+        ' the icons the KML names
+        Assert.True(File.Exists(Path.Combine(saved, "Start.png")) AndAlso File.ReadAllText(Path.Combine(saved, "Start.kml")).Contains("Start.png"), String.Join(" ", Directory.GetFiles(saved)) & File.ReadAllText(Path.Combine(saved, "Start.kml")))
+        Return saved
+    End Function
+
+    <Fact>
+    Public Sub GoogleEarthExportsInTheExportFolder()
+        Choose(311, 1)
+        Dim leg As String = SaveForGoogleEarth("_Kiel-Laboe", "rb_SaveAsZip", "btn_CreateBericht")
+        Assert.Contains("Laboe", File.ReadAllText(Path.Combine(leg, "Start.kml")))
+        ' the picture of the first log entry
+        Assert.NotEmpty(Directory.GetFiles(leg, "Log*.jpg"))
+
+        Choose(315, 0, 1)
+        Dim trip As String = SaveForGoogleEarth("_Ostsee", "edt_Toern", "Ostsee", "rb_SaveAsZip", "btn_CreateBericht")
+        Assert.Contains("Heiligenhafen", File.ReadAllText(Path.Combine(trip, "Start.kml")))
+
+        Choose(314, 0, 1)
+        Dim overview As String = SaveForGoogleEarth("_Belte", "edt_Toern", "Belte", "rb_SaveAsZip", "btn_CreateBericht")
+        Assert.Contains("Heiligenhafen", File.ReadAllText(Path.Combine(overview, "Start.kml")))
+    End Sub
+#End Region
+
+#Region "trip menu"
+    <Fact>
+    Public Sub TripPicturesAndMultimediaExported()
+        fx.Search(SearchFrom)
+        Dim export = Function(item As ToolStripMenuItem, folder As String) As String()
+                         TC.Run(Sub()
+                                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                                    For Each trip As ListViewItem In TC.Main.lv_FoundTrips.Items
+                                        trip.Selected = trip.Index = 1
+                                    Next
+                                    ' the trip menu enables its items as it opens
+                                    TC.Main.ctx_TripMenu.Show(TC.Main.lv_FoundTrips, New Drawing.Point(5, 5))
+                                    Try
+                                        item.PerformClick()
+                                    Catch ex As System.ComponentModel.Win32Exception
+                                        ' Mono can't open the folder the files were written to
+                                    Finally
+                                        TC.Main.ctx_TripMenu.Close()
+                                    End Try
+                                End Sub)
+                         Return Directory.GetFiles(Directory.GetDirectories(folder).Single(Function(d) d.EndsWith("_Kiel-Laboe")))
+                     End Function
+        Dim pictures As String() = export(TC.Main.it_ExportPictures, TripCon.m_Tools.DirExportPicture)
+        Assert.Equal("PNG", Encoding.ASCII.GetString(File.ReadAllBytes(Assert.Single(pictures, Function(f) f.EndsWith("_1.png"))), 1, 3))
+        Dim media As String() = export(TC.Main.it_ExportMultimedia, TripCon.m_Tools.DirExportMultimedia)
+        Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Assert.Single(media, Function(f) f.EndsWith(".wma"))))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+#End Region
+
 #Region "crew report"
     <Fact>
     Public Sub CrewReportFromThePersons()

@@ -693,7 +693,7 @@ Public Class GoogleEarth
 
 			If Not IsNothing(pic) Then
 
-				pic.Save(CameraFileName)
+				pic.Save(IO.Path.GetFullPath(CameraFileName)) ' GDI+ takes the path as it is (Mono maps no backslashes there)
 				' The thumbnail is 30% of the bitmap size, divided by ten first. For example, a
 				' width of 1024 gives 1024 \ 10 * 3 = 306.
 				Imgs(0) = GetImageData($"Log{Log.LogID}.{TT.GetText(def.eLabelID.Bildername_erweiterung)}", pic.Width \ 10 * 3, pic.Height \ 10 * 3)
