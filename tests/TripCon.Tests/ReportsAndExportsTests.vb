@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
+Imports System.Data.SQLite
 Imports System.Text
 Imports System.Windows.Forms
 Imports OBLEVIO.DBConnector
@@ -310,6 +311,102 @@ Public Class ReportsAndExportsTests
         Dim media As String() = export(TC.Main.it_ExportMultimedia, TripCon.m_Tools.DirExportMultimedia)
         Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Assert.Single(media, Function(f) f.EndsWith(".wma"))))
         Assert.Empty(TC.Unanswered)
+    End Sub
+#End Region
+
+#Region "database import"
+    ''' <summary>
+    ''' Writes an export folder in 041's format of the given database, with 041's own classes: every table's rows,
+    ''' TEXT values in Base64, BLOBs in side files, and the licence information.
+    ''' </summary>
+    Private Shared Sub WriteExport(database As String, folder As String, licence As TripConExportSerialisation.TripConLizenseInformation)
+        Dim export As New TripConExportSerialisation.TripConDataExport() With {.licinf = licence}
+        Using con As New SQLiteConnection("Data Source=" & database)
+            con.Open()
+            Dim query = Function(sql As String) As List(Of Object())
+                            Dim rows As New List(Of Object())
+                            Using cmd As New SQLiteCommand(sql, con), r As SQLiteDataReader = cmd.ExecuteReader()
+                                While r.Read()
+                                    Dim values(r.FieldCount - 1) As Object
+                                    r.GetValues(values)
+                                    rows.Add(values)
+                                End While
+                            End Using
+                            Return rows
+                        End Function
+            For Each table As Object() In query("SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite_%'")
+                ' table_info: cid, name, type, notnull, dflt_value, pk
+                Dim cols As List(Of Object()) = query("PRAGMA table_info([" & CStr(table(0)) & "])")
+                Dim types As String() = cols.Select(Function(c) CStr(c(2)).ToUpperInvariant()).Select(Function(y) If({"BLOB", "INTEGER", "REAL", "NUMERIC"}.Contains(y), y, If(y = "DATETIME", "datetime", "TEXT"))).ToArray()
+                Dim t As New TripConExportSerialisation.TripConTable(CStr(table(0)))
+                For Each values As Object() In query("SELECT " & String.Join(", ", cols.Select(Function(c, i) If(types(i) = "BLOB", "[" & CStr(c(1)) & "]", "CAST([" & CStr(c(1)) & "] AS TEXT)"))) & " FROM [" & CStr(table(0)) & "]")
+                    Dim row As New TripConExportSerialisation.TripConTableRow()
+                    For i As Integer = 0 To cols.Count - 1
+                        Dim c As New TripConExportSerialisation.TripConTableColumn(CStr(cols(i)(1))) With {.ColumnType = types(i), .ColumnAutoincrement = CLng(cols(i)(5)) = 1 AndAlso types(i) = "INTEGER"}
+                        If values(i) IsNot DBNull.Value Then
+                            If types(i) = "BLOB" Then
+                                c.ColumnValue = String.Format("{0}_{1}_{2}.b64", table(0), cols(i)(1), t.Rowcount)
+                                File.WriteAllText(Path.Combine(folder, c.ColumnValue), Convert.ToBase64String(CType(values(i), Byte())))
+                            ElseIf types(i) = "TEXT" Then
+                                c.ColumnValue = Convert.ToBase64String(Encoding.UTF8.GetBytes(CStr(values(i))))
+                            Else
+                                c.ColumnValue = CStr(values(i))
+                            End If
+                        End If
+                        row.addColumn(c)
+                    Next
+                    t.addRow(row)
+                    t.Rowcount += 1
+                Next
+                ' an empty table carries its columns in one row that is not counted
+                If t.Rowcount = 0 Then
+                    Dim row As New TripConExportSerialisation.TripConTableRow()
+                    For i As Integer = 0 To cols.Count - 1
+                        row.addColumn(New TripConExportSerialisation.TripConTableColumn(CStr(cols(i)(1))) With {.ColumnType = types(i), .ColumnAutoincrement = CLng(cols(i)(5)) = 1 AndAlso types(i) = "INTEGER"})
+                    Next
+                    t.addRow(row)
+                End If
+                export.addTable(t)
+            Next
+        End Using
+        Dim xml As Byte() = Nothing, gz As Byte() = Nothing
+        TripConExportSerialisation.TripConDataSerializer.SerializeTripConDatabase(export, xml, gz)
+        File.WriteAllBytes(Path.Combine(folder, "TripConData.xml.gz"), gz)
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseImportedFromAnExportFolder()
+        ' the export: TripCon's database with one more trip (before the others) and a licence order's information
+        Dim folder As String = Path.Combine(fx.Data.Folder, "export")
+        Directory.CreateDirectory(folder)
+        Dim copy As String = Path.Combine(fx.Data.Folder, "export.tcdb")
+        File.Copy(TC.Database, copy, True)
+        Dim db As New DatabaseConnectorBase(copy)
+        db.Trips.Insert(New DV_Trip() With {.FromLocation = "Fehmarn", .FromDZ = fx.Data.From1.AddDays(-20), .ToLocation = "Burg", .ToDZ = fx.Data.From1.AddDays(-20).AddHours(3),
+            .Ship = fx.Data.Trip1.Ship, .Skipper = fx.Data.Trip1.Skipper, .Territory = fx.Data.Trip1.Territory, .Status = eStatus.Manuell}, True)
+        db.Commit()
+        db.CloseConnection()
+        WriteExport(copy, folder, New TripConExportSerialisation.TripConLizenseInformation() With {.Email = "skipper@example.org", .SerialNumbers = New List(Of String) From {"AAAAA-QQQQQ-QQQQQ"}})
+
+        Dim offered As String = Nothing
+        TC.Answer(Sub(f As Form)
+                      ' the folder dialog
+                      CType(f.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), FolderBrowserDialog).SelectedPath = folder
+                      f.DialogResult = DialogResult.OK
+                  End Sub,
+                  Sub(f As Form)
+                      Dim licence As TripCon.frm_Lizenzverwaltung = CType(f, TripCon.frm_Lizenzverwaltung)
+                      offered = licence.edt_EMail.Text & " " & String.Join(" ", licence.pnl_LicInf.GetItems().Values)
+                      licence.btn_Close.PerformClick()
+                  End Sub)
+        TC.Click("btn_DBImport")
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal("skipper@example.org AAAAA-QQQQQ-QQQQQ", offered)
+        ' the licence check stays in force
+        Assert.False(TripCon.m_Tools.lic.TCBasis)
+
+        fx.Search(fx.Data.From1.AddDays(-21))
+        Assert.Equal({"Fehmarn", "Eckernförde", "Kiel", "Laboe"}, TC.Run(Function() TC.Main.lv_FoundTrips.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DV_TripDetails).FromLocation).Reverse().ToArray()))
     End Sub
 #End Region
 
