@@ -410,6 +410,46 @@ Public Class ReportsAndExportsTests
     End Sub
 #End Region
 
+#Region "fuel report"
+    <Fact>
+    Public Sub FuelReportFromTheRefuelling()
+        ' Each step acts a little later, from the dialog's own message loop (a dialog may fill its lists after it shows).
+        Dim later = Function(act As Action(Of Form)) As Action(Of Form)
+                        Return Sub(f As Form)
+                                   Dim timer As New Timer With {.Interval = 300}
+                                   AddHandler timer.Tick, Sub()
+                                                          timer.Dispose()
+                                                          act(f)
+                                                      End Sub
+                                   timer.Start()
+                               End Sub
+                    End Function
+        TC.Answer(later(Sub(f As Form)
+                            Dim ships As TripCon.frmSchiffe2 = CType(f, TripCon.frmSchiffe2)
+                            ships.lst_Schiffe.SelectedItem = ships.lst_Schiffe.Items.Cast(Of DC_Ship).First(Function(s) s.ShipName = "Albatros")
+                            ships.btn_Refueling.PerformClick()
+                            ships.btn_Close.PerformClick()
+                        End Sub),
+                  later(Sub(f As Form)
+                            Dim refuelling As TripCon.frm_Refueling = CType(f, TripCon.frm_Refueling)
+                            refuelling.btn_CreateReport.PerformClick()
+                            ' the refuelling stays open while the report is made
+                            Dim sw As Stopwatch = Stopwatch.StartNew()
+                            Do While Application.OpenForms.Cast(Of Form).Any(Function(x) x.Name = "frm_CreateReport") AndAlso sw.Elapsed.TotalMinutes < 3
+                                Application.DoEvents()
+                                Threading.Thread.Sleep(50)
+                            Loop
+                            refuelling.btn_Close.PerformClick()
+                        End Sub),
+                  later(Sub(f As Form) CType(f, TripCon.frm_QuestRptFuelReport).btn_CreateBericht.PerformClick()))
+        TC.Click("btn_EdtSchiffsdaten")
+        ' FuelReport names its file as the crew report does
+        Dim t As String = Pdf(WaitForReport(fx.Temp, "CrewReport_*.pdf")(0))
+        Assert.Contains("Albatros", t)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+#End Region
+
 #Region "crew report"
     <Fact>
     Public Sub CrewReportFromThePersons()
