@@ -145,17 +145,29 @@ End Class
 ''' <summary>
 ''' TripCon started as a program with a licence order (*.tcl) on its command line, as a new user would: the quick start
 ''' closed (Escape), licence management opens with the order's serial numbers. Seen through the X windows' names
-''' (xwininfo, xdotool).
+''' (xwininfo, xdotool) on an X server of its own: on the test process's display, a window of another test that owns
+''' the clipboard (and answers only while the harness acts) keeps TripCon's start waiting in Clipboard.ContainsImage.
 ''' </summary>
 <Collection("CommonAppData")>
 Public Class LicenceCommandLineTests
 
-    Private Shared Function X(Program As String, Arguments As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Private Shared Function X(Display As String, Program As String, Arguments As String) As String
+        Dim info As New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables("DISPLAY") = Display
+        Dim p As Process = Process.Start(info)
         Dim output As String = p.StandardOutput.ReadToEnd()
         p.WaitForExit()
         Return output
     End Function
+
+    Private Shared Sub Kill(p As Process)
+        If p Is Nothing Then Return
+        Try
+            p.Kill()
+        Catch ex As Exception When p.HasExited
+        End Try
+        p.WaitForExit()
+    End Sub
 
     <Fact>
     Public Sub TclFileOnTheCommandLineOpensLicenceManagement()
@@ -166,20 +178,29 @@ Public Class LicenceCommandLineTests
             File.WriteAllText(tcl, "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf & "<tcl>" & vbLf &
                               "  <email>skipper@example.org</email>" & vbLf &
                               "  <Serialnumber name=""TCLogbook"">AAAAA-QQQQQ-QQQQQ</Serialnumber>" & vbLf & "</tcl>" & vbLf)
-            Dim tripcon As Process = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(ExInstAppTests.Bin, "TripCon.exe"), tcl)) With {.UseShellExecute = False, .WorkingDirectory = folder})
+            Dim xvfb As Process = Nothing
+            Dim tripcon As Process = Nothing
             Try
+                ' Xvfb picks a free display and writes its number once it takes connections.
+                xvfb = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 1280x1024x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
+                Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(ExInstAppTests.Bin, "TripCon.exe"), tcl)) With {.UseShellExecute = False, .WorkingDirectory = folder}
+                info.EnvironmentVariables("DISPLAY") = display
+                tripcon = Process.Start(info)
+
+                ' Until licence management lists the order's serial or TripCon has ended; the time is a bound for a hang only.
                 Dim windows As String = String.Empty
-                Dim until As Date = Date.Now.AddSeconds(90)
-                Do Until windows.Contains("""AAAAA-QQQQQ-QQQQQ""") OrElse Date.Now > until OrElse tripcon.HasExited
-                    Threading.Thread.Sleep(2000)
-                    windows = X("xwininfo", "-root -tree")
-                    If windows.Contains("""frm QuickStart") Then X("xdotool", "key Escape")
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do Until windows.Contains("""AAAAA-QQQQQ-QQQQQ""") OrElse tripcon.HasExited OrElse sw.Elapsed.TotalMinutes > 3
+                    Threading.Thread.Sleep(500)
+                    windows = X(display, "xwininfo", "-root -tree")
+                    If windows.Contains("""frm QuickStart") Then X(display, "xdotool", "key Escape")
                 Loop
                 Assert.Contains("""AAAAA-QQQQQ-QQQQQ""", windows)
                 Assert.Contains("""Logbook""", windows)
             Finally
-                If Not tripcon.HasExited Then tripcon.Kill()
-                tripcon.WaitForExit()
+                Kill(tripcon)
+                Kill(xvfb)
                 Directory.Delete(folder, True)
             End Try
         End Using
