@@ -795,7 +795,7 @@ Partial Module m_main1
     ''' Does nothing if the updater is not next to the application. Start errors are ignored.
     ''' </summary>
     Public Sub StartUpdater(ByVal unknownModul As String)
-        Dim Path As String = System.IO.Path.Combine(AppPath(False), "TripConUpdater.exe")
+        Dim Path As String = System.IO.Path.Combine(Application.StartupPath, "TripConUpdater.exe")
         If System.IO.File.Exists(Path) Then
             Dim p As New ProcessStartInfo(Path)
             If Not String.IsNullOrEmpty(unknownModul) Then

@@ -16,6 +16,8 @@ Public NotInheritable Class LicenceFixture
 
     Public ReadOnly TC As New TripConHarness()
     Private ReadOnly Server As HttpListener
+    ''' <summary>The activation server stand-in's address.</summary>
+    Public ReadOnly Address As String
     ''' <summary>Where licence management writes the request file.</summary>
     Public ReadOnly RequestFile As String = Path.GetFullPath(Path.Combine(OBLEVIO.Common.SpecialFolders.GetSpecialFolder(OBLEVIO.Common.SpecialFolders.eSpecialFolder.UserFolder), "TripCon.tca"))
 
@@ -25,6 +27,7 @@ Public NotInheritable Class LicenceFixture
         Dim address As String = String.Format("http://127.0.0.1:{0}/", CType(free.LocalEndpoint, IPEndPoint).Port)
         free.Stop()
         Server = ActivationServer.Server.Start(address)
+        Me.Address = address
         Global.TripCon.My.MySettings.Default("ActivationServer") = address
         File.Delete(RequestFile)
         ' A new user closes the quick start (no ship is stored yet).
@@ -138,6 +141,112 @@ Public Class LicenceTests
         Assert.Contains("AAAAA-QQQQQ-QQQQQ", refusal)
         Assert.Contains("BASIC-SERIAL-OF-THE-TEST", refusal)
         Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' An activation answered with state 0 (the number of activations is reached: no licence) opens the declaration
+    ''' (its page is not shown here: Mono's WebBrowser has no engine). The answer comes from the test's own peer on 127.0.0.1.
+    ''' </summary>
+    <Fact>
+    Public Sub ActivationLimitAnswerShowsTheDeclaration()
+        Dim peer As New TcpListener(IPAddress.Loopback, 0)
+        peer.Start()
+        Dim address As String = String.Format("http://127.0.0.1:{0}/", CType(peer.LocalEndpoint, IPEndPoint).Port)
+        peer.Stop()
+        Dim server As New HttpListener()
+        server.Prefixes.Add(address)
+        server.Start()
+        server.BeginGetContext(Sub(r As IAsyncResult)
+                                   Dim c As HttpListenerContext = server.EndGetContext(r)
+                                   Dim answer As Byte() = Text.Encoding.UTF8.GetBytes("{""state"":0,""htm"":""<html><body>Declaration of the test</body></html>""}")
+                                   c.Response.OutputStream.Write(answer, 0, answer.Length)
+                                   c.Response.Close()
+                               End Sub, Nothing)
+        Global.TripCon.My.MySettings.Default("ActivationServer") = address
+        Dim declaration As String() = Nothing
+        Try
+            TC.Answer(Sub(f As Form)
+                          Dim lic As frm_Lizenzverwaltung = CType(f, frm_Lizenzverwaltung)
+                          lic.edt_EMail.Text = "skipper@example.org"
+                          lic.pnl_LicInf.AddItem(New DV_SerialNumber With {.Option = eOption.TCBasis, .SerialNumber = "BASIC-SERIAL-OF-THE-TEST"}, Nothing)
+                          lic.btn_GenerateLizenzanforderung.PerformClick()
+                          lic.btn_Close.PerformClick()
+                      End Sub,
+                      Sub(f As Form)
+                          Dim d As TorroTix.frm_AnnihilationDeclaration = CType(f, TorroTix.frm_AnnihilationDeclaration)
+                          declaration = {d.Text, d.lbl_Info.Text}
+                          d.Close()
+                      End Sub)
+            OpenLicenceManagement()
+        Finally
+            Global.TripCon.My.MySettings.Default("ActivationServer") = F.Address
+            server.Close()
+        End Try
+
+        Assert.Equal(TT.GetText(eLabelID._76354), declaration(0))
+        Assert.Equal(TT.GetText(eLabelID._76353), declaration(1))
+        Assert.Empty(TC.Unanswered)
+        Assert.False(m_Tools.lic.TCBasis)
+    End Sub
+
+    ''' <summary>
+    ''' Search for updates on the System tab starts the updater beside TripCon, with no option code. The updater gets a
+    ''' registry of its own, where it finds no installed TripCon: it stays open with its message and goes online for nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchForUpdatesStartsTheUpdater()
+        Dim args As String() = Environment.GetCommandLineArgs()
+        Dim reg As String = Path.Combine(Path.GetTempPath(), "reg-" & Guid.NewGuid().ToString("N"))
+        Dim own As String = Process.GetCurrentProcess().Id.ToString()
+        Dim updater As Process = Nothing
+        Dim command As String = Nothing
+        ' TripCon looks for the updater in its own folder (Application.StartupPath): the process's command line is set to
+        ' TripCon's program file, as when TripCon is started from bin/.
+        ExInstAppFormTests.mono_runtime_set_main_args(1, {Path.Combine(ExInstAppTests.Bin, "TripCon.exe")})
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", reg)
+        Try
+            TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
+            TC.Click("it_SearchForUpdates")
+            ' The updater is a child of this process (/proc/<id>/stat gives the parent, cmdline the command).
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do While updater Is Nothing AndAlso sw.Elapsed.TotalSeconds < 30
+                For Each p As String In Directory.GetDirectories("/proc")
+                    Try
+                        If File.ReadAllText(Path.Combine(p, "stat")).Split(")"c).Last().Split(" "c)(2) = own Then
+                            Dim line As String = File.ReadAllText(Path.Combine(p, "cmdline")).Replace(ChrW(0), " ").Trim()
+                            If line.Contains("TripConUpdater.exe") Then
+                                command = line
+                                updater = Process.GetProcessById(Integer.Parse(Path.GetFileName(p)))
+                            End If
+                        End If
+                    Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is ArgumentException
+                    End Try
+                Next
+                Threading.Thread.Sleep(200)
+            Loop
+            Assert.NotNull(updater)
+            Assert.EndsWith(" " & Path.Combine(ExInstAppTests.Bin, "TripConUpdater.exe"), command)
+            ' Its window opens (it finds its settings beside it).
+            Dim windows As String = String.Empty
+            Do Until windows.Contains("""TripCon Updater""") OrElse updater.HasExited OrElse sw.Elapsed.TotalSeconds > 60
+                Threading.Thread.Sleep(200)
+                Dim x As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                windows = x.StandardOutput.ReadToEnd()
+                x.WaitForExit()
+            Loop
+            Assert.Contains("""TripCon Updater""", windows)
+        Finally
+            ExInstAppFormTests.mono_runtime_set_main_args(args.Length, args)
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Nothing)
+            If updater IsNot Nothing Then
+                Try
+                    updater.Kill()
+                Catch ex As Exception When updater.HasExited
+                End Try
+                updater.WaitForExit()
+            End If
+            If Directory.Exists(reg) Then Directory.Delete(reg, True)
+        End Try
     End Sub
 
 End Class
