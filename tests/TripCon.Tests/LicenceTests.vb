@@ -252,13 +252,25 @@ Public Class LicenceTests
 End Class
 
 ''' <summary>
-''' TripCon started as a program with a licence order (*.tcl) on its command line, as a new user would: the quick start
-''' closed (Escape), licence management opens with the order's serial numbers. Seen through the X windows' names
-''' (xwininfo, xdotool) on an X server of its own: on the test process's display, a window of another test that owns
-''' the clipboard (and answers only while the harness acts) keeps TripCon's start waiting in Clipboard.ContainsImage.
+''' TripCon started as a program with a file on its command line, as a new user would (the quick start closed with
+''' Escape): a licence order (*.tcl) opens licence management with its serial numbers, a licence file (*.tcr) is copied to
+''' the data folder, a database (*.tcdb) replaces the one there. Seen through the X windows' names (xwininfo, xdotool) and
+''' the data folder, on an X server of its own: on the test process's display, a window of another test that owns the
+''' clipboard (and answers only while the harness acts) keeps TripCon's start waiting in Clipboard.ContainsImage.
 ''' </summary>
 <Collection("CommonAppData")>
 Public Class LicenceCommandLineTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "tcl-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
+    End Sub
 
     Private Shared Function X(Display As String, Program As String, Arguments As String) As String
         Dim info As New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
@@ -278,40 +290,84 @@ Public Class LicenceCommandLineTests
         p.WaitForExit()
     End Sub
 
+    ''' <summary>
+    ''' Starts TripCon with the file as its argument on an X server of its own and reads its windows until Done holds
+    ''' or TripCon has ended (the time bounds a hang only). TripCon and the X server are ended in all cases. Returns
+    ''' the last window tree.
+    ''' </summary>
+    Private Function StartWith(Argument As String, Done As Func(Of String, Boolean)) As String
+        Dim xvfb As Process = Nothing
+        Dim tripcon As Process = Nothing
+        Try
+            ' Xvfb picks a free display and writes its number once it takes connections.
+            xvfb = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 1280x1024x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
+            Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(ExInstAppTests.Bin, "TripCon.exe"), Argument)) With {.UseShellExecute = False, .WorkingDirectory = Folder}
+            info.EnvironmentVariables("DISPLAY") = display
+            tripcon = Process.Start(info)
+
+            Dim windows As String = String.Empty
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do Until Done(windows) OrElse tripcon.HasExited OrElse sw.Elapsed.TotalMinutes > 3
+                Threading.Thread.Sleep(500)
+                windows = X(display, "xwininfo", "-root -tree")
+                If windows.Contains("""frm QuickStart") Then X(display, "xdotool", "key Escape")
+            Loop
+            Return windows
+        Finally
+            Kill(tripcon)
+            Kill(xvfb)
+        End Try
+    End Function
+
     <Fact>
     Public Sub TclFileOnTheCommandLineOpensLicenceManagement()
         Using TC As New TripConHarness()
-            Dim folder As String = Path.Combine(Path.GetTempPath(), "tcl-" & Guid.NewGuid().ToString("N"))
-            Directory.CreateDirectory(folder)
-            Dim tcl As String = Path.Combine(folder, "order.tcl")
+            Dim tcl As String = Path.Combine(Folder, "order.tcl")
             File.WriteAllText(tcl, "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf & "<tcl>" & vbLf &
                               "  <email>skipper@example.org</email>" & vbLf &
                               "  <Serialnumber name=""TCLogbook"">AAAAA-QQQQQ-QQQQQ</Serialnumber>" & vbLf & "</tcl>" & vbLf)
-            Dim xvfb As Process = Nothing
-            Dim tripcon As Process = Nothing
-            Try
-                ' Xvfb picks a free display and writes its number once it takes connections.
-                xvfb = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 1280x1024x24 -nolisten tcp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim display As String = ":" & xvfb.StandardOutput.ReadLine()
-                Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}""", Path.Combine(ExInstAppTests.Bin, "TripCon.exe"), tcl)) With {.UseShellExecute = False, .WorkingDirectory = folder}
-                info.EnvironmentVariables("DISPLAY") = display
-                tripcon = Process.Start(info)
 
-                ' Until licence management lists the order's serial or TripCon has ended; the time is a bound for a hang only.
-                Dim windows As String = String.Empty
-                Dim sw As Stopwatch = Stopwatch.StartNew()
-                Do Until windows.Contains("""AAAAA-QQQQQ-QQQQQ""") OrElse tripcon.HasExited OrElse sw.Elapsed.TotalMinutes > 3
-                    Threading.Thread.Sleep(500)
-                    windows = X(display, "xwininfo", "-root -tree")
-                    If windows.Contains("""frm QuickStart") Then X(display, "xdotool", "key Escape")
-                Loop
-                Assert.Contains("""AAAAA-QQQQQ-QQQQQ""", windows)
-                Assert.Contains("""Logbook""", windows)
-            Finally
-                Kill(tripcon)
-                Kill(xvfb)
-                Directory.Delete(folder, True)
-            End Try
+            Dim windows As String = StartWith(tcl, Function(w) w.Contains("""AAAAA-QQQQQ-QQQQQ"""))
+
+            Assert.Contains("""AAAAA-QQQQQ-QQQQQ""", windows)
+            Assert.Contains("""Logbook""", windows)
+        End Using
+    End Sub
+
+    ''' <summary>The test's file is no licence (TripCon tells it can't read it and stays unlicensed).</summary>
+    <Fact>
+    Public Sub TcrFileOnTheCommandLineIsCopiedToTheDataFolder()
+        Using TC As New TripConHarness()
+            Dim tcr As String = Path.Combine(Folder, "order.tcr")
+            File.WriteAllText(tcr, "No licence: a file of the test.")
+            Dim copy As String = Path.Combine(TripConHarness.DataDir, "TripCon.tcr")
+
+            StartWith(tcr, Function(w) File.Exists(copy) AndAlso New FileInfo(copy).IsReadOnly)
+
+            Assert.Equal(File.ReadAllBytes(tcr), File.ReadAllBytes(copy))
+            Assert.True(New FileInfo(copy).IsReadOnly)
+        End Using
+    End Sub
+
+    ''' <summary>The database passed (with a ship) is copied over the data folder's, to be used from the next start.</summary>
+    <Fact>
+    Public Sub TcdbFileOnTheCommandLineReplacesTheDatabase()
+        Using TC As New TripConHarness()
+            Dim tcdb As String = Path.Combine(Folder, "Aurora.tcdb")
+            File.Copy(Path.Combine(ExInstAppTests.Bin, "TripCon.tcdb"), tcdb)
+            Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(tcdb)
+            dbc.Ships.Insert(New DC_Ship With {.ShipName = "Aurora", .Number = "GER 1", .Active = eActive.active}, True)
+            dbc.CloseConnection()
+            Dim passed As Byte() = File.ReadAllBytes(tcdb)
+            Dim replaced As Boolean = False
+
+            StartWith(tcdb, Function(w)
+                                replaced = replaced OrElse File.ReadAllBytes(TC.Database).SequenceEqual(passed)
+                                Return replaced
+                            End Function)
+
+            Assert.True(replaced)
         End Using
     End Sub
 
