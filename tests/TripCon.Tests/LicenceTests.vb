@@ -117,6 +117,8 @@ Public Class LicenceTests
                       lic.btn_AddSerialNumber.PerformClick()
                       lic.edt_SerialNumber.Text = "AAAAA-QQQQQ-QQQQQ"
                       lic.btn_AddSerialNumber.PerformClick()
+                      lic.edt_SerialNumber.Text = "BBBBB-QQQQQ-QQQQQ"
+                      lic.btn_AddSerialNumber.PerformClick()
                       lic.edt_EMail.Text = "skipper.example.org"
                       lic.btn_GenerateLizenzanforderung.PerformClick()
                       lic.edt_EMail.Text = "skipper@example.org"

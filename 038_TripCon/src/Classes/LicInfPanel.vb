@@ -143,8 +143,9 @@ Namespace Classes
         Friend Function GetItems() As Dictionary(Of eOption, String)
             Dim res As New Dictionary(Of eOption, String)
             For Each i In pItem
-                ' Add throws on a repeated option, so entries must be unique per option.
-                res.Add(i.SN.Option, i.SN.SerialNumber)
+                ' One serial per option: of the serials this version can't read (listed as "???", all
+                ' of one option) the first is taken.
+                If Not res.ContainsKey(i.SN.Option) Then res.Add(i.SN.Option, i.SN.SerialNumber)
             Next
             Return res
         End Function
