@@ -145,6 +145,31 @@ Public Class LicenceTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+    ''' <summary>A licence order (*.tcl) opened with licence management's import button lists its serial and address.</summary>
+    <Fact>
+    Public Sub LicenceOrderOpenedInLicenceManagement()
+        Dim tcl As String = Path.Combine(Path.GetTempPath(), "order-" & Guid.NewGuid().ToString("N") & ".tcl")
+        File.WriteAllText(tcl, "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf & "<tcl>" & vbLf &
+                          "  <email>skipper@example.org</email>" & vbLf &
+                          "  <Serialnumber name=""TCLogbook"">AAAAA-QQQQQ-QQQQQ</Serialnumber>" & vbLf & "</tcl>" & vbLf)
+        Dim listed As String() = Nothing
+        Try
+            TC.Answer(Sub(f As Form)
+                          Dim lic As frm_Lizenzverwaltung = CType(f, frm_Lizenzverwaltung)
+                          lic.btn_OpenTCL.PerformClick()
+                          listed = {lic.edt_EMail.Text, String.Join(" ", lic.pnl_LicInf.GetItems().Values)}
+                          lic.btn_Close.PerformClick()
+                      End Sub,
+                      TripConHarness.FileName(tcl))
+            OpenLicenceManagement()
+        Finally
+            File.Delete(tcl)
+        End Try
+
+        Assert.Equal({"skipper@example.org", "AAAAA-QQQQQ-QQQQQ"}, listed)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
     ''' <summary>
     ''' An activation answered with state 0 (the number of activations is reached: no licence) opens the declaration
     ''' (its page is not shown here: Mono's WebBrowser has no engine). The answer comes from the test's own peer on 127.0.0.1.
