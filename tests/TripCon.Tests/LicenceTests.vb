@@ -224,6 +224,7 @@ Public Class LicenceTests
     Public Sub SearchForUpdatesStartsTheUpdater()
         Dim args As String() = Environment.GetCommandLineArgs()
         Dim reg As String = Path.Combine(Path.GetTempPath(), "reg-" & Guid.NewGuid().ToString("N"))
+        Dim oldReg As String = Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH")
         Dim own As String = Process.GetCurrentProcess().Id.ToString()
         Dim updater As Process = Nothing
         Dim command As String = Nothing
@@ -264,7 +265,7 @@ Public Class LicenceTests
             Assert.Contains("""TripCon Updater""", windows)
         Finally
             ExInstAppFormTests.mono_runtime_set_main_args(args.Length, args)
-            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Nothing)
+            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", oldReg)
             If updater IsNot Nothing Then
                 Try
                     updater.Kill()
