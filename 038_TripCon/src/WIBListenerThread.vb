@@ -20,7 +20,7 @@ Public Class WIBListenerThread
     Private ReadOnly LastFromWIBLock As New Object
     Private Data As New List(Of String)
     Private index As Integer
-    Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, ByVal lpszClass As String, ByVal lpszWindow As String) As IntPtr
+    Declare Function FindWindowEx Lib "user32" Alias "FindWindowExA" (ByVal hwndParent As IntPtr, ByVal hwndChildAfter As IntPtr, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpszClass As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpszWindow As String) As IntPtr
     Declare Function QueryPerformanceCounter Lib "Kernel32" (ByRef X As Long) As Short
     Declare Function QueryPerformanceFrequency Lib "Kernel32" (ByRef X As Long) As Short
 

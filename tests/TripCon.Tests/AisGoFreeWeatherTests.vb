@@ -326,4 +326,29 @@ Public Class AisGoFreeWeatherTests
         Assert.Equal(1, TC.Seen.Count)
     End Sub
 
+    <Fact>
+    Public Sub BarometerBoxPressureBarographAndReportsArrive()
+        ' The box's memory (read by its driver's stand-in): a WIB reading 1005.4 hPa, its barograph of the
+        ' last hour in quarter hours and a weather report.
+        Dim data As String = Path.Combine(Path.GetTempPath(), "wib-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim t As Date = Date.Now.AddMinutes(-Date.Now.Minute Mod 15)
+        File.WriteAllLines(data, {"device 6", "pressure 1005.4", "temperature 15", "msg 0 DWD01 Westliche Ostsee: West 5."}.Concat(
+                           Enumerable.Range(0, 5).Select(Function(q) t.AddMinutes(-15 * q).ToString("'baro " & (1002 + q) & "' yy MM dd HH mm 00"))))
+        Environment.SetEnvironmentVariable("WIBDLL_DATA", data)
+        Try
+            ' The barometer thread TripCon started injects the box's $TCXDR; the console shows the pressure.
+            Assert.True(TC.WaitFor(Function() TC.Main.clive.ILLuftdruck.Value.GetValueOrDefault() = 1005, 10))
+
+            Dim list As ListBox = TC.Find(Of ListBox)("lst_WEWeather")
+            TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Weather)
+            TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
+            Dim items As DC_Weather() = TC.Run(Function() list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).Select(Function(i) CType(i.Item, DC_Weather)).ToArray())
+            Assert.Single(items, Function(w) TripCon.WeatherStuff.IsBarograph(w.Filename) AndAlso w.Image IsNot Nothing)
+            Assert.Single(items, Function(w) w.ValueTxt = "Westliche Ostsee: West 5." AndAlso w.Filename.StartsWith("DWD01."))
+        Finally
+            Environment.SetEnvironmentVariable("WIBDLL_DATA", Nothing)
+            File.Delete(data)
+        End Try
+    End Sub
+
 End Class
