@@ -4,7 +4,8 @@
  *   device N                       WIB.eDevice value of the box
  *   pressure HPA                   current air pressure
  *   temperature CELSIUS            current temperature
- *   baro HPA YY MM DD HH MI SS     one barograph element
+ *   baro HPA YY MM DD HH MI SS     one barograph element (the box keeps 2881: 48 hours by minute;
+ *                                  a slot past those given reads as empty, all zero)
  *   msg TYPE ID TEXT               one message, TYPE a WIB.eTypeOfMessage value
  * Built by 036's project with gcc and mapped by WIBReaderDll.dll.config. */
 #include <stdio.h>
@@ -107,8 +108,10 @@ int WibGetMessage(int type, int index, void *data)
 		return 1;
 	}
 	if (type == BAROGRAPH) {
-		if (index < 0 || index >= nbaro)
+		if (index < 0 || index >= nbaro) {
+			memset(data, 0, sizeof(baro_t));
 			return 0;
+		}
 		memcpy(data, &baro[index], sizeof(baro_t));
 		return 1;
 	}

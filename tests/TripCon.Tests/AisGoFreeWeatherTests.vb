@@ -23,7 +23,7 @@ Public Class AisGoFreeWeatherTests
         Public ReadOnly TC As New TripConHarness()
         Public Trip As DV_Trip
         Public Skipper As DC_Person
-        ''' <summary>A ship, its skipper and a trip left open at the last run, so TripCon starts with it open.</summary>
+        ''' <summary>A ship, its skipper and a trip with its skipper in the crew (as a trip start makes it) left open at the last run, so TripCon starts with it open.</summary>
         Public Sub New()
             Dim dbc As New DatabaseConnectorBase(TC.Database)
             Dim ship As New DC_Ship With {.ShipName = "Seeschwalbe", .Active = eActive.Active}
@@ -34,6 +34,7 @@ Public Class AisGoFreeWeatherTests
             Trip = New DV_Trip With {.Ship = ship, .Skipper = skipper, .Territory = New DV_ParamValue(),
                                      .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = Date.UtcNow.AddHours(-1), .ToDZ = Date.UtcNow.AddHours(-1)}
             dbc.Trips.Insert(Trip, True)
+            dbc.Crew.Insert(New DV_Crew With {.Person = skipper, .TripID = Trip.ID, .Active = eActive.Active}, True)
             Dim open As DV_Config = dbc.Config.GetConfig(TConfig.OpenTrip)
             open.I = Trip.ID
             dbc.Config.Update(open, True)
@@ -328,12 +329,12 @@ Public Class AisGoFreeWeatherTests
 
     <Fact>
     Public Sub BarometerBoxPressureBarographAndReportsArrive()
-        ' The box's memory (read by its driver's stand-in): a WIB reading 1005.4 hPa, its barograph of the
-        ' last hour in quarter hours and a weather report.
+        ' The box's memory (read by its driver's stand-in): a WIB reading 1005.4 hPa, its barograph of 48 hours
+        ' by minute (2881 elements, as the box keeps them) and a weather report.
         Dim data As String = Path.Combine(Path.GetTempPath(), "wib-" & Guid.NewGuid().ToString("N") & ".txt")
-        Dim t As Date = Date.Now.AddMinutes(-Date.Now.Minute Mod 15)
+        Dim t As Date = Date.Now.AddMinutes(-2880)
         File.WriteAllLines(data, {"device 6", "pressure 1005.4", "temperature 15", "msg 0 DWD01 Westliche Ostsee: West 5."}.Concat(
-                           Enumerable.Range(0, 5).Select(Function(q) t.AddMinutes(-15 * q).ToString("'baro " & (1002 + q) & "' yy MM dd HH mm 00"))))
+                           Enumerable.Range(0, 2881).Select(Function(m) t.AddMinutes(m).ToString("'baro " & (995 + m \ 288) & "' yy MM dd HH mm 00"))))
         Environment.SetEnvironmentVariable("WIBDLL_DATA", data)
         Try
             ' The barometer thread TripCon started injects the box's $TCXDR; the console shows the pressure.
@@ -348,6 +349,36 @@ Public Class AisGoFreeWeatherTests
         Finally
             Environment.SetEnvironmentVariable("WIBDLL_DATA", Nothing)
             File.Delete(data)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ALogEntrySetsAWaypointOnThePlotter()
+        Dim plotter As New PlotterPeer("127.0.0.3")
+        Try
+            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
+                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.3", "00:11:22:33:44:77")
+                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
+                                                                        End Function)
+            TC.Run(Sub()
+                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
+                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+                   End Sub)
+            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            Dim before As Integer = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(Fixture.Trip.ID).Count)
+            Licensed(Sub() TC.Run(Sub()
+                                      TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                      TC.Main.clive.btn_LiveWriteLogentry.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(TC.Main.clive.btn_LiveWriteLogentry, {EventArgs.Empty})
+                                  End Sub))
+            Assert.Equal(before + 1, TC.Run(Function() TripCon.db.DK_Log.GetListeLog(Fixture.Trip.ID).Count))
+            WaitFor(Function() plotter.Texts.Contains("{""EventSet"":[{""id"":6}]}"))
+            Assert.Empty(TC.Unanswered)
+        Finally
+            plotter.Stop()
+            TC.Run(Sub()
+                       TripCon.m_Tools.DisconnectMFD()
+                       TripCon.m_Tools.goFree.DisconnectAllDevices()
+                   End Sub)
         End Try
     End Sub
 
