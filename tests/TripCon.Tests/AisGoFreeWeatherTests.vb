@@ -307,23 +307,30 @@ Public Class AisGoFreeWeatherTests
         TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
         Assert.Contains("Seewetter.txt", names())
 
-        ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
-        Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
+        ' A click on the report previews its text.
         Dim report As Integer = Array.IndexOf(names(), "Seewetter.txt")
-        TC.Run(Sub() list.SelectedIndex = report)
+        TC.Run(Sub()
+                   list.ClearSelected()
+                   list.SelectedIndex = report
+               End Sub)
+        Assert.Equal("Westliche Ostsee: West 5.", TC.Run(Function() TC.Main.edt_WEPreview.Text))
+
+        ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
+        Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Where(Function(w) w.Filename = "Seewetter.txt").Count())
         TC.Answer(TripConHarness.Result(1))
         TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
         Assert.Equal(1, TC.Seen.Count)
         Assert.Equal(0, stored())
+        Dim all As Integer = TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
         Licensed(Sub()
                      TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
                      Assert.Equal(1, stored())
                      TC.Run(Sub()
-                                list.SelectedIndex = -1
+                                list.ClearSelected()
                                 TC.Main.btn_WESave.PerformClick()
                             End Sub)
                  End Sub)
-        Assert.Equal(1, stored())
+        Assert.Equal(all + 1, TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count))
         Assert.Equal(1, TC.Seen.Count)
     End Sub
 
@@ -380,6 +387,67 @@ Public Class AisGoFreeWeatherTests
                        TripCon.m_Tools.goFree.DisconnectAllDevices()
                    End Sub)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEntrysTripShowsItsWeatherWithPreviews()
+        ' A text report and a weather chart stored during the trip, and an entry of the trip.
+        Dim dbc As New DatabaseConnectorBase(TC.Database)
+        Dim chart As New MemoryStream()
+        Using b As New Bitmap(40, 30)
+            b.Save(chart, Imaging.ImageFormat.Png)
+        End Using
+        Dim text As New DC_Weather With {.ValueType = eWeatherValueType.txt, .ValueTxt = "Kieler Bucht: Nordost 4.", .Filename = "Kieler Bucht.txt", .ReportDZ = Date.Now.AddMinutes(-30), .CreateDZ = Date.Now}
+        Dim image As New DC_Weather With {.ValueType = eWeatherValueType.image, .ValueImage = chart, .Filename = "Bodendruck.png", .Comment = "Analyse", .ReportDZ = Date.Now.AddMinutes(-20), .CreateDZ = Date.Now}
+        dbc.Weather.Insert(text, True)
+        dbc.Weather.Insert(image, True)
+        Dim entry As New DV_Log With {.Trip = Fixture.Trip, .LogWriter = Fixture.Skipper, .TripDZ = Date.UtcNow, .Position = New DC_VPosition With {.Latitude = 3270, .Longitude = 630}}
+        dbc.Logentries.Insert(entry, False, True)
+        dbc.CloseConnection()
+        Dim log As DV_Log = TC.Run(Function() TripCon.db.DK_Log.GetLog(entry.ID))
+
+        ' The entry's trip, its weather: the newest first, each with its preview.
+        Dim previews As New List(Of String)
+        Dim opened As List(Of FileInfo) = Nothing
+        TC.Answer(Sub(f As Form)
+                      Ctl(Of Button)(f, "btn_ViewWetter").PerformClick()
+                      f.Close()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim list As ListBox = Ctl(Of ListBox)(f, "lst_WEWeather")
+                      Dim pic As PictureBox = Ctl(Of PictureBox)(f, "pic_WEPreview")
+                      For Each name As String In {"Bodendruck.png", "Kieler Bucht.txt"}
+                          ' A click on an item (the list lets several be chosen).
+                          list.ClearSelected()
+                          list.SelectedIndex = list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).ToList().FindIndex(Function(i) CType(i.Item, DC_Weather).Filename = name)
+                          previews.Add(If(pic.Visible, pic.Image.Width & "x" & pic.Image.Height, Ctl(Of RichTextBox)(f, "edt_WEPreview").Text) & "|" & Ctl(Of TextBox)(f, "edt_WEComment").Text)
+                      Next
+                      ' A click on the chart hands it as a file to the image viewer (Mono starts none for a document).
+                      list.ClearSelected()
+                      list.SelectedIndex = 0
+                      Dim since As Date = Date.Now.AddSeconds(-1)
+                      Try
+                          pic.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pic, {EventArgs.Empty})
+                      Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
+                      End Try
+                      opened = New DirectoryInfo(Path.GetTempPath()).GetFiles("tmp*").Where(Function(x) x.LastWriteTime >= since AndAlso x.Extension <> ".tmp").ToList()
+                      Ctl(Of Button)(f, "btn_Close").PerformClick()
+                  End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
+                   TC.Main.ReviewEntry(log)
+                   Ctl(Of Button)(TC.Main.ViewConsole, "btn_TripButton").PerformClick()
+               End Sub)
+        Assert.Equal(2, TC.Seen.Count)
+        Assert.StartsWith("frm_ViewWetter", TC.Seen.Last())
+        Assert.Equal({"40x30|Analyse", "Kieler Bucht: Nordost 4.|"}, previews)
+        Assert.Contains(opened, Function(x)
+                                    Using b As New Bitmap(x.FullName)
+                                        Return b.Width = 40 AndAlso b.Height = 30
+                                    End Using
+                                End Function)
+        opened.ForEach(Sub(x) x.Delete())
+        Assert.True(TC.Run(Function() TC.Main.Enabled), "main window left disabled")
     End Sub
 
 End Class
