@@ -201,7 +201,7 @@ Public Class frm_AISInfo
       End If
     End If
 
-    osm = New OsmData(log.TripDZ, ownPosition, log.Trip.Ship.ShipName)
+    osm = New OsmData(log.TripDZ, ownPosition, If(IsNothing(log.Trip.Ship) = False, log.Trip.Ship.ShipName, String.Empty))
     lv.Items.Clear()
     If aisData Is Nothing = False Then
       For Each pair In aisData.dict

@@ -451,3 +451,24 @@ Public Class AisGoFreeWeatherTests
     End Sub
 
 End Class
+
+''' <summary>
+''' 038 TripCon, issue 13: the AIS button of a TripCon that has no trip yet (as a new user finds it).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class AisWithoutTripTests
+
+    <Fact>
+    Public Sub AisButtonOpensTheLiveWindowBeforeAnyTrip()
+        Using TC As New TripConHarness()
+            TC.Start()
+            Assert.False(TC.Run(Function() TC.Main.TripIsOpen))
+            TC.Run(Sub()
+                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                       CType(TC.Main.clive.Controls.Find("btn_AISInfo", True)(0), Button).PerformClick()
+                   End Sub)
+            Assert.True(TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_AISInfo)().Single().Visible))
+        End Using
+    End Sub
+
+End Class
