@@ -23,7 +23,7 @@ Public Class AisGoFreeWeatherTests
         Public ReadOnly TC As New TripConHarness()
         Public Trip As DV_Trip
         Public Skipper As DC_Person
-        ''' <summary>A ship, its skipper and a trip left open at the last run, so TripCon starts with it open.</summary>
+        ''' <summary>A ship, its skipper and a trip with its skipper in the crew (as a trip start makes it) left open at the last run, so TripCon starts with it open.</summary>
         Public Sub New()
             Dim dbc As New DatabaseConnectorBase(TC.Database)
             Dim ship As New DC_Ship With {.ShipName = "Seeschwalbe", .Active = eActive.Active}
@@ -34,6 +34,7 @@ Public Class AisGoFreeWeatherTests
             Trip = New DV_Trip With {.Ship = ship, .Skipper = skipper, .Territory = New DV_ParamValue(),
                                      .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = Date.UtcNow.AddHours(-1), .ToDZ = Date.UtcNow.AddHours(-1)}
             dbc.Trips.Insert(Trip, True)
+            dbc.Crew.Insert(New DV_Crew With {.Person = skipper, .TripID = Trip.ID, .Active = eActive.Active}, True)
             Dim open As DV_Config = dbc.Config.GetConfig(TConfig.OpenTrip)
             open.I = Trip.ID
             dbc.Config.Update(open, True)
@@ -306,24 +307,168 @@ Public Class AisGoFreeWeatherTests
         TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
         Assert.Contains("Seewetter.txt", names())
 
-        ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
-        Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
+        ' A click on the report previews its text.
         Dim report As Integer = Array.IndexOf(names(), "Seewetter.txt")
-        TC.Run(Sub() list.SelectedIndex = report)
+        TC.Run(Sub()
+                   list.ClearSelected()
+                   list.SelectedIndex = report
+               End Sub)
+        Assert.Equal("Westliche Ostsee: West 5.", TC.Run(Function() TC.Main.edt_WEPreview.Text))
+
+        ' Saving needs the weather licence; with it the chosen report is stored, with no report chosen nothing is.
+        Dim stored As Func(Of Integer) = Function() TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Where(Function(w) w.Filename = "Seewetter.txt").Count())
         TC.Answer(TripConHarness.Result(1))
         TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
         Assert.Equal(1, TC.Seen.Count)
         Assert.Equal(0, stored())
+        Dim all As Integer = TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count)
         Licensed(Sub()
                      TC.Run(Sub() TC.Main.btn_WESave.PerformClick())
                      Assert.Equal(1, stored())
                      TC.Run(Sub()
-                                list.SelectedIndex = -1
+                                list.ClearSelected()
                                 TC.Main.btn_WESave.PerformClick()
                             End Sub)
                  End Sub)
-        Assert.Equal(1, stored())
+        Assert.Equal(all + 1, TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Count))
         Assert.Equal(1, TC.Seen.Count)
+    End Sub
+
+    <Fact>
+    Public Sub BarometerBoxPressureBarographAndReportsArrive()
+        ' The box's memory (read by its driver's stand-in): a WIB reading 1005.4 hPa, its barograph of 48 hours
+        ' by minute (2881 elements, as the box keeps them) and a weather report.
+        Dim data As String = Path.Combine(Path.GetTempPath(), "wib-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim t As Date = Date.Now.AddMinutes(-2880)
+        File.WriteAllLines(data, {"device 6", "pressure 1005.4", "temperature 15", "msg 0 DWD01 Westliche Ostsee: West 5."}.Concat(
+                           Enumerable.Range(0, 2881).Select(Function(m) t.AddMinutes(m).ToString("'baro " & (995 + m \ 288) & "' yy MM dd HH mm 00"))))
+        Environment.SetEnvironmentVariable("WIBDLL_DATA", data)
+        Try
+            ' The barometer thread TripCon started injects the box's $TCXDR; the console shows the pressure.
+            Assert.True(TC.WaitFor(Function() TC.Main.clive.ILLuftdruck.Value.GetValueOrDefault() = 1005, 10))
+
+            Dim list As ListBox = TC.Find(Of ListBox)("lst_WEWeather")
+            TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Weather)
+            TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
+            Dim items As DC_Weather() = TC.Run(Function() list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).Select(Function(i) CType(i.Item, DC_Weather)).ToArray())
+            Assert.Single(items, Function(w) TripCon.WeatherStuff.IsBarograph(w.Filename) AndAlso w.Image IsNot Nothing)
+            Assert.Single(items, Function(w) w.ValueTxt = "Westliche Ostsee: West 5." AndAlso w.Filename.StartsWith("DWD01."))
+        Finally
+            Environment.SetEnvironmentVariable("WIBDLL_DATA", Nothing)
+            File.Delete(data)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ALogEntrySetsAWaypointOnThePlotter()
+        Dim plotter As New PlotterPeer("127.0.0.3")
+        Try
+            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
+                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.3", "00:11:22:33:44:77")
+                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
+                                                                        End Function)
+            TC.Run(Sub()
+                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
+                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+                   End Sub)
+            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            Dim before As Integer = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(Fixture.Trip.ID).Count)
+            Licensed(Sub() TC.Run(Sub()
+                                      TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                      TC.Main.clive.btn_LiveWriteLogentry.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(TC.Main.clive.btn_LiveWriteLogentry, {EventArgs.Empty})
+                                  End Sub))
+            Assert.Equal(before + 1, TC.Run(Function() TripCon.db.DK_Log.GetListeLog(Fixture.Trip.ID).Count))
+            WaitFor(Function() plotter.Texts.Contains("{""EventSet"":[{""id"":6}]}"))
+            Assert.Empty(TC.Unanswered)
+        Finally
+            plotter.Stop()
+            TC.Run(Sub()
+                       TripCon.m_Tools.DisconnectMFD()
+                       TripCon.m_Tools.goFree.DisconnectAllDevices()
+                   End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEntrysTripShowsItsWeatherWithPreviews()
+        ' A text report and a weather chart stored during the trip, and an entry of the trip.
+        Dim dbc As New DatabaseConnectorBase(TC.Database)
+        Dim chart As New MemoryStream()
+        Using b As New Bitmap(40, 30)
+            b.Save(chart, Imaging.ImageFormat.Png)
+        End Using
+        Dim text As New DC_Weather With {.ValueType = eWeatherValueType.txt, .ValueTxt = "Kieler Bucht: Nordost 4.", .Filename = "Kieler Bucht.txt", .ReportDZ = Date.Now.AddMinutes(-30), .CreateDZ = Date.Now}
+        Dim image As New DC_Weather With {.ValueType = eWeatherValueType.image, .ValueImage = chart, .Filename = "Bodendruck.png", .Comment = "Analyse", .ReportDZ = Date.Now.AddMinutes(-20), .CreateDZ = Date.Now}
+        dbc.Weather.Insert(text, True)
+        dbc.Weather.Insert(image, True)
+        Dim entry As New DV_Log With {.Trip = Fixture.Trip, .LogWriter = Fixture.Skipper, .TripDZ = Date.UtcNow, .Position = New DC_VPosition With {.Latitude = 3270, .Longitude = 630}}
+        dbc.Logentries.Insert(entry, False, True)
+        dbc.CloseConnection()
+        Dim log As DV_Log = TC.Run(Function() TripCon.db.DK_Log.GetLog(entry.ID))
+
+        ' The entry's trip, its weather: the newest first, each with its preview.
+        Dim previews As New List(Of String)
+        Dim opened As List(Of FileInfo) = Nothing
+        TC.Answer(Sub(f As Form)
+                      Ctl(Of Button)(f, "btn_ViewWetter").PerformClick()
+                      f.Close()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim list As ListBox = Ctl(Of ListBox)(f, "lst_WEWeather")
+                      Dim pic As PictureBox = Ctl(Of PictureBox)(f, "pic_WEPreview")
+                      For Each name As String In {"Bodendruck.png", "Kieler Bucht.txt"}
+                          ' A click on an item (the list lets several be chosen).
+                          list.ClearSelected()
+                          list.SelectedIndex = list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).ToList().FindIndex(Function(i) CType(i.Item, DC_Weather).Filename = name)
+                          previews.Add(If(pic.Visible, pic.Image.Width & "x" & pic.Image.Height, Ctl(Of RichTextBox)(f, "edt_WEPreview").Text) & "|" & Ctl(Of TextBox)(f, "edt_WEComment").Text)
+                      Next
+                      ' A click on the chart hands it as a file to the image viewer (Mono starts none for a document).
+                      list.ClearSelected()
+                      list.SelectedIndex = 0
+                      Dim since As Date = Date.Now.AddSeconds(-1)
+                      Try
+                          pic.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pic, {EventArgs.Empty})
+                      Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
+                      End Try
+                      opened = New DirectoryInfo(Path.GetTempPath()).GetFiles("tmp*").Where(Function(x) x.LastWriteTime >= since AndAlso x.Extension <> ".tmp").ToList()
+                      Ctl(Of Button)(f, "btn_Close").PerformClick()
+                  End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
+                   TC.Main.ReviewEntry(log)
+                   Ctl(Of Button)(TC.Main.ViewConsole, "btn_TripButton").PerformClick()
+               End Sub)
+        Assert.Equal(2, TC.Seen.Count)
+        Assert.StartsWith("frm_ViewWetter", TC.Seen.Last())
+        Assert.Equal({"40x30|Analyse", "Kieler Bucht: Nordost 4.|"}, previews)
+        Assert.Contains(opened, Function(x)
+                                    Using b As New Bitmap(x.FullName)
+                                        Return b.Width = 40 AndAlso b.Height = 30
+                                    End Using
+                                End Function)
+        opened.ForEach(Sub(x) x.Delete())
+        Assert.True(TC.Run(Function() TC.Main.Enabled), "main window left disabled")
+    End Sub
+
+End Class
+
+''' <summary>
+''' 038 TripCon, issue 13: the AIS button of a TripCon that has no trip yet (as a new user finds it).
+''' </summary>
+<Collection("CommonAppData")>
+Public Class AisWithoutTripTests
+
+    <Fact>
+    Public Sub AisButtonOpensTheLiveWindowBeforeAnyTrip()
+        Using TC As New TripConHarness()
+            TC.Start()
+            Assert.False(TC.Run(Function() TC.Main.TripIsOpen))
+            TC.Run(Sub()
+                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                       CType(TC.Main.clive.Controls.Find("btn_AISInfo", True)(0), Button).PerformClick()
+                   End Sub)
+            Assert.True(TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_AISInfo)().Single().Visible))
+        End Using
     End Sub
 
 End Class
