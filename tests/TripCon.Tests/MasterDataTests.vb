@@ -429,6 +429,7 @@ Public Class MasterDataTests
     Public Sub Configuration_GeneralCamerasAndFoldersAreStored()
         ' General: backup on close, backup reminder after 7 days, tank input in percent, barometer height
         Dim onClose As Integer = Config(TConfig.BackupOnClose).I
+        Dim height As DV_Config = Config(TConfig.BarometerHeightNN)
         Open("btn_ConfigAllgemein", Acts(Of TripCon.frmConfig)(Sub(c)
                                                                    c.chk_DBAutoBackup.Checked = onClose <> 1
                                                                    c.edt_BackupReminder.Value = 7
@@ -496,6 +497,7 @@ Public Class MasterDataTests
         TC.Run(Sub()
                    TripCon.m_Tools.DirBackup = backups
                    TripCon.m_Tools.TankVolumeInputType = 1
+                   TripCon.m_Tools.SetBarometerHeightNN(height.I > 0, height.F)
                End Sub)
     End Sub
 
