@@ -194,8 +194,8 @@ Partial Public Class frmMain
                 If Not IsNothing(oLogEntry.TripLog) Then
                     ' Displayed distance unit...
                     Dim trip_distance As Double = oLogEntry.TripLog.Value
-                    If (UnitDistance = eLabelID._Einheit_Seemeilen) Then
-                        ' Convert to nautic miles
+                    If (UnitDistance = eLabelID.Kilometer) Then
+                        ' Convert to kilometres (stored in nautical miles)
                         trip_distance *= NmToKm
                     End If
                     ' The object is created once, and LogID takes the distance unit only at that
