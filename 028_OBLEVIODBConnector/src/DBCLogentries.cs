@@ -205,7 +205,7 @@ LEFT JOIN S000_Translation tRevier ON (tRevier.LabelID=pvRevier.LabelID AND (tRe
         public DV_Log GetLogentry(int id)
         {
             List<DV_Log> liste = GetListeLogentry(new List<int>() { id });
-            return liste.Count > 0 ? liste[0] : new DV_Log();
+            return liste.Count > 0 ? liste[0] : emptyLog();
         }
 
         /// <summary>
@@ -230,7 +230,7 @@ LEFT JOIN S000_Translation tRevier ON (tRevier.LabelID=pvRevier.LabelID AND (tRe
         public DV_Log GetLastLogentry(DateTime dz)
         {
             List<DV_Log> liste = getLogs("l.Active=1 AND l.TripDZ <= @DZ", 0, "l.TripDZ DESC, l.ID DESC LIMIT 1", getUTCTimeString(dz));
-            return liste.Count > 0 ? liste[0] : new DV_Log();
+            return liste.Count > 0 ? liste[0] : emptyLog();
         }
 
         /// <summary>
@@ -255,7 +255,16 @@ LEFT JOIN S000_Translation tRevier ON (tRevier.LabelID=pvRevier.LabelID AND (tRe
                 where.Append(" AND l.Trip = (SELECT Trip FROM B100_Log WHERE ID=@ID)");
             }
             List<DV_Log> liste = getLogs(where.ToString(), logId, "l.TripDZ DESC, l.ID DESC LIMIT 1");
-            return liste.Count > 0 ? liste[0] : new DV_Log();
+            return liste.Count > 0 ? liste[0] : emptyLog();
+        }
+
+        /// <summary>
+        /// An entry with no values, its choices empty as a stored entry without them reads (callers
+        /// such as a late entry's template read its event).
+        /// </summary>
+        private static DV_Log emptyLog()
+        {
+            return new DV_Log() { LogEvent = new DV_ParamValue(), Clouds = new DV_ParamValue(), Precipitation = new DV_ParamValue(), Sight = new DV_ParamValue() };
         }
 
         private List<DV_Log> getLogs(string where, int id, string orderBy, string dz = null)

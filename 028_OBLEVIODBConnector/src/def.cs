@@ -2659,7 +2659,7 @@ namespace OBLEVIO.DBConnector
             LID_Millibar = Unit_Luftdruck_mBar,
             LID_NM = Unit_Distance_nm,
             LID_NauticMile = Unit_Speed_kn,
-            LID_Routineeintrag = 80360,
+            LID_Routineeintrag = Label_LogEvent_Routineeintrag,
             LID_TitleBarCaption = 80361,
             LID_TitleBarCaptionEnterprise = 80362,
             LID_TitleBarCaptionTCBasic = 80363,

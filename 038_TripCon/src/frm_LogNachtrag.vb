@@ -1319,7 +1319,8 @@ Public Class frm_LogNachtrag
 			If Me._template.TripDZ < _lowerDZ Or Me._template.TripDZ > _upperDZ Then
 				Dim dMin As Double = _lowerDZ.ToOADate
 				Dim dMax As Double = _upperDZ.ToOADate
-				_DZ = Date.FromOADate(dMin + (dMax - dMin) / 2)
+				' The bounds are UTC, so is their midpoint (an unspecified time would be read as local time).
+				_DZ = Date.SpecifyKind(Date.FromOADate(dMin + (dMax - dMin) / 2), DateTimeKind.Utc)
 			End If
 			console.TripDZ = m_Translation.TT.convertDateTime(_DZ)
 			Me._template.TripDZ = _DZ
@@ -2012,6 +2013,9 @@ Public Class frm_LogNachtrag
 						End If
 					Next
 
+					' The entry list is filled anew from the selected trips (Mono raises no selection change when the
+					' trip row is removed above), so the new entry is there to select.
+					m_Tools.MainForm.RefreshLogEntries()
 					For Each itm As ListViewItem In m_Tools.MainForm.lv_Logentries.Items
 						If CType(itm.Tag, def.DC_LogDetails).ID = _template.ID Then
 							itm.Selected = True
@@ -2211,6 +2215,9 @@ Public Class frm_LogNachtrag
 						m_Tools.MainForm._lst_LogsToView.Insert(iSelIndex, _template)
 					End If
 					m_Tools.MainForm.ReviewEntry(_template)
+					' The entry list is filled anew from the selected trips (Mono raises no selection change when the
+					' trip row is removed above), so the new entry is there to select.
+					m_Tools.MainForm.RefreshLogEntries()
 					For Each itm As ListViewItem In m_Tools.MainForm.lv_Logentries.Items
 						If CType(itm.Tag, def.DC_LogDetails).ID = _template.ID Then
 							itm.Selected = True

@@ -252,6 +252,78 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub AddsEntriesAfterAndBeforeAnotherInAPastTrip()
+        ' On a machine in TripCon's zone (W. Europe), where local time isn't UTC.
+        InBerlin(Sub()
+                     EnsureClosed()
+                     Dim day As Date = Date.Today.AddDays(-5)
+                     Dim trip As Integer = PastTrip(day, "Maasholm", "Kappeln")
+                     Dim t As DV_Trip = TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip))
+                     Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+
+                     ' after the trip's first entry: the new one lies in the middle of the free time
+                     LateEntry(Sub()
+                                   entries.Items(0).Selected = True
+                                   TC.Main.it_AddLogAfter.PerformClick()
+                               End Sub, "danach")
+                     Dim after As DV_Log = Logs(trip).Last()
+                     Assert.Equal(2, Logs(trip).Count)
+                     Dim middle As Date = t.FromDZ.AddSeconds(1).AddTicks((t.ToDZ - t.FromDZ.AddSeconds(1)).Ticks \ 2)
+                     Assert.Equal(middle.ToUniversalTime(), after.TripDZ.ToUniversalTime(), TimeSpan.FromSeconds(1))
+                     ' the entry list shows it, chosen
+                     Assert.Equal(after.ID, TC.Run(Function() CType(entries.SelectedItems.Cast(Of ListViewItem).Single().Tag, DC_LogDetails).ID))
+
+                     ' before the newer one, after the first
+                     LateEntry(Sub()
+                                   entries.SelectedItems.Clear()
+                                   entries.Items(0).Selected = True
+                                   TC.Main.it_AddLogPrev.PerformClick()
+                               End Sub, "davor")
+                     Dim l As List(Of DV_Log) = Logs(trip)
+                     Assert.Equal(3, l.Count)
+                     Assert.Equal(after.ID, l(2).ID)
+                     Assert.Equal("davor", TC.Run(Function() TripCon.db.DK_Comment.GetComment(l(1).ID).Comment))
+                     Assert.Equal(3, TC.Run(Function() entries.Items.Count))
+                     Assert.Empty(TC.Unanswered)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WritesAnEntryIntoATripWithoutEntriesAndDeletesItFromTheMenu()
+        EnsureClosed()
+        ' a trip with no entries yet, as an import leaves it
+        Dim day As Date = Date.Today.AddDays(-7)
+        TC.Run(Sub()
+                   Dim trip As New DV_Trip With {.Ship = TripCon.db.DK_Ships.GetListeShips().First(), .Skipper = TripCon.db.DK_Persons.GetListePersons(eActive.Active).First(),
+                       .Status = eStatus.Manuell, .Territory = TripCon.db.DK_ParamValue.GetListeParamValue(eActive.Active, TParameter.Seerevier)(0),
+                       .FromLocation = "Damp", .ToLocation = "Olpenitz", .FromDZ = day.AddHours(8).ToUniversalTime(), .ToDZ = day.AddHours(12).ToUniversalTime()}
+                   TripCon.db.DK_Trips.Insert(trip)
+                   TripCon.db.Commit()
+               End Sub)
+        Dim id As Integer = SearchTrip(day, "Damp")
+        Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+        Assert.Equal(0, TC.Run(Function() entries.Items.Count))
+
+        ' no entry chosen: the entry without a model, a routine entry
+        LateEntry(Sub() TC.Main.it_AddLogAfter.PerformClick(), "ohne Vorgabe", True)
+        Dim l As DV_Log = Logs(id).Single()
+        Assert.Equal("ohne Vorgabe", TC.Run(Function() TripCon.db.DK_Comment.GetComment(l.ID).Comment))
+        Assert.Equal(1, TC.Run(Function() entries.Items.Count))
+
+        ' deleted from the evaluation tab's entry menu after its question
+        TC.Seen.Clear()
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   entries.Items(0).Selected = True
+                   TC.Main.it_DeleteLog.PerformClick()
+               End Sub)
+        Assert.Empty(Logs(id))
+        Assert.Equal(0, TC.Run(Function() entries.Items.Count))
+        Assert.Single(TC.Seen)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
     Public Sub RefusesASecondTripAndActionsThatNeedAClosedTrip()
         EnsureOpen()
         Dim trips As Integer = TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count)
@@ -288,6 +360,69 @@ Public Class TripsAndLogTests
                       s.btn_StartTrip.PerformClick()
                   End Sub)
         TC.Run(Sub() Press(Live.btn_TripButton))
+    End Sub
+
+    ''' <summary>A past trip added from the evaluation tab's menu (frm_TripViewAddEdit), found by its day and selected; its ID.</summary>
+    Private Function PastTrip(Day As Date, From As String, [To] As String) As Integer
+        TC.Answer(Sub(f As Form)
+                      Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
+                      t.edt_Startort.Text = From
+                      t.edt_Zielort.Text = [To]
+                      t.dtp_StartDate.Value = Day : t.dtp_StartTime.Value = Day.AddHours(9)
+                      t.dtp_ZielDate.Value = Day : t.dtp_ZielTime.Value = Day.AddHours(15)
+                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                      radios(0).PerformClick()
+                      radios(1).PerformClick()
+                      t.btn_SaveTrip.PerformClick()
+                      t.Close()
+                  End Sub)
+        Tab("tab_Auswertung")
+        TC.Run(Sub() TC.Main.it_AddTrip.PerformClick())
+        Return SearchTrip(Day, From)
+    End Function
+
+    ''' <summary>The trips of the days around the given one searched in the evaluation tab, the one from the place selected; its ID.</summary>
+    Private Function SearchTrip(Day As Date, From As String) As Integer
+        Tab("tab_Auswertung")
+        Dim trips As ListView = TC.Find(Of ListView)("lv_FoundTrips")
+        Return TC.Run(Function()
+                          TC.Find(Of DateTimePicker)("dtp_From").Value = Day.AddDays(-1)
+                          TC.Find(Of DateTimePicker)("dtp_To").Value = Day.AddDays(1)
+                          Press(TC.Find(Of Button)("btn_SearchTrips"))
+                          Dim found As ListViewItem = trips.Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, DV_TripDetails).FromLocation = From)
+                          trips.SelectedItems.Clear()
+                          found.Selected = True
+                          Return CType(found.Tag, DV_TripDetails).ID
+                      End Function)
+    End Function
+
+    ''' <summary>
+    ''' A late entry: the menu action opens frm_LogNachtrag (not modal), its comment is typed (and the routine
+    ''' event chosen) and it is saved with its save button, which closes it.
+    ''' </summary>
+    Private Sub LateEntry(Open As Action, Comment As String, Optional Routine As Boolean = False)
+        TC.Run(Sub()
+                   Open()
+                   Dim n As TripCon.frm_LogNachtrag = Application.OpenForms.OfType(Of TripCon.frm_LogNachtrag)().Single()
+                   Application.DoEvents()
+                   n.console.Comment = Comment
+                   If Routine Then n.console.lst_Logevent.SelectedItem = TripCon.m_main1.GetRoutineeintrag(n.console.lstLogevents)
+                   Press(n.console.btn_EditWriteLogentry)
+                   Assert.False(n.Visible, "the late entry was not saved")
+               End Sub)
+    End Sub
+
+    ''' <summary>Runs the steps with the process's local time zone W. Europe (Europe/Berlin).</summary>
+    Private Shared Sub InBerlin(Steps As Action)
+        Dim old As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "Europe/Berlin")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Steps()
+        Finally
+            Environment.SetEnvironmentVariable("TZ", old)
+            TimeZoneInfo.ClearCachedData()
+        End Try
     End Sub
 
     Private Sub EnsureOpen()
