@@ -87,10 +87,7 @@ Public Class TripsAndLogTests
         EnsureOpen()
         Dim trip As Integer = OpenTrip()
         Dim before As Integer = Logs(trip).Count
-        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests.jpg")
-        Using b As New Drawing.Bitmap(8, 8)
-            b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
-        End Using
+        Dim jpg As String = Picture()
 
         ' the picture source menu: a picture file
         TC.Answer(PickFile(jpg))
@@ -324,6 +321,76 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub AddsAPastTripWithNewCrewAndPhotoAndEditsItWithItsWeather()
+        EnsureClosed()
+        Dim day As Date = Date.Today.AddDays(-9)
+        Dim jpg As String = Picture()
+        ' a weather report stored during the trip
+        TC.Run(Sub()
+                   TripCon.db.DK_Weather.Insert(New DC_Weather With {.ValueType = eWeatherValueType.Nachricht, .ValueTxt = "Nordwest 5", .Filename = "wetter.txt",
+                                                .ReportDZ = day.AddHours(11).ToUniversalTime(), .CreateDZ = Date.UtcNow, .Active = eActive.Active, .Comment = ""})
+                   TripCon.db.Commit()
+               End Sub)
+
+        ' Added with a person new to the crew (frmPersons from the crew panel, skipper) and its photo from a file.
+        Dim trip As Integer = PastTrip(day, "Schleswig", "Kappeln", Sub(t)
+                                                                       TripCon.SharedVar.JobInfo.btn_AddPerson.PerformClick()
+                                                                       t.btn_EtappenFoto.PerformClick()
+                                                                   End Sub, 4,
+            {Sub(f As Form)
+                 CType(f, TripCon.frmPersons).btn_AddPerson.PerformClick()
+                 f.Close()
+             End Sub,
+             Sub(f As Form)
+                 Dim a As TripCon.frm_AddPerson = CType(f, TripCon.frm_AddPerson)
+                 a.edt_FirstName.Text = "Carl"
+                 a.edt_LastName.Text = "Kaul"
+                 a.btn_Save.PerformClick()
+             End Sub,
+             Sub(f As Form)
+                 Dim p As TripCon.frm_AddPicture = CType(f, TripCon.frm_AddPicture)
+                 p.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                 p.Uc_AddFoto1.btn_AddPicture.PerformClick()
+                 p.btn_Save.PerformClick()
+             End Sub,
+             PickFile(jpg)})
+        TC.Run(Sub()
+                   Assert.Equal("Carl", TripCon.db.DK_Trips.GetTrip(trip).Skipper.FirstName)
+                   Assert.Contains(TripCon.db.DK_Crew.GetListeCrew(trip), Function(c) c.Person.FirstName = "Carl")
+                   Assert.True(TripCon.db.DK_BinDat.GetTripPicture(trip).ID > 0)
+               End Sub)
+        Assert.Empty(TC.Unanswered)
+
+        ' viewed, switched to editing: the weather report is shown and deleted, the destination changed
+        TC.Answer(Sub(f As Form)
+                      Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
+                      Assert.False(t.btn_SaveTrip.Visible)
+                      t.btn_EditTrip.PerformClick()
+                      t.edt_Zielort.Text = "Arnis"
+                      t.btn_ViewWetter.PerformClick()
+                      Assert.False(t.btn_ViewWetter.Enabled)
+                      t.btn_SaveTrip.PerformClick()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim w As TripCon.frm_ViewWetter = CType(f, TripCon.frm_ViewWetter)
+                      Assert.Equal("Nordwest 5", w.edt_WEPreview.Text)
+                      w.btn_WEDelete.PerformClick()
+                      w.btn_Close.PerformClick()
+                  End Sub,
+                  TripConHarness.Result(1))
+        TC.Run(Sub() TC.Main.it_ViewEditTrip.PerformClick())
+        Assert.Empty(TC.Unanswered)
+        TC.Run(Sub()
+                   Dim t As DV_Trip = TripCon.db.DK_Trips.GetTrip(trip)
+                   Assert.Equal("Arnis", t.ToLocation)
+                   Assert.Empty(TripCon.db.DK_Weather.GetListeWeather(t.FromDZ, t.ToDZ))
+                   Assert.True(TripCon.db.DK_BinDat.GetTripPicture(trip).ID > 0)
+                   Assert.True(TC.Main.Enabled)
+               End Sub)
+        Assert.Equal("Arnis", TC.Run(Function() CType(TC.Find(Of ListView)("lv_FoundTrips").SelectedItems(0).Tag, DV_TripDetails).ToLocation))
+    End Sub
+
+    <Fact>
     Public Sub RefusesASecondTripAndActionsThatNeedAClosedTrip()
         EnsureOpen()
         Dim trips As Integer = TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count)
@@ -363,19 +430,22 @@ Public Class TripsAndLogTests
     End Sub
 
     ''' <summary>A past trip added from the evaluation tab's menu (frm_TripViewAddEdit), found by its day and selected; its ID.</summary>
-    Private Function PastTrip(Day As Date, From As String, [To] As String) As Integer
+    Private Function PastTrip(Day As Date, From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripViewAddEdit) = Nothing, Optional Skipper As Integer = 0, Optional Inner As Action(Of Form)() = Nothing) As Integer
         TC.Answer(Sub(f As Form)
                       Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
                       t.edt_Startort.Text = From
                       t.edt_Zielort.Text = [To]
                       t.dtp_StartDate.Value = Day : t.dtp_StartTime.Value = Day.AddHours(9)
                       t.dtp_ZielDate.Value = Day : t.dtp_ZielTime.Value = Day.AddHours(15)
+                      If More IsNot Nothing Then More(t)
                       Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
-                      radios(0).PerformClick()
+                      radios(Skipper).PerformClick()
                       radios(1).PerformClick()
                       t.btn_SaveTrip.PerformClick()
                       t.Close()
                   End Sub)
+        ' the dialogs that More opens
+        If Inner IsNot Nothing Then TC.Answer(Inner)
         Tab("tab_Auswertung")
         TC.Run(Sub() TC.Main.it_AddTrip.PerformClick())
         Return SearchTrip(Day, From)
@@ -467,6 +537,15 @@ Public Class TripsAndLogTests
             GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
         End If
     End Sub
+
+    ''' <summary>A small picture file.</summary>
+    Private Shared Function Picture() As String
+        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests.jpg")
+        Using b As New Drawing.Bitmap(8, 8)
+            b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Return jpg
+    End Function
 
     ''' <summary>Mono's open file dialog: the file name typed into its box, then its Open button.</summary>
     Private Shared Function PickFile(Name As String) As Action(Of Form)
