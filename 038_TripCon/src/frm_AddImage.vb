@@ -11,9 +11,10 @@ Public Class frm_AddImage
 
     Private Sub frm_AddImage_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Every close only hides the form, so the caller can still read ImageAdded and _Result
-        ' afterwards.
-        e.Cancel = True
+        ' The caller still reads ImageAdded and _Result afterwards: a close only hides the form, and a
+        ' modal close goes ahead (it keeps the instance as well), so the windows ShowDialog disabled are
+        ' enabled again.
+        e.Cancel = Not Modal
         Me.Hide()
 
     End Sub

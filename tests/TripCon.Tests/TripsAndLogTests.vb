@@ -189,6 +189,60 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub BrowsesThePicturesOfAnEntryInTheEntriesTab()
+        EnsureOpen()
+        Dim jpg As String = Picture()
+        ' an entry with a picture from a file, edited: a second picture added (frm_AddImage), which becomes its picture
+        TC.Answer(PickFile(jpg))
+        TC.Run(Sub()
+                   Live.Comment = "ohne Bild"
+                   Press(Live.btn_LiveWriteLogentry)
+                   Live.gbx_Picture.ContextMenuStrip.Items(1).PerformClick()
+                   Live.Comment = "zwei Bilder"
+                   Press(Live.btn_LiveWriteLogentry)
+               End Sub)
+        Tab("tab_Eintragungen")
+        TC.Answer(Sub(f As Form)
+                      Dim con As TripconConsole.uc_Console = CType(f, TripCon.frm_LogNachtrag).console
+                      con.gbx_ViewPicture.ContextMenuStrip.Items(0).PerformClick()
+                      Assert.Equal(2, con.LogentryImageCount)
+                      Press(con.btn_EditWriteLogentry)
+                      If f.Visible Then f.Close()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim a As TripCon.frm_AddImage = CType(f, TripCon.frm_AddImage)
+                      a.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                      a.Uc_AddFoto1.btn_AddPicture.PerformClick()
+                      a.btn_AddImage.PerformClick()
+                  End Sub,
+                  PickFile(Picture(16)))
+        TC.Run(Sub()
+                   If View.btnLast.Enabled Then Press(View.btnLast)
+                   Press(View.btn_EditLogEntry)
+               End Sub)
+        Assert.True(TC.Unanswered.Count = 0, String.Join(vbLf, TC.Unanswered))
+        TC.Run(Sub()
+                   If View.btnLast.Enabled Then Press(View.btnLast)
+                   ' the entry's picture first
+                   Assert.Equal(2, View.LogentryImageCount)
+                   Assert.Equal(0, View.LogentryImageIndex)
+                   Assert.Equal(16, View.pic_ViewPic.Image.Width)
+                   Assert.False(View.btn_PrevPic.Enabled)
+                   Press(View.btn_NextPic)
+                   Assert.Equal(1, View.LogentryImageIndex)
+                   Assert.Equal(8, View.pic_ViewPic.Image.Width)
+                   Assert.False(View.btn_NextPic.Enabled)
+                   Press(View.btn_PrevPic)
+                   Assert.Equal(16, View.pic_ViewPic.Image.Width)
+                   ' an entry without pictures shows none
+                   Press(View.btnPrev)
+                   Assert.Equal(0, View.LogentryImageCount)
+                   Assert.Null(View.pic_ViewPic.Image)
+               End Sub)
+        Tab("tab_Console")
+    End Sub
+
+    <Fact>
     Public Sub AddsAPastTripFindsItByPeriodAndDeletesIt()
         EnsureClosed()
         Dim day As Date = Date.Today.AddDays(-3)
@@ -539,9 +593,12 @@ Public Class TripsAndLogTests
     End Sub
 
     ''' <summary>A small picture file.</summary>
-    Private Shared Function Picture() As String
-        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests.jpg")
-        Using b As New Drawing.Bitmap(8, 8)
+    Private Shared Function Picture(Optional Size As Integer = 8) As String
+        ' in a folder of its own: the file dialog lists it
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests")
+        IO.Directory.CreateDirectory(folder)
+        Dim jpg As String = IO.Path.Combine(folder, "bild" & Size & ".jpg")
+        Using b As New Drawing.Bitmap(Size, Size)
             b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
         End Using
         Return jpg
@@ -552,6 +609,12 @@ Public Class TripsAndLogTests
         Return Sub(f As Form)
                    Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
                    Dim dialog As FileDialog = CType(f.GetType().GetField("owner", flags).GetValue(f), FileDialog)
+                   ' Mono's dialog makes thumbnails of the folder's pictures on a thread that waits for this one;
+                   ' closed meanwhile, the dialog waits for that thread: it is let finish first.
+                   For i As Integer = 1 To 20
+                       Application.DoEvents()
+                       Threading.Thread.Sleep(25)
+                   Next
                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = Name
                    CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
                End Sub
