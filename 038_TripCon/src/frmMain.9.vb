@@ -601,7 +601,8 @@ Partial Public Class frmMain
       .ShowDialog()
     End With
 
-    Dim startAutolog As Boolean = fStartTrip.chk_Autolog.Checked
+    ' As when it is loaded, autolog starts only where the licence allows it (without, its tab is removed).
+    Dim startAutolog As Boolean = fStartTrip.chk_Autolog.Checked And lic.AllowAutolog
     m_main1.DisposeObject(fStartTrip)
 
     'AutoLog starten (StartTrip wird vor eigentlichem Losfahren vielleicht einige Zeit vor echtem Starttermin eingegeben...?)

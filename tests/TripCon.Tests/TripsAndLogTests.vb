@@ -445,6 +445,34 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub StartsATripWithAutologWhereTheLicenceAllowsIt()
+        EnsureClosed()
+        ' unlicensed: the start dialog's choice leaves autolog off
+        StartTrip("Kiel", "Strande", Sub(s) s.chk_Autolog.Checked = True)
+        Assert.False(TC.Run(Function() TC.Main.chk_AutoLog.Checked))
+        EnsureClosed()
+        Licensed(Sub()
+                     ' a trigger is set on the autolog tab, then the leg starts with autolog
+                     TC.Run(Sub() TC.Main.chk_ALRemoteFoto.Checked = True)
+                     Try
+                         StartTrip("Kiel", "Strande", Sub(s)
+                                                          Assert.False(s.chk_Autolog.Checked)
+                                                          s.chk_Autolog.Checked = True
+                                                      End Sub)
+                         Assert.True(TC.Run(Function() TC.Main.chk_AutoLog.Checked))
+                         Assert.Equal(1, TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.Autolog).I))
+                     Finally
+                         TC.Run(Sub()
+                                    TC.Main.chk_AutoLog.Checked = False
+                                    TC.Main.chk_ALRemoteFoto.Checked = False
+                                End Sub)
+                         EnsureClosed()
+                     End Try
+                 End Sub)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
     Public Sub RefusesASecondTripAndActionsThatNeedAClosedTrip()
         EnsureOpen()
         Dim trips As Integer = TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count)
@@ -469,10 +497,11 @@ Public Class TripsAndLogTests
     End Function
 
     ''' <summary>The console's trip button, answering frm_TripStart: places, the first person skipper, the second helmsman.</summary>
-    Private Sub StartTrip(From As String, [To] As String)
+    Private Sub StartTrip(From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripStart) = Nothing)
         Tab("tab_Console")
         TC.Answer(Sub(f As Form)
                       Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                      If More IsNot Nothing Then More(s)
                       s.edt_Startort.Text = From
                       s.edt_Zielort.Text = [To]
                       Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
@@ -546,6 +575,25 @@ Public Class TripsAndLogTests
         Finally
             Environment.SetEnvironmentVariable("TZ", old)
             TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence, and
+    ''' puts the state back.
+    ''' </summary>
+    Private Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As FieldInfo = lic.GetType().GetField("_ExpirationDate", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
         End Try
     End Sub
 
