@@ -8,9 +8,11 @@ Public Class TripsAndLogFixture
     Implements IDisposable
 
     Public ReadOnly TC As New TripConHarness()
+    Private ReadOnly LastPicturePath As String
 
     Public Sub New()
         TC.Start()
+        LastPicturePath = TC.Run(Function() TripCon.m_Tools.LastPicturePath)
         TC.Run(Sub()
                    Dim ship As New DC_Ship With {.ShipName = "Albatros", .Number = "GER 1", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Segelschiff}
                    ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = TripCon.db.DK_Engine.GetListeEngine()(0)})
@@ -26,8 +28,14 @@ Public Class TripsAndLogFixture
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The picture folder TripCon keeps for its file dialogs is given back, and the tests' folder of pictures is
+    ''' removed: Mono's file dialog, closed in a folder of pictures before it has made their thumbnails, waits for them.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Run(Sub() TripCon.m_Tools.LastPicturePath = LastPicturePath)
         TC.Dispose()
+        If IO.Directory.Exists(TripsAndLogTests.PictureFolder) Then IO.Directory.Delete(TripsAndLogTests.PictureFolder, True)
     End Sub
 End Class
 
@@ -640,12 +648,13 @@ Public Class TripsAndLogTests
         End If
     End Sub
 
+    Friend Shared ReadOnly PictureFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests")
+
     ''' <summary>A small picture file.</summary>
     Private Shared Function Picture(Optional Size As Integer = 8) As String
         ' in a folder of its own: the file dialog lists it
-        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests")
-        IO.Directory.CreateDirectory(folder)
-        Dim jpg As String = IO.Path.Combine(folder, "bild" & Size & ".jpg")
+        IO.Directory.CreateDirectory(PictureFolder)
+        Dim jpg As String = IO.Path.Combine(PictureFolder, "bild" & Size & ".jpg")
         Using b As New Drawing.Bitmap(Size, Size)
             b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
         End Using
