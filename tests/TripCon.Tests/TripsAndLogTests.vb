@@ -8,9 +8,11 @@ Public Class TripsAndLogFixture
     Implements IDisposable
 
     Public ReadOnly TC As New TripConHarness()
+    Private ReadOnly LastPicturePath As String
 
     Public Sub New()
         TC.Start()
+        LastPicturePath = TC.Run(Function() TripCon.m_Tools.LastPicturePath)
         TC.Run(Sub()
                    Dim ship As New DC_Ship With {.ShipName = "Albatros", .Number = "GER 1", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Segelschiff}
                    ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = TripCon.db.DK_Engine.GetListeEngine()(0)})
@@ -26,8 +28,14 @@ Public Class TripsAndLogFixture
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The picture folder TripCon keeps for its file dialogs is given back, and the tests' folder of pictures is
+    ''' removed: Mono's file dialog, closed in a folder of pictures before it has made their thumbnails, waits for them.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Run(Sub() TripCon.m_Tools.LastPicturePath = LastPicturePath)
         TC.Dispose()
+        If IO.Directory.Exists(TripsAndLogTests.PictureFolder) Then IO.Directory.Delete(TripsAndLogTests.PictureFolder, True)
     End Sub
 End Class
 
@@ -87,10 +95,7 @@ Public Class TripsAndLogTests
         EnsureOpen()
         Dim trip As Integer = OpenTrip()
         Dim before As Integer = Logs(trip).Count
-        Dim jpg As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests.jpg")
-        Using b As New Drawing.Bitmap(8, 8)
-            b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
-        End Using
+        Dim jpg As String = Picture()
 
         ' the picture source menu: a picture file
         TC.Answer(PickFile(jpg))
@@ -192,6 +197,60 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub BrowsesThePicturesOfAnEntryInTheEntriesTab()
+        EnsureOpen()
+        Dim jpg As String = Picture()
+        ' an entry with a picture from a file, edited: a second picture added (frm_AddImage), which becomes its picture
+        TC.Answer(PickFile(jpg))
+        TC.Run(Sub()
+                   Live.Comment = "ohne Bild"
+                   Press(Live.btn_LiveWriteLogentry)
+                   Live.gbx_Picture.ContextMenuStrip.Items(1).PerformClick()
+                   Live.Comment = "zwei Bilder"
+                   Press(Live.btn_LiveWriteLogentry)
+               End Sub)
+        Tab("tab_Eintragungen")
+        TC.Answer(Sub(f As Form)
+                      Dim con As TripconConsole.uc_Console = CType(f, TripCon.frm_LogNachtrag).console
+                      con.gbx_ViewPicture.ContextMenuStrip.Items(0).PerformClick()
+                      Assert.Equal(2, con.LogentryImageCount)
+                      Press(con.btn_EditWriteLogentry)
+                      If f.Visible Then f.Close()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim a As TripCon.frm_AddImage = CType(f, TripCon.frm_AddImage)
+                      a.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                      a.Uc_AddFoto1.btn_AddPicture.PerformClick()
+                      a.btn_AddImage.PerformClick()
+                  End Sub,
+                  PickFile(Picture(16)))
+        TC.Run(Sub()
+                   If View.btnLast.Enabled Then Press(View.btnLast)
+                   Press(View.btn_EditLogEntry)
+               End Sub)
+        Assert.True(TC.Unanswered.Count = 0, String.Join(vbLf, TC.Unanswered))
+        TC.Run(Sub()
+                   If View.btnLast.Enabled Then Press(View.btnLast)
+                   ' the entry's picture first
+                   Assert.Equal(2, View.LogentryImageCount)
+                   Assert.Equal(0, View.LogentryImageIndex)
+                   Assert.Equal(16, View.pic_ViewPic.Image.Width)
+                   Assert.False(View.btn_PrevPic.Enabled)
+                   Press(View.btn_NextPic)
+                   Assert.Equal(1, View.LogentryImageIndex)
+                   Assert.Equal(8, View.pic_ViewPic.Image.Width)
+                   Assert.False(View.btn_NextPic.Enabled)
+                   Press(View.btn_PrevPic)
+                   Assert.Equal(16, View.pic_ViewPic.Image.Width)
+                   ' an entry without pictures shows none
+                   Press(View.btnPrev)
+                   Assert.Equal(0, View.LogentryImageCount)
+                   Assert.Null(View.pic_ViewPic.Image)
+               End Sub)
+        Tab("tab_Console")
+    End Sub
+
+    <Fact>
     Public Sub AddsAPastTripFindsItByPeriodAndDeletesIt()
         EnsureClosed()
         Dim day As Date = Date.Today.AddDays(-3)
@@ -252,6 +311,176 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub AddsEntriesAfterAndBeforeAnotherInAPastTrip()
+        ' On a machine in TripCon's zone (W. Europe), where local time isn't UTC.
+        InBerlin(Sub()
+                     EnsureClosed()
+                     Dim day As Date = Date.Today.AddDays(-5)
+                     Dim trip As Integer = PastTrip(day, "Maasholm", "Kappeln")
+                     Dim t As DV_Trip = TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip))
+                     Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+
+                     ' after the trip's first entry: the new one lies in the middle of the free time
+                     LateEntry(Sub()
+                                   entries.Items(0).Selected = True
+                                   TC.Main.it_AddLogAfter.PerformClick()
+                               End Sub, "danach")
+                     Dim after As DV_Log = Logs(trip).Last()
+                     Assert.Equal(2, Logs(trip).Count)
+                     Dim middle As Date = t.FromDZ.AddSeconds(1).AddTicks((t.ToDZ - t.FromDZ.AddSeconds(1)).Ticks \ 2)
+                     Assert.Equal(middle.ToUniversalTime(), after.TripDZ.ToUniversalTime(), TimeSpan.FromSeconds(1))
+                     ' the entry list shows it, chosen
+                     Assert.Equal(after.ID, TC.Run(Function() CType(entries.SelectedItems.Cast(Of ListViewItem).Single().Tag, DC_LogDetails).ID))
+
+                     ' before the newer one, after the first
+                     LateEntry(Sub()
+                                   entries.SelectedItems.Clear()
+                                   entries.Items(0).Selected = True
+                                   TC.Main.it_AddLogPrev.PerformClick()
+                               End Sub, "davor")
+                     Dim l As List(Of DV_Log) = Logs(trip)
+                     Assert.Equal(3, l.Count)
+                     Assert.Equal(after.ID, l(2).ID)
+                     Assert.Equal("davor", TC.Run(Function() TripCon.db.DK_Comment.GetComment(l(1).ID).Comment))
+                     Assert.Equal(3, TC.Run(Function() entries.Items.Count))
+                     Assert.Empty(TC.Unanswered)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WritesAnEntryIntoATripWithoutEntriesAndDeletesItFromTheMenu()
+        EnsureClosed()
+        ' a trip with no entries yet, as an import leaves it
+        Dim day As Date = Date.Today.AddDays(-7)
+        TC.Run(Sub()
+                   Dim trip As New DV_Trip With {.Ship = TripCon.db.DK_Ships.GetListeShips().First(), .Skipper = TripCon.db.DK_Persons.GetListePersons(eActive.Active).First(),
+                       .Status = eStatus.Manuell, .Territory = TripCon.db.DK_ParamValue.GetListeParamValue(eActive.Active, TParameter.Seerevier)(0),
+                       .FromLocation = "Damp", .ToLocation = "Olpenitz", .FromDZ = day.AddHours(8).ToUniversalTime(), .ToDZ = day.AddHours(12).ToUniversalTime()}
+                   TripCon.db.DK_Trips.Insert(trip)
+                   TripCon.db.Commit()
+               End Sub)
+        Dim id As Integer = SearchTrip(day, "Damp")
+        Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+        Assert.Equal(0, TC.Run(Function() entries.Items.Count))
+
+        ' no entry chosen: the entry without a model, a routine entry
+        LateEntry(Sub() TC.Main.it_AddLogAfter.PerformClick(), "ohne Vorgabe", True)
+        Dim l As DV_Log = Logs(id).Single()
+        Assert.Equal("ohne Vorgabe", TC.Run(Function() TripCon.db.DK_Comment.GetComment(l.ID).Comment))
+        Assert.Equal(1, TC.Run(Function() entries.Items.Count))
+
+        ' deleted from the evaluation tab's entry menu after its question
+        TC.Seen.Clear()
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   entries.Items(0).Selected = True
+                   TC.Main.it_DeleteLog.PerformClick()
+               End Sub)
+        Assert.Empty(Logs(id))
+        Assert.Equal(0, TC.Run(Function() entries.Items.Count))
+        Assert.Single(TC.Seen)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub AddsAPastTripWithNewCrewAndPhotoAndEditsItWithItsWeather()
+        EnsureClosed()
+        Dim day As Date = Date.Today.AddDays(-9)
+        Dim jpg As String = Picture()
+        ' a weather report stored during the trip
+        TC.Run(Sub()
+                   TripCon.db.DK_Weather.Insert(New DC_Weather With {.ValueType = eWeatherValueType.Nachricht, .ValueTxt = "Nordwest 5", .Filename = "wetter.txt",
+                                                .ReportDZ = day.AddHours(11).ToUniversalTime(), .CreateDZ = Date.UtcNow, .Active = eActive.Active, .Comment = ""})
+                   TripCon.db.Commit()
+               End Sub)
+
+        ' Added with a person new to the crew (frmPersons from the crew panel, skipper) and its photo from a file.
+        Dim trip As Integer = PastTrip(day, "Schleswig", "Kappeln", Sub(t)
+                                                                       TripCon.SharedVar.JobInfo.btn_AddPerson.PerformClick()
+                                                                       t.btn_EtappenFoto.PerformClick()
+                                                                   End Sub, 4,
+            {Sub(f As Form)
+                 CType(f, TripCon.frmPersons).btn_AddPerson.PerformClick()
+                 f.Close()
+             End Sub,
+             Sub(f As Form)
+                 Dim a As TripCon.frm_AddPerson = CType(f, TripCon.frm_AddPerson)
+                 a.edt_FirstName.Text = "Carl"
+                 a.edt_LastName.Text = "Kaul"
+                 a.btn_Save.PerformClick()
+             End Sub,
+             Sub(f As Form)
+                 Dim p As TripCon.frm_AddPicture = CType(f, TripCon.frm_AddPicture)
+                 p.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                 p.Uc_AddFoto1.btn_AddPicture.PerformClick()
+                 p.btn_Save.PerformClick()
+             End Sub,
+             PickFile(jpg)})
+        TC.Run(Sub()
+                   Assert.Equal("Carl", TripCon.db.DK_Trips.GetTrip(trip).Skipper.FirstName)
+                   Assert.Contains(TripCon.db.DK_Crew.GetListeCrew(trip), Function(c) c.Person.FirstName = "Carl")
+                   Assert.True(TripCon.db.DK_BinDat.GetTripPicture(trip).ID > 0)
+               End Sub)
+        Assert.Empty(TC.Unanswered)
+
+        ' viewed, switched to editing: the weather report is shown and deleted, the destination changed
+        TC.Answer(Sub(f As Form)
+                      Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
+                      Assert.False(t.btn_SaveTrip.Visible)
+                      t.btn_EditTrip.PerformClick()
+                      t.edt_Zielort.Text = "Arnis"
+                      t.btn_ViewWetter.PerformClick()
+                      Assert.False(t.btn_ViewWetter.Enabled)
+                      t.btn_SaveTrip.PerformClick()
+                  End Sub,
+                  Sub(f As Form)
+                      Dim w As TripCon.frm_ViewWetter = CType(f, TripCon.frm_ViewWetter)
+                      Assert.Equal("Nordwest 5", w.edt_WEPreview.Text)
+                      w.btn_WEDelete.PerformClick()
+                      w.btn_Close.PerformClick()
+                  End Sub,
+                  TripConHarness.Result(1))
+        TC.Run(Sub() TC.Main.it_ViewEditTrip.PerformClick())
+        Assert.Empty(TC.Unanswered)
+        TC.Run(Sub()
+                   Dim t As DV_Trip = TripCon.db.DK_Trips.GetTrip(trip)
+                   Assert.Equal("Arnis", t.ToLocation)
+                   Assert.Empty(TripCon.db.DK_Weather.GetListeWeather(t.FromDZ, t.ToDZ))
+                   Assert.True(TripCon.db.DK_BinDat.GetTripPicture(trip).ID > 0)
+                   Assert.True(TC.Main.Enabled)
+               End Sub)
+        Assert.Equal("Arnis", TC.Run(Function() CType(TC.Find(Of ListView)("lv_FoundTrips").SelectedItems(0).Tag, DV_TripDetails).ToLocation))
+    End Sub
+
+    <Fact>
+    Public Sub StartsATripWithAutologWhereTheLicenceAllowsIt()
+        EnsureClosed()
+        ' unlicensed: the start dialog's choice leaves autolog off
+        StartTrip("Kiel", "Strande", Sub(s) s.chk_Autolog.Checked = True)
+        Assert.False(TC.Run(Function() TC.Main.chk_AutoLog.Checked))
+        EnsureClosed()
+        Licensed(Sub()
+                     ' a trigger is set on the autolog tab, then the leg starts with autolog
+                     TC.Run(Sub() TC.Main.chk_ALRemoteFoto.Checked = True)
+                     Try
+                         StartTrip("Kiel", "Strande", Sub(s)
+                                                          Assert.False(s.chk_Autolog.Checked)
+                                                          s.chk_Autolog.Checked = True
+                                                      End Sub)
+                         Assert.True(TC.Run(Function() TC.Main.chk_AutoLog.Checked))
+                         Assert.Equal(1, TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.Autolog).I))
+                     Finally
+                         TC.Run(Sub()
+                                    TC.Main.chk_AutoLog.Checked = False
+                                    TC.Main.chk_ALRemoteFoto.Checked = False
+                                End Sub)
+                         EnsureClosed()
+                     End Try
+                 End Sub)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
     Public Sub RefusesASecondTripAndActionsThatNeedAClosedTrip()
         EnsureOpen()
         Dim trips As Integer = TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count)
@@ -276,10 +505,11 @@ Public Class TripsAndLogTests
     End Function
 
     ''' <summary>The console's trip button, answering frm_TripStart: places, the first person skipper, the second helmsman.</summary>
-    Private Sub StartTrip(From As String, [To] As String)
+    Private Sub StartTrip(From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripStart) = Nothing)
         Tab("tab_Console")
         TC.Answer(Sub(f As Form)
                       Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                      If More IsNot Nothing Then More(s)
                       s.edt_Startort.Text = From
                       s.edt_Zielort.Text = [To]
                       Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
@@ -288,6 +518,91 @@ Public Class TripsAndLogTests
                       s.btn_StartTrip.PerformClick()
                   End Sub)
         TC.Run(Sub() Press(Live.btn_TripButton))
+    End Sub
+
+    ''' <summary>A past trip added from the evaluation tab's menu (frm_TripViewAddEdit), found by its day and selected; its ID.</summary>
+    Private Function PastTrip(Day As Date, From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripViewAddEdit) = Nothing, Optional Skipper As Integer = 0, Optional Inner As Action(Of Form)() = Nothing) As Integer
+        TC.Answer(Sub(f As Form)
+                      Dim t As TripCon.frm_TripViewAddEdit = CType(f, TripCon.frm_TripViewAddEdit)
+                      t.edt_Startort.Text = From
+                      t.edt_Zielort.Text = [To]
+                      t.dtp_StartDate.Value = Day : t.dtp_StartTime.Value = Day.AddHours(9)
+                      t.dtp_ZielDate.Value = Day : t.dtp_ZielTime.Value = Day.AddHours(15)
+                      If More IsNot Nothing Then More(t)
+                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                      radios(Skipper).PerformClick()
+                      radios(1).PerformClick()
+                      t.btn_SaveTrip.PerformClick()
+                      t.Close()
+                  End Sub)
+        ' the dialogs that More opens
+        If Inner IsNot Nothing Then TC.Answer(Inner)
+        Tab("tab_Auswertung")
+        TC.Run(Sub() TC.Main.it_AddTrip.PerformClick())
+        Return SearchTrip(Day, From)
+    End Function
+
+    ''' <summary>The trips of the days around the given one searched in the evaluation tab, the one from the place selected; its ID.</summary>
+    Private Function SearchTrip(Day As Date, From As String) As Integer
+        Tab("tab_Auswertung")
+        Dim trips As ListView = TC.Find(Of ListView)("lv_FoundTrips")
+        Return TC.Run(Function()
+                          TC.Find(Of DateTimePicker)("dtp_From").Value = Day.AddDays(-1)
+                          TC.Find(Of DateTimePicker)("dtp_To").Value = Day.AddDays(1)
+                          Press(TC.Find(Of Button)("btn_SearchTrips"))
+                          Dim found As ListViewItem = trips.Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, DV_TripDetails).FromLocation = From)
+                          trips.SelectedItems.Clear()
+                          found.Selected = True
+                          Return CType(found.Tag, DV_TripDetails).ID
+                      End Function)
+    End Function
+
+    ''' <summary>
+    ''' A late entry: the menu action opens frm_LogNachtrag (not modal), its comment is typed (and the routine
+    ''' event chosen) and it is saved with its save button, which closes it.
+    ''' </summary>
+    Private Sub LateEntry(Open As Action, Comment As String, Optional Routine As Boolean = False)
+        TC.Run(Sub()
+                   Open()
+                   Dim n As TripCon.frm_LogNachtrag = Application.OpenForms.OfType(Of TripCon.frm_LogNachtrag)().Single()
+                   Application.DoEvents()
+                   n.console.Comment = Comment
+                   If Routine Then n.console.lst_Logevent.SelectedItem = TripCon.m_main1.GetRoutineeintrag(n.console.lstLogevents)
+                   Press(n.console.btn_EditWriteLogentry)
+                   Assert.False(n.Visible, "the late entry was not saved")
+               End Sub)
+    End Sub
+
+    ''' <summary>Runs the steps with the process's local time zone W. Europe (Europe/Berlin).</summary>
+    Private Shared Sub InBerlin(Steps As Action)
+        Dim old As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "Europe/Berlin")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Steps()
+        Finally
+            Environment.SetEnvironmentVariable("TZ", old)
+            TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence, and
+    ''' puts the state back.
+    ''' </summary>
+    Private Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As FieldInfo = lic.GetType().GetField("_ExpirationDate", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
     End Sub
 
     Private Sub EnsureOpen()
@@ -333,11 +648,30 @@ Public Class TripsAndLogTests
         End If
     End Sub
 
+    Friend Shared ReadOnly PictureFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests")
+
+    ''' <summary>A small picture file.</summary>
+    Private Shared Function Picture(Optional Size As Integer = 8) As String
+        ' in a folder of its own: the file dialog lists it
+        IO.Directory.CreateDirectory(PictureFolder)
+        Dim jpg As String = IO.Path.Combine(PictureFolder, "bild" & Size & ".jpg")
+        Using b As New Drawing.Bitmap(Size, Size)
+            b.Save(jpg, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Return jpg
+    End Function
+
     ''' <summary>Mono's open file dialog: the file name typed into its box, then its Open button.</summary>
     Private Shared Function PickFile(Name As String) As Action(Of Form)
         Return Sub(f As Form)
                    Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
                    Dim dialog As FileDialog = CType(f.GetType().GetField("owner", flags).GetValue(f), FileDialog)
+                   ' Mono's dialog makes thumbnails of the folder's pictures on a thread that waits for this one;
+                   ' closed meanwhile, the dialog waits for that thread: it is let finish first.
+                   For i As Integer = 1 To 20
+                       Application.DoEvents()
+                       Threading.Thread.Sleep(25)
+                   Next
                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = Name
                    CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
                End Sub
