@@ -27,10 +27,11 @@ Public Class frm_Snapshot
 
     ''' <summary>
     ''' Closing is cancelled and the form only hidden, so the instance and pImage stay readable by
-    ''' the caller after the dialog ends.
+    ''' the caller after the dialog ends; a modal close goes ahead (it keeps the instance as well), so
+    ''' the windows ShowDialog disabled are enabled again.
     ''' </summary>
     Private Sub frm_Snapshot_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        e.Cancel = Not Modal
         Me.Hide()
 
         ' SetWebcam moved the live view into pnl_LifePic on load, so it is handed back to the main

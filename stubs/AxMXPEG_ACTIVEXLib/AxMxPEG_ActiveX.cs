@@ -17,5 +17,8 @@ namespace AxMXPEG_ACTIVEXLib
 
         // No ActiveX control can be made here: the window stays without one.
         protected override void CreateHandle() { }
+
+        // Mono's AxHost refuses to be shown or hidden (no ActiveX): the window shows nothing either way.
+        protected override void SetVisibleCore(bool value) { }
     }
 }

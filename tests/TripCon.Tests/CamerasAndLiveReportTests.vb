@@ -129,6 +129,107 @@ Public Class CamerasAndLiveReportTests
         TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
     End Sub
 
+    ''' <summary>
+    ''' A snapshot in 30 s from the capture button's menu: the source menu goes, the countdown shows on the picture
+    ''' frame and no picture is taken yet; when its time has come (brought forward by the test, as the delay is fixed)
+    ''' the main window's timer takes it.
+    ''' </summary>
+    <Fact>
+    Public Sub DelayedSnapshotIsArmedFromTheCaptureMenuAndTakenByTheTimer()
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick()
+                   TC.Main.clive.btn_CapturePicture.ContextMenuStrip.Items(0).PerformClick()
+               End Sub)
+        Assert.Null(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
+        Assert.True(TC.WaitFor(Function() TC.Main.clive.gbx_Picture.Progress > 80, 5))
+        Assert.False(TC.Run(Function() TC.Main.clive.btn_TrashPicture.Enabled))
+        Dim due As Reflection.FieldInfo = GetType(TripCon.frmMain).GetField("_SnapshotInTime", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Assert.InRange(CDate(due.GetValue(TC.Main)).Subtract(Now).TotalSeconds, 25, 30)
+        TC.Run(Sub() due.SetValue(TC.Main, Now))
+        Assert.True(TC.WaitFor(Function() TC.Main.clive.btn_TrashPicture.Enabled, 10), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        Assert.Equal(Date.MaxValue, CDate(due.GetValue(TC.Main)))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence
+    ''' (multimedia and Live Report allowed), and puts the state back.
+    ''' </summary>
+    Private Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A picture dialog (frm_AddPicture, as the trip start and ship dialogs open it) takes its picture from the camera
+    ''' through frm_Snapshot (webcam stand-in: capture, OK), which gives the dialog back, and removes it; it tells of
+    ''' an empty clipboard. Unlicensed, the camera is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub PictureDialogTakesItsPictureFromTheCameraThroughTheSnapshotDialog()
+        TC.Run(Sub() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick())
+        Dim seen As Integer = TC.Seen.Count
+        Dim fromCamera, removed, ownerBack As Boolean
+        Dim pick As Action(Of Form) =
+            Sub(f As Form)
+                Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
+                add.rb_PicFromCamera.Checked = True
+                add.btn_AddPicture.PerformClick()
+                fromCamera = add.pic_Foto.Image IsNot Nothing
+                ownerBack = f.Enabled
+                add.btn_DeletePicture.PerformClick()
+                removed = add.pic_Foto.Image Is Nothing
+                ' Mono's clipboard gives no picture back (GetImage is Nothing even after SetImage in this process).
+                Clipboard.Clear()
+                add.rb_PicFromClipboard.Checked = True
+                add.btn_AddPicture.PerformClick()
+                f.DialogResult = DialogResult.OK
+            End Sub
+        TC.Answer(pick, Sub(f As Form)
+                            Dim snap As TripCon.frm_Snapshot = CType(f, TripCon.frm_Snapshot)
+                            snap.btn_CapturePic.PerformClick()
+                            If snap.pic_Snapshot.Image IsNot Nothing Then snap.btn_OK.PerformClick() Else snap.btn_Close.PerformClick()
+                        End Sub, TripConHarness.Result(1))
+        Licensed(Sub() TC.Run(Sub()
+                                  Using frm As New TripCon.frm_AddPicture("Foto")
+                                      frm.ShowDialog(TC.Main)
+                                  End Using
+                              End Sub))
+        Assert.True(fromCamera, String.Join(" ;; ", TC.Seen.Skip(seen).Concat(TC.Unanswered)))
+        Assert.True(ownerBack)
+        Assert.True(removed)
+        Assert.Equal(3, TC.Seen.Count - seen)
+        Assert.StartsWith("frm_Snapshot", TC.Seen(seen + 1))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_EtappenFoto__73501), TC.Seen.Last())
+        ' Unlicensed: the camera is refused with the multimedia notice.
+        TC.Answer(Sub(f As Form)
+                      Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
+                      add.rb_PicFromCamera.Checked = True
+                      add.btn_AddPicture.PerformClick()
+                      f.DialogResult = DialogResult.Cancel
+                  End Sub, TripConHarness.Close(DialogResult.OK))
+        TC.Run(Sub()
+                   Using frm As New TripCon.frm_AddPicture("Foto")
+                       frm.ShowDialog(TC.Main)
+                   End Using
+               End Sub)
+        Assert.StartsWith("frm_MultiMediaMissing", TC.Seen.Last())
+        Assert.True(TC.Run(Function() TC.Main.Enabled))
+    End Sub
+
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
     <Fact>
     Public Sub LiveReportConfigKeepsTheLiveReportGate()
