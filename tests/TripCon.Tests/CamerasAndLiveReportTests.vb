@@ -30,6 +30,14 @@ Public Class CamerasFixture
         Mobotix.Start()
         Mobotix.BeginGetContext(AddressOf Serve, Nothing)
         TC.Start()
+        ' A ship and two persons (skipper, helmsman), for the trip whose log entries store the pictures.
+        TC.Run(Sub()
+                   TripCon.db.DK_Ships.Insert(New DC_Ship With {.ShipName = "Albatros", .Number = "GER 1", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motor})
+                   For Each n As String In {"Anna", "Ben"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.FirstName = n, .LastName = "Kaul", .Active = eActive.Active, .Birthday = New Date(1980, 1, 1)}, False)
+                   Next
+                   TripCon.db.Commit()
+               End Sub)
     End Sub
 
     Private Sub Serve(ar As IAsyncResult)
@@ -228,6 +236,62 @@ Public Class CamerasAndLiveReportTests
                End Sub)
         Assert.StartsWith("frm_MultiMediaMissing", TC.Seen.Last())
         Assert.True(TC.Run(Function() TC.Main.Enabled))
+    End Sub
+
+    ''' <summary>
+    ''' A log entry written from the console with a snapshot from the webcam (multimedia licensed) stores the picture
+    ''' with its EXIF data (029), e.g. the entry's comment.
+    ''' </summary>
+    <Fact>
+    Public Sub LogEntryStoresTheSnapshotWithItsExifData()
+        Dim live As TripconConsole.uc_Console = TC.Main.clive
+        If Not TC.Run(Function() TC.Main.TripIsOpen) Then
+            TC.Answer(Sub(f As Form)
+                          Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                          s.edt_Startort.Text = "Kiel"
+                          s.edt_Zielort.Text = "Laboe"
+                          Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                          radios(0).PerformClick()
+                          radios(3).PerformClick()
+                          s.btn_StartTrip.PerformClick()
+                      End Sub)
+            TC.Run(Sub()
+                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                       Press(live.btn_TripButton)
+                   End Sub)
+        End If
+        Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
+        Assert.True(trip > 0, String.Join(" ;; ", TC.Seen))
+        Assert.True(SnapshotFrom("Webcam"))
+        Licensed(Sub() TC.Run(Sub()
+                                  live.ILLatitude.Value = 54.3
+                                  live.ILLongitude.Value = 10.15
+                                  live.Comment = "Hafen in Sicht"
+                                  Press(live.btn_LiveWriteLogentry)
+                              End Sub))
+        Dim stored As Byte() = TC.Run(Function()
+                                          Dim l As DV_Log = TripCon.db.DK_Log.GetListeLog(trip).OrderBy(Function(x) x.ID).Last()
+                                          Return TripCon.db.DK_BinDat.GetListePictures(l.ID).Single().Value.ToArray()
+                                      End Function)
+        ' Mono's GDI+ reads no EXIF back: the JPEG's EXIF segment (APP1) is read as bytes.
+        Dim text As String = System.Text.Encoding.ASCII.GetString(stored)
+        Assert.Equal(New Byte() {&HFF, &HD8, &HFF, &HE1}, stored.Take(4).ToArray())
+        Assert.StartsWith("Exif", text.Substring(6))
+        Assert.Contains("Hafen in Sicht" & ChrW(0), text)
+        Assert.NotNull(Image.FromStream(New MemoryStream(stored)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>A click as a user gives it (an OfficeButton is pressed with the mouse).</summary>
+    Private Shared Sub Press(c As Control)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        If TypeOf c Is OBLEVIO.OfficeButton Then
+            Dim m As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(c, {m})
+            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(c, {m})
+        Else
+            GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
+        End If
     End Sub
 
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
