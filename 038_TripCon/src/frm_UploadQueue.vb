@@ -206,7 +206,9 @@ Public Class frm_UploadQueue
     Private Sub Handle_TxBytesChanged(ByVal e As FTP.TxEvent)
         If Me.InvokeRequired Then
             Dim d As New TxBytesChanged_DelegateObject(AddressOf Handle_TxBytesChanged)
-            Me.Invoke(d, New Object() {e})
+            ' Not waited for: an FTP upload on the UI thread (the FTP test) waits for the callback
+            ' that reports these bytes.
+            Me.BeginInvoke(d, New Object() {e})
         Else
             SumTxBytes += e.TxBytes
         End If

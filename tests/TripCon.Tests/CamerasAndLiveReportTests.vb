@@ -294,6 +294,37 @@ Public Class CamerasAndLiveReportTests
         End If
     End Sub
 
+    ''' <summary>
+    ''' The upload queue from the main window: an entry whose target can't be reached waits for its next try; removed
+    ''' after the question, it leaves the list, and "retry now" wakes the thread, which drops it from the queue.
+    ''' </summary>
+    <Fact>
+    Public Sub UploadQueueListsAWaitingEntryThatIsRemovedAndRetriedNow()
+        Dim upload As String = Path.GetTempFileName()
+        Dim job As New TripCon.th_AutoUpload.TAutoupload(2, Now, "Unreachable", "Text", TripCon.th_AutoUpload.eUploadTarget.CustomFTP)
+        job.AddFile(upload)
+        TC.Run(Sub()
+                   TripCon.m_Tools.CustomFTPServer = "127.0.0.2"
+                   TripCon.m_Tools.CustomFTPAnonymous = True
+                   TripCon.LiveReportStuff.SendToCustomFTP = True
+                   TripCon.th_AutoUpload.Add(job)
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.WaitingForNextTry, 30))
+        TC.Click("btn_TCWebWaitingQueue")
+        Dim queue As TripCon.frm_UploadQueue = TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_UploadQueue).Single())
+        Assert.Equal({"Unreachable"}, TC.Run(Function() queue.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray()))
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   queue.lv.Items(0).Selected = True
+                   queue.it_remove.PerformClick()
+               End Sub)
+        Assert.Equal(0, TC.Run(Function() queue.lv.Items.Count))
+        TC.Run(Sub() queue.btn_NextTry.PerformClick())
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+        TC.Run(Sub() queue.btn_Close.PerformClick())
+        File.Delete(upload)
+    End Sub
+
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
     <Fact>
     Public Sub LiveReportConfigKeepsTheLiveReportGate()
