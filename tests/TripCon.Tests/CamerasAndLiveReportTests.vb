@@ -24,6 +24,8 @@ Public Class CamerasFixture
         dbc.Camera.Insert(webcam, True)
         Dim mx As New DC_Camera With {.Name = "127.0.0.1", .Comment = "Mobotix", .Type = eCameraType.Mobotix}
         dbc.Camera.Insert(mx, True)
+        ' A GoFree plotter's video (MFD Vision): its stream's address, opened through 033 and the RTSP source's stand-in.
+        dbc.Camera.Insert(New DC_Camera With {.Name = "rtsp://127.0.0.1:8554/video", .Comment = "MFD Video", .Type = eCameraType.GoFree}, True)
         dbc.CloseConnection()
         ' The camera's picture: /cgi-bin/image.jpg on port 80 of its address.
         Mobotix.Prefixes.Add("http://127.0.0.1:80/cgi-bin/")
@@ -323,6 +325,15 @@ Public Class CamerasAndLiveReportTests
         Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
         TC.Run(Sub() queue.btn_Close.PerformClick())
         File.Delete(upload)
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotNowFromAGoFreeVideoStreamComesThroughTheRtspControl()
+        Assert.Contains("MFD Video", SourceMenu())
+        Assert.True(SnapshotFrom("MFD Video"), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.Empty(TC.Unanswered)
     End Sub
 
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
