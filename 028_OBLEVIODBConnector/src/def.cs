@@ -3509,9 +3509,10 @@ namespace OBLEVIO.DBConnector
             CAM_MANUEL = fromfile,
             CAM_GOPROHERO5 = GoProHero5,
             GoPro = GoProHero5,
+            // the GoPro's live stream, which TripCon shows, captures and records through its RTSP control
+            RTSP = GoProHero5,
+            RTSPStream = GoProHero5,
             // camera kinds that have no value above
-            RTSP = 6,
-            RTSPStream = RTSP,
             networkCam = 7,
             Netzwerk = networkCam,
             mobotixV2 = 8,

@@ -26,9 +26,14 @@ Public Class CamerasFixture
         dbc.Camera.Insert(mx, True)
         ' A GoFree plotter's video (MFD Vision): its stream's address, opened through 033 and the RTSP source's stand-in.
         dbc.Camera.Insert(New DC_Camera With {.Name = "rtsp://127.0.0.1:8554/video", .Comment = "MFD Video", .Type = eCameraType.GoFree}, True)
+        ' A GoPro (as the camera dialog stores it, under its model's name), found by GoProLib's stand-in at the address
+        ' its setting names: the local HTTP peer answers its control page.
+        dbc.Camera.Insert(New DC_Camera With {.Name = "HERO5 Black", .Comment = "GoPro", .Type = eCameraType.GoProHero5}, True)
+        Environment.SetEnvironmentVariable("GOPRO_ADDRESS", "127.0.0.1")
         dbc.CloseConnection()
         ' The camera's picture: /cgi-bin/image.jpg on port 80 of its address.
         Mobotix.Prefixes.Add("http://127.0.0.1:80/cgi-bin/")
+        Mobotix.Prefixes.Add("http://127.0.0.1:80/gp/")
         Mobotix.Start()
         Mobotix.BeginGetContext(AddressOf Serve, Nothing)
         TC.Start()
@@ -58,6 +63,10 @@ Public Class CamerasFixture
                 ctx.Response.ContentType = "image/jpeg"
                 ctx.Response.OutputStream.Write(ms.ToArray(), 0, CInt(ms.Length))
             End Using
+        ElseIf ctx.Request.Url.AbsolutePath = "/gp/gpControl" Then
+            Dim info As Byte() = System.Text.Encoding.UTF8.GetBytes("{""info"":{""model_name"":""HERO5 Black""}}")
+            ctx.Response.ContentType = "application/json"
+            ctx.Response.OutputStream.Write(info, 0, info.Length)
         Else
             ctx.Response.StatusCode = 404
         End If
@@ -67,6 +76,7 @@ Public Class CamerasFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         TC.Dispose()
         Mobotix.Close()
+        Environment.SetEnvironmentVariable("GOPRO_ADDRESS", Nothing)
     End Sub
 End Class
 
@@ -333,6 +343,27 @@ Public Class CamerasAndLiveReportTests
         Assert.True(SnapshotFrom("MFD Video"), String.Join(", ", TC.Seen))
         Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
         TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' A GoPro: chosen from the picture source menu, its live stream is opened through the RTSP control; a snapshot now
+    ''' comes from that stream; a click on the console's stream opens it in a window of its own (frm_Lifestream), which
+    ''' takes the stream control, and Esc gives it back to the console.
+    ''' </summary>
+    <Fact>
+    Public Sub GoProStreamGivesASnapshotAndOpensInItsOwnWindow()
+        Assert.True(SnapshotFrom("GoPro"), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Dim panel As Panel = TC.Run(Function() TC.Main.clive.pnl_RtspStream)
+        TC.Run(Sub() Press(panel))
+        Dim stream As TripCon.frm_Lifestream = TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_Lifestream).Single())
+        Assert.True(TC.Run(Function() stream.Visible AndAlso stream.pnl_Stream.Controls.OfType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib).Any()))
+        Assert.Empty(TC.Run(Function() panel.Controls.Cast(Of Control).ToList()))
+        TC.Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(stream, {New KeyEventArgs(Keys.Escape)}))
+        Assert.False(TC.Run(Function() stream.Visible))
+        Assert.IsType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib)(TC.Run(Function() panel.Controls(0)))
         Assert.Empty(TC.Unanswered)
     End Sub
 
