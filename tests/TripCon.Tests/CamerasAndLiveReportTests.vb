@@ -17,6 +17,7 @@ Public Class CamerasFixture
     Public ReadOnly TC As New TripConHarness()
     Public ReadOnly Mobotix As New HttpListener()
     Public MobotixRequests As Integer
+    Public MobotixStreams As Integer
 
     Public Sub New()
         Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
@@ -34,6 +35,7 @@ Public Class CamerasFixture
         ' The camera's picture: /cgi-bin/image.jpg on port 80 of its address.
         Mobotix.Prefixes.Add("http://127.0.0.1:80/cgi-bin/")
         Mobotix.Prefixes.Add("http://127.0.0.1:80/gp/")
+        Mobotix.Prefixes.Add("http://127.0.0.1:80/control/")
         Mobotix.Start()
         Mobotix.BeginGetContext(AddressOf Serve, Nothing)
         TC.Start()
@@ -63,6 +65,11 @@ Public Class CamerasFixture
                 ctx.Response.ContentType = "image/jpeg"
                 ctx.Response.OutputStream.Write(ms.ToArray(), 0, CInt(ms.Length))
             End Using
+        ElseIf ctx.Request.Url.PathAndQuery = "/control/faststream.jpg?stream=MxPEG" Then
+            ' The camera's MxPEG stream: a few bytes, then the end.
+            Dim stream As Byte() = System.Text.Encoding.ASCII.GetBytes("MXPEG-STREAM")
+            ctx.Response.OutputStream.Write(stream, 0, stream.Length)
+            Threading.Interlocked.Increment(MobotixStreams)
         ElseIf ctx.Request.Url.AbsolutePath = "/gp/gpControl" Then
             Dim info As Byte() = System.Text.Encoding.UTF8.GetBytes("{""info"":{""model_name"":""HERO5 Black""}}")
             ctx.Response.ContentType = "application/json"
@@ -364,6 +371,31 @@ Public Class CamerasAndLiveReportTests
         TC.Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(stream, {New KeyEventArgs(Keys.Escape)}))
         Assert.False(TC.Run(Function() stream.Visible))
         Assert.IsType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib)(TC.Run(Function() panel.Controls(0)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The multimedia button with a Mobotix camera records its MxPEG stream (fetched over HTTP) until it is pressed again;
+    ''' the recording is then kept in a file and offered for playing, and the trash button discards it.
+    ''' </summary>
+    <Fact>
+    Public Sub MobotixRecordsItsMxpegStreamUntilStoppedAndDiscardsIt()
+        Dim live As TripconConsole.uc_Console = TC.Main.clive
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   live.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Mobotix").PerformClick()
+                   Press(live.btn_CaptureMM)
+               End Sub)
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmebeenden), TC.Run(Function() live.btn_CaptureMM.Text))
+        Assert.True(TC.WaitFor(Function() F.MobotixStreams > 0, 10))
+        Threading.Thread.Sleep(200)
+        TC.Run(Sub() Press(live.btn_CaptureMM))
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmeabspielen), TC.Run(Function() live.btn_CaptureMM.Text))
+        Dim recorded As String = TC.Run(Function() CStr(GetType(TripCon.frmMain).GetField("MediaFilename", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(TC.Main)))
+        Assert.EndsWith(".mxg", recorded)
+        Assert.Equal("MXPEG-STREAM", File.ReadAllText(recorded))
+        TC.Run(Sub() Press(live.btn_TrashMM))
+        Assert.False(File.Exists(recorded))
         Assert.Empty(TC.Unanswered)
     End Sub
 
