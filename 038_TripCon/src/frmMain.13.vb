@@ -111,7 +111,7 @@ Partial Public Class frmMain
         End If
 
         If LiveReportStuff.SendToCustomFTP Then
-          LiveReportStuff.UploadViaFTP(Eintragungen, th_AutoUpload.eUploadTarget.TripConFTP)
+          LiveReportStuff.UploadViaFTP(Eintragungen, th_AutoUpload.eUploadTarget.CustomFTP)
         End If
 
         If LiveReportStuff.LiveReportSendToTwitter Then

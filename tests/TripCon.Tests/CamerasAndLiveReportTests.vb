@@ -264,23 +264,7 @@ Public Class CamerasAndLiveReportTests
     <Fact>
     Public Sub LogEntryStoresTheSnapshotWithItsExifData()
         Dim live As TripconConsole.uc_Console = TC.Main.clive
-        If Not TC.Run(Function() TC.Main.TripIsOpen) Then
-            TC.Answer(Sub(f As Form)
-                          Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
-                          s.edt_Startort.Text = "Kiel"
-                          s.edt_Zielort.Text = "Laboe"
-                          Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
-                          radios(0).PerformClick()
-                          radios(3).PerformClick()
-                          s.btn_StartTrip.PerformClick()
-                      End Sub)
-            TC.Run(Sub()
-                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                       Press(live.btn_TripButton)
-                   End Sub)
-        End If
-        Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
-        Assert.True(trip > 0, String.Join(" ;; ", TC.Seen))
+        Dim trip As Integer = OpenTrip()
         Assert.True(SnapshotFrom("Webcam"))
         Licensed(Sub() TC.Run(Sub()
                                   live.ILLatitude.Value = 54.3
@@ -300,6 +284,28 @@ Public Class CamerasAndLiveReportTests
         Assert.NotNull(Image.FromStream(New MemoryStream(stored)))
         Assert.Empty(TC.Unanswered)
     End Sub
+
+    ''' <summary>The open trip (started from the console with a skipper and a helmsman where none is open).</summary>
+    Private Function OpenTrip() As Integer
+        If Not TC.Run(Function() TC.Main.TripIsOpen) Then
+            TC.Answer(Sub(f As Form)
+                          Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                          s.edt_Startort.Text = "Kiel"
+                          s.edt_Zielort.Text = "Laboe"
+                          Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                          radios(0).PerformClick()
+                          radios(3).PerformClick()
+                          s.btn_StartTrip.PerformClick()
+                      End Sub)
+            TC.Run(Sub()
+                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                       Press(TC.Main.clive.btn_TripButton)
+                   End Sub)
+        End If
+        Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
+        Assert.True(trip > 0, String.Join(" ;; ", TC.Seen))
+        Return trip
+    End Function
 
     ''' <summary>A click as a user gives it (an OfficeButton is pressed with the mouse).</summary>
     Private Shared Sub Press(c As Control)
@@ -396,6 +402,56 @@ Public Class CamerasAndLiveReportTests
         Assert.Equal("MXPEG-STREAM", File.ReadAllText(recorded))
         TC.Run(Sub() Press(live.btn_TrashMM))
         Assert.False(File.Exists(recorded))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The web report button of the evaluation tab sends the chosen log entry to the custom FTP target (licensed): its
+    ''' files are queued for that target; with no entry chosen it says so.
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportQueuesTheChosenEntryForTheCustomFtpTarget()
+        Dim trip As Integer = OpenTrip()
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.ILLatitude.Value = 54.4
+                   TC.Main.clive.ILLongitude.Value = 10.2
+                   Press(TC.Main.clive.btn_LiveWriteLogentry)
+               End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                   TC.Main.dtp_From.Value = Today.AddDays(-1)
+                   TC.Main.dtp_To.Value = Today.AddDays(1)
+               End Sub)
+        TC.Click("btn_SearchTrips")
+        TC.Run(Sub()
+                   For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
+                       item.Selected = CType(item.Tag, DV_TripDetails).ID = trip
+                   Next
+                   ' The web report (the report list's entry that enables its button).
+                   TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(r) r.LabelID = eLabelID._316)
+                   TripCon.m_Tools.CustomFTPServer = "127.0.0.2"
+                   TripCon.m_Tools.CustomFTPAnonymous = True
+                   TripCon.LiveReportStuff.SendToCustomFTP = True
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TC.Main.lv_Logentries.Items.Count > 0, 10))
+        ' No entry chosen: the harmless mistake.
+        TC.Answer(TripConHarness.Result(1))
+        Licensed(Sub() TC.Click("btn_WebReport"))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.Msg_NoLogEntrySelected), TC.Seen.Last())
+        Dim before As Integer = TC.Run(Function() TripCon.th_AutoUpload.UploadQueue.Count)
+        TC.Run(Sub() TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Selected = True)
+        Licensed(Sub() TC.Click("btn_WebReport"))
+        Dim queued As List(Of TripCon.th_AutoUpload.TAutoupload) = TC.Run(Function() TripCon.th_AutoUpload.UploadQueue.ToList())
+        Assert.Equal(before + 1, queued.Count)
+        Assert.Equal(TripCon.th_AutoUpload.eUploadTarget.CustomFTP, queued.Last().UploadTarget)
+        ' Removed as the upload queue window removes it (once its first try has failed), so no later test finds it.
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.WaitingForNextTry, 30))
+        TC.Run(Sub()
+                   queued.Last().UploadState = TripCon.th_AutoUpload.eUploadState.ignore
+                   TripCon.th_AutoUpload.StartThread()
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = before, 30))
         Assert.Empty(TC.Unanswered)
     End Sub
 
