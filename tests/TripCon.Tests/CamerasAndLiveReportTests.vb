@@ -411,30 +411,12 @@ Public Class CamerasAndLiveReportTests
     ''' </summary>
     <Fact>
     Public Sub WebReportQueuesTheChosenEntryForTheCustomFtpTarget()
-        Dim trip As Integer = OpenTrip()
+        Evaluate()
         TC.Run(Sub()
-                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                   TC.Main.clive.ILLatitude.Value = 54.4
-                   TC.Main.clive.ILLongitude.Value = 10.2
-                   Press(TC.Main.clive.btn_LiveWriteLogentry)
-               End Sub)
-        TC.Run(Sub()
-                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
-                   TC.Main.dtp_From.Value = Today.AddDays(-1)
-                   TC.Main.dtp_To.Value = Today.AddDays(1)
-               End Sub)
-        TC.Click("btn_SearchTrips")
-        TC.Run(Sub()
-                   For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
-                       item.Selected = CType(item.Tag, DV_TripDetails).ID = trip
-                   Next
-                   ' The web report (the report list's entry that enables its button).
-                   TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(r) r.LabelID = eLabelID._316)
                    TripCon.m_Tools.CustomFTPServer = "127.0.0.2"
                    TripCon.m_Tools.CustomFTPAnonymous = True
                    TripCon.LiveReportStuff.SendToCustomFTP = True
                End Sub)
-        Assert.True(TC.WaitFor(Function() TC.Main.lv_Logentries.Items.Count > 0, 10))
         ' No entry chosen: the harmless mistake.
         TC.Answer(TripConHarness.Result(1))
         Licensed(Sub() TC.Click("btn_WebReport"))
@@ -452,7 +434,106 @@ Public Class CamerasAndLiveReportTests
                    TripCon.th_AutoUpload.StartThread()
                End Sub)
         Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = before, 30))
+        TC.Run(Sub() TripCon.LiveReportStuff.SendToCustomFTP = False)
         Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The web report button with the Twitter target: its dialog's message is posted by the upload queue's thread,
+    ''' through 034 and TweetSharp's stand-in, to a local HTTP peer in Twitter's place (access keys stored as TripCon
+    ''' stores them after the sign-in).
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportPostsTheChosenEntryToTwitterWithItsDialogsMessage()
+        Dim port As Integer = 18000 + New Random().Next(1000)
+        Dim posted As New Concurrent.ConcurrentQueue(Of String)
+        Dim twitter As New HttpListener()
+        twitter.Prefixes.Add($"http://127.0.0.1:{port}/1.1/")
+        twitter.Start()
+        Dim serve As AsyncCallback = Nothing
+        serve = Sub(ar As IAsyncResult)
+                    Dim ctx As HttpListenerContext
+                    Try
+                        ctx = twitter.EndGetContext(ar)
+                    Catch
+                        Return
+                    End Try
+                    twitter.BeginGetContext(serve, Nothing)
+                    Dim answer As String = "{}"
+                    Select Case ctx.Request.Url.AbsolutePath
+                        Case "/1.1/account/verify_credentials.json"
+                            answer = "{""id"":1,""screen_name"":""albatros""}"
+                        Case "/1.1/media/upload.json"
+                            answer = "{""media_id_string"":""7""}"
+                        Case "/1.1/statuses/update.json"
+                            Dim form As String = New StreamReader(ctx.Request.InputStream).ReadToEnd()
+                            posted.Enqueue(Uri.UnescapeDataString(form.Replace("+", " ")))
+                            answer = "{""id"":9,""text"":""""}"
+                    End Select
+                    Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(answer)
+                    ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                    ctx.Response.Close()
+                End Sub
+        twitter.BeginGetContext(serve, Nothing)
+        Environment.SetEnvironmentVariable("TWITTER_API_BASE", $"http://127.0.0.1:{port}/")
+        Dim keys As Action(Of String) = Sub(v As String)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessToken", v)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessTokenSecret", v)
+                                        End Sub
+        Try
+            Evaluate()
+            TC.Run(Sub()
+                       keys("key")
+                       TripCon.LiveReportStuff.LiveReportSendToTwitter = True
+                       TripCon.LiveReportStuff.TwitterShowMessageDialog = True
+                       TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Selected = True
+                   End Sub)
+            TC.Answer(Sub(f As Form)
+                          Dim frm As TripCon.frm_LiveReportSendToTwitter = CType(f, TripCon.frm_LiveReportSendToTwitter)
+                          frm.edt_Message.Text = "Ahoi aus Laboe"
+                          frm.btn_SendToTwitter.PerformClick()
+                      End Sub)
+            Licensed(Sub() TC.Click("btn_WebReport"))
+            Assert.True(TC.WaitFor(Function() posted.Count > 0, 30), String.Join(" ;; ", TC.Seen))
+            Assert.StartsWith("status=Ahoi aus Laboe", posted.First())
+            Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+            Assert.StartsWith("frm_LiveReportSendToTwitter", TC.Seen.Last())
+            Assert.Empty(TC.Unanswered)
+        Finally
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.LiveReportSendToTwitter = False
+                       keys(String.Empty)
+                   End Sub)
+            Environment.SetEnvironmentVariable("TWITTER_API_BASE", Nothing)
+            twitter.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The evaluation tab with the open trip found (a log entry with a position written from the console first) and
+    ''' the web report chosen in the report list (the entry that enables its button).
+    ''' </summary>
+    Private Sub Evaluate()
+        Dim trip As Integer = OpenTrip()
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.ILLatitude.Value = 54.4
+                   TC.Main.clive.ILLongitude.Value = 10.2
+                   Press(TC.Main.clive.btn_LiveWriteLogentry)
+               End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                   TC.Main.dtp_From.Value = Today.AddDays(-1)
+                   TC.Main.dtp_To.Value = Today.AddDays(1)
+               End Sub)
+        TC.Click("btn_SearchTrips")
+        TC.Run(Sub()
+                   For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
+                       item.Selected = CType(item.Tag, DV_TripDetails).ID = trip
+                   Next
+                   TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(r) r.LabelID = eLabelID._316)
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TC.Main.lv_Logentries.Items.Count > 0, 10))
     End Sub
 
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
