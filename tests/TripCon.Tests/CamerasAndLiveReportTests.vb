@@ -484,6 +484,8 @@ Public Class CamerasAndLiveReportTests
             Evaluate()
             TC.Run(Sub()
                        keys("key")
+                       ' Twitter alone (an earlier test may have left the custom FTP target on).
+                       TripCon.LiveReportStuff.SendToCustomFTP = False
                        TripCon.LiveReportStuff.LiveReportSendToTwitter = True
                        TripCon.LiveReportStuff.TwitterShowMessageDialog = True
                        TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Selected = True
