@@ -38,6 +38,18 @@ Public Class CamerasFixture
         Mobotix.Prefixes.Add("http://127.0.0.1:80/control/")
         Mobotix.Start()
         Mobotix.BeginGetContext(AddressOf Serve, Nothing)
+        ' TripCon's upload thread ends with the TripCon that started it (the harness's Dispose) and stays kept as ended,
+        ' so a later TripCon in this process would not start its own: an ended one is cleared, as a fresh program has none.
+        Dim uploadThread As Reflection.FieldInfo = GetType(TripCon.th_AutoUpload).GetField("_Thread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim ended As Threading.Thread = CType(uploadThread.GetValue(Nothing), Threading.Thread)
+        If ended IsNot Nothing AndAlso ended.Join(5000) Then uploadThread.SetValue(Nothing, Nothing)
+        ' Each TripCon started in this process before leaves its main window and upload queue window subscribed to the
+        ' upload thread's shared events (nothing lets go of them while the program runs); a fresh program has none, and
+        ' an ended TripCon's handlers stopped the thread: they are let go before this TripCon subscribes its own.
+        For Each name As String In {"PauseCountdownEvent", "CountChangedEvent", "UploadStateChangedEvent", "StartCountdownEvent", "StopCountdownEvent", "FacebookUploadedEvent"}
+            GetType(TripCon.th_AutoUpload).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Next
+        GetType(FTP).GetField("OnTxBytes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         TC.Start()
         ' A ship and two persons (skipper, helmsman), for the trip whose log entries store the pictures.
         TC.Run(Sub()
