@@ -233,4 +233,373 @@ Public Class MasterDataTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+    ''' <summary>The catalogue buttons of frm_AddPersonCerts/frm_AddPersonLanguageSkills: clicks the top one, closes as a click elsewhere does.</summary>
+    Private Function ChooseTop(Chosen As List(Of String)) As Action(Of Form)
+        Return Acts(Of Form)(Sub(f)
+                                 Dim b As Button = f.Controls(0).Controls.OfType(Of Button).OrderBy(Function(x) x.Top).First()
+                                 Chosen.Add(b.Text)
+                                 Hit(b)
+                                 f.Close()
+                             End Sub)
+    End Function
+
+    Private Shared Function PersonRow(p As TripCon.frmPersons, LastName As String) As ListViewItem
+        Return p.UcPersonListe1.lv_Persons.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = LastName)
+    End Function
+
+    Private Function Persons(Active As eActive) As List(Of DC_Person)
+        Return TC.Run(Function() TripCon.db.DK_Persons.GetListePersons(Active))
+    End Function
+
+    <Fact>
+    Public Sub Persons_EditWithSkillsUntickAndDeleteOneInUse()
+        TC.Run(Sub()
+                   For Each n As String In {"Kante", "Haken", "Leer"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.LastName = n, .FirstName = "Uwe", .Active = eActive.active, .Foto = New MemoryStream()}, True)
+                   Next
+               End Sub)
+        ' Haken sailed on a trip: he is in use
+        Dim haken As DC_Person = Persons(eActive.active).Single(Function(x) x.LastName = "Haken")
+        TC.Run(Sub() TripCon.db.DK_Crew.Insert(New DV_Crew With {.Person = haken, .TripID = 1}))
+
+        Dim certs As New List(Of String), langs As New List(Of String)
+        Dim shown As New List(Of String), skippersBefore As List(Of String) = Nothing, skippersAfter As List(Of String) = Nothing
+        Open("btn_EdtPersons", Acts(Of TripCon.frmPersons)(Sub(p)
+                                                               Dim l = p.UcPersonListe1
+                                                               PersonRow(p, "Kante").Selected = True
+                                                               Hit(l.btn_EditPerson)
+                                                               shown.Add(PersonRow(p, "Kante").SubItems(2).Text)
+                                                               skippersBefore = p.lst_Skipper.Items.Cast(Of DC_Person).Select(Function(x) x.LastName).ToList()
+                                                               PersonRow(p, "Kante").Checked = False
+                                                               skippersAfter = p.lst_Skipper.Items.Cast(Of DC_Person).Select(Function(x) x.LastName).ToList()
+                                                               For Each n As String In {"Haken", "Leer"}
+                                                                   l.lv_Persons.SelectedItems.Clear()
+                                                                   PersonRow(p, n).Selected = True
+                                                                   Hit(l.btn_RemovePerson)
+                                                               Next
+                                                               shown.AddRange(l.lv_Persons.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                               p.Close()
+                                                           End Sub),
+             Acts(Of TripCon.frm_AddPerson)(Sub(a)
+                                                a.edt_Email.Text = "kante@example.org"
+                                                Hit(a.btn_Certifications)
+                                                Hit(a.btn_LanguageSkills)
+                                                Hit(a.btn_Save)
+                                            End Sub),
+             ChooseTop(certs), ChooseTop(langs), TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal("kante@example.org", shown(0))
+        Assert.Contains("Kante", shown)
+        Assert.DoesNotContain("Haken", shown)
+        Assert.DoesNotContain("Leer", shown)
+        ' unticked, Kante is no longer offered as skipper
+        Assert.Contains("Kante", skippersBefore)
+        Assert.DoesNotContain("Kante", skippersAfter)
+
+        ' Kante: edited and inactive; Haken, in use, keeps his row marked deleted; Leer is gone
+        Dim kante As DC_Person = Persons(eActive.inactive).Single(Function(x) x.LastName = "Kante")
+        Assert.Equal("kante@example.org", kante.Email)
+        Assert.Equal(certs, kante.certifications.Select(Function(c) c.ToString()))
+        Assert.Equal(langs, kante.languageSkills.Select(Function(c) c.ToString()))
+        Assert.DoesNotContain(Persons(eActive.active), Function(x) x.LastName = "Kante")
+        Assert.Contains(Persons(eActive.deleted), Function(x) x.LastName = "Haken")
+        Assert.DoesNotContain(Persons(eActive.deleted), Function(x) x.LastName = "Leer")
+    End Sub
+
+    ''' <summary>Presses an OfficeButton as a mouse click does (OB_Pressed on mouse down).</summary>
+    Private Shared Sub Press(b As OBLEVIO.OfficeButton)
+        Assert.True(b.Visible AndAlso b.Enabled, b.Name & " cannot be pressed")
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+        For Each m As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(m, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(b, {e})
+        Next
+    End Sub
+
+    ''' <summary>Opens a list's context menu (its Opening runs) and clicks its available entry.</summary>
+    Private Shared Sub MenuClick(l As Control)
+        Dim m As ContextMenuStrip = l.ContextMenuStrip
+        GetType(ContextMenuStrip).GetMethod("OnOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {New System.ComponentModel.CancelEventArgs()})
+        m.Items.Cast(Of ToolStripItem).Single(Function(i) i.Available AndAlso i.Enabled).PerformClick()
+    End Sub
+
+    Private Shared Function Values(l As ListBox) As List(Of DV_ParamValue)
+        Return l.Items.Cast(Of Object).Select(Function(o) Item(Of DV_ParamValue)(o)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SelectionLists_ReorderHideAddDeleteAndNewSailAndEngine()
+        Dim clouds As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID._neu_Par_Bewoelkung))
+        Dim drive As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID._Par_Antrieb))
+        Dim before As List(Of DV_ParamValue) = Nothing, moved As List(Of DV_ParamValue) = Nothing, added As List(Of DV_ParamValue) = Nothing
+        Open("btn_EdtParamValue", Acts(Of TripCon.frmParameter2)(Sub(p)
+                                                                     Pick(p.lst_Parameter, clouds)
+                                                                     before = Values(p.lst_PV)
+                                                                     ' the second value one up
+                                                                     p.lst_PV.SelectedIndex = 1
+                                                                     Press(p.btn_Previous)
+                                                                     ' hide the first value (now the second one)
+                                                                     p.lst_PV.SelectedIndex = 1
+                                                                     MenuClick(p.lst_PV)
+                                                                     moved = Values(p.lst_PV)
+                                                                     ' a new value, then deleted again
+                                                                     Hit(p.btn_NewParam)
+                                                                     added = Values(p.lst_PV)
+                                                                     p.lst_PV.SelectedIndex = added.FindIndex(Function(v) v.Label = "Nebelbank")
+                                                                     MenuClick(p.lst_PV)
+                                                                     ' catalogue: a sail and an engine
+                                                                     Pick(p.lst_Parameter, drive)
+                                                                     p.lst_PV.SelectedIndex = Values(p.lst_PV).FindIndex(Function(v) v.LabelID = eLabelID._Dim_Names_Segel OrElse v.LabelID = eLabelID._Dim_Names_Besegelung)
+                                                                     Hit(p.btn_NewAntrieb)
+                                                                     p.lst_PV.SelectedIndex = Values(p.lst_PV).FindIndex(Function(v) v.LabelID = eLabelID._Dim_Names_Motor)
+                                                                     Hit(p.btn_NewAntrieb)
+                                                                     Hit(p.btn_Close)
+                                                                 End Sub),
+             Acts(Of TripCon.frm_AddNewParam)(Sub(a)
+                                                  a.edt_Bezeichnung.Text = "Nebelbank"
+                                                  Hit(a.btn_Save)
+                                                  Hit(a.btn_Close)
+                                              End Sub),
+             Acts(Of TripCon.frm_AddNewSail)(Sub(a)
+                                                 a.edt_SailBezeichnung.Text = "Gennaker"
+                                                 Hit(a.btn_Save)
+                                                 Hit(a.btn_Close)
+                                             End Sub),
+             Acts(Of TripCon.frm_AddNewEngine)(Sub(a)
+                                                   a.edt_Bezeichnung.Text = "Volvo D1-30"
+                                                   a.edt_RevCounterMax.Value = 3600
+                                                   Hit(a.btn_AddMotor)
+                                                   Hit(a.Button1)
+                                               End Sub))
+        Assert.Empty(TC.Unanswered)
+        ' reordered, and stored in that order
+        Assert.Equal(before(1).ID, moved(0).ID)
+        Assert.Equal(before(0).ID, moved.Last().ID) ' hidden: last in the list, stored as deleted
+        Dim stored = TC.Run(Function() TripCon.db.DK_ParamValue.GetListeParamValue(eActive.active, OBLEVIO.DBConnector.def.TParameter.Bewoelkung))
+        Assert.Equal(before(1).ID, stored(0).ID)
+        Assert.DoesNotContain(stored, Function(v) v.ID = before(0).ID)
+        Assert.Contains(added, Function(v) v.Label = "Nebelbank")
+        Assert.DoesNotContain(stored, Function(v) v.Label = "Nebelbank")
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Sails.GetListeSegel()), Function(s) s.Sail = "Gennaker")
+        Assert.Contains(TC.Run(Function() TripCon.db.DK_Engine.GetListeEngine()), Function(x) x.Comment = "Volvo D1-30" AndAlso x.RevCounter.Maxi = 3600)
+    End Sub
+
+    <Fact>
+    Public Sub Refuelling_TwoFullTanksGiveTheAverageAndOneIsDeleted()
+        AddShip("Tankwart", "D-2222")
+        Dim ship As DC_Ship = Ships().Single(Function(x) x.ShipName = "Tankwart")
+        Dim rows As New List(Of String())
+        Dim fill = Sub(r As TripCon.frm_Refueling, day As Integer, litres As Double, hours As Double)
+                       r.dtp_Date.Value = New Date(2026, 6, day)
+                       r.il_Quantity.Value = litres
+                       r.il_HoursOfMotoring.Value = hours
+                       r.chk_FullUp.Checked = True
+                       Hit(r.btn_Save)
+                   End Sub
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Refueling)
+                    Hit(s.btn_Close)
+                End Sub,
+                Acts(Of TripCon.frm_Refueling)(Sub(r)
+                                                   fill(r, 1, 40, 100)
+                                                   fill(r, 3, 30, 105)
+                                                   For Each i As ListViewItem In r.lv_RefuelOverview.Items
+                                                       rows.Add(i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text).ToArray())
+                                                   Next
+                                                   ' the older one deleted
+                                                   r.lv_RefuelOverview.Items(1).Selected = True
+                                                   Hit(r.btn_Delete)
+                                                   Hit(r.btn_Close)
+                                               End Sub),
+                TripConHarness.Result(1))
+        Assert.Empty(TC.Unanswered)
+        ' newest first; the second full tank gives 30 l over 5 h
+        Assert.Equal(2, rows.Count)
+        Assert.StartsWith(String.Format("{0:0.0} ", 6D), rows(0)(4))
+        Assert.Equal("", rows(1)(4))
+        Dim stored = TC.Run(Function() TripCon.db.DK_Refueling.GetListeRefueling(ship.ID))
+        Assert.Equal(30D, stored.Single().Quantity)
+    End Sub
+
+    Private Function Config(Name As String) As DV_Config
+        Return TC.Run(Function() TripCon.db.DK_Config.GetConfig(Name))
+    End Function
+
+    <Fact>
+    Public Sub Configuration_GeneralCamerasAndFoldersAreStored()
+        ' General: backup on close, backup reminder after 7 days, tank input in percent, barometer height
+        Dim onClose As Integer = Config(TConfig.BackupOnClose).I
+        Dim height As DV_Config = Config(TConfig.BarometerHeightNN)
+        Open("btn_ConfigAllgemein", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                   c.chk_DBAutoBackup.Checked = onClose <> 1
+                                                                   c.edt_BackupReminder.Value = 7
+                                                                   c.chk_BackupReminder.Checked = True
+                                                                   c.rb_TVITypePercent.Checked = True
+                                                                   c.chk_BarometerHeightNN.Checked = True
+                                                                   c.edt_BarometerHeightNN.Value = 12
+                                                                   ' the height is kept as the field is left
+                                                                   GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c.edt_BarometerHeightNN, {EventArgs.Empty})
+                                                                   Hit(c.btn_Close)
+                                                               End Sub))
+        Assert.Equal(If(onClose = 1, 0, 1), Config(TConfig.BackupOnClose).I)
+        Dim reminder As DV_Config = Config(TConfig.LastManualBackup)
+        Assert.Equal({"True", "7"}, {reminder.S, CStr(reminder.I)})
+        Assert.Equal(2, TC.Run(Function() TripCon.m_Tools.TankVolumeInputType))
+        Assert.Equal({1.0, 12.0}, {CDbl(Config(TConfig.BarometerHeightNN).I), Config(TConfig.BarometerHeightNN).F})
+
+        ' Cameras: a Mobotix IP camera added through frm_AddCamera, then removed
+        Dim listed As New List(Of String)
+        Open("btn_ConfigCameras", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                 c.it_CameraAdd.PerformClick()
+                                                                 listed.AddRange(c.lv_Camera.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(1).Text))
+                                                                 c.lv_Camera.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "127.0.0.9").Selected = True
+                                                                 c.it_CameraRemove.PerformClick()
+                                                                 Hit(c.btn_Close)
+                                                             End Sub),
+             Acts(Of TripCon.frm_AddCamera)(Sub(a)
+                                                a.rbtn_Mobotix.Checked = True
+                                                a.edt_IPAddress.Text = "127.0.0.9"
+                                                a.edt_Comment.Text = "Mast"
+                                                Hit(a.btn_Save)
+                                            End Sub))
+        Assert.Contains("127.0.0.9/Mast", listed)
+        Assert.DoesNotContain(TC.Run(Function() TripCon.db.DK_Camera.GetListeCamera()), Function(x) x.Name = "127.0.0.9")
+
+        ' Folders: the backup folder changed to a new one picked in the folder dialog
+        Dim backups As String = TC.Run(Function() TripCon.m_Tools.DirBackup)
+        Dim chosen As String = Path.Combine(backups.TrimEnd("\"c, "/"c), "Sicherungen")
+        Directory.CreateDirectory(chosen)
+        Open("btn_ConfigFolders", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                 c.rbtn_Backups.Checked = True
+                                                                 Hit(c.btn_ChangeDir)
+                                                                 Hit(c.btn_Close)
+                                                             End Sub),
+             Acts(Of Form)(Sub(f)
+                               ' Mono's folder dialog doesn't find the start folder written with a closing backslash:
+                               ' the user walks down from the file system's root
+                               Dim tree As TreeView = AllControls(f).OfType(Of TreeView).Single()
+                               Dim node As TreeNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "My Computer")
+                               node.Expand()
+                               Dim names As IEnumerable(Of String) = node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList()
+                               node = node.Nodes.Cast(Of TreeNode).First()
+                               For Each part As String In chosen.Split("/"c).Skip(1)
+                                   node.Expand()
+                                   names = node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToList()
+                                   node = node.Nodes.Cast(Of TreeNode).FirstOrDefault(Function(n) n.Text = part)
+                                   If node Is Nothing Then Throw New Exception(part & " not in " & String.Join(";", names))
+                               Next
+                               tree.SelectedNode = node
+                               CType(f.AcceptButton, Button).PerformClick()
+                           End Sub))
+        Assert.Empty(TC.Unanswered)
+        Assert.Equal(chosen, TC.Run(Function() TripCon.m_Tools.DirBackup).TrimEnd("\"c, "/"c))
+        ' TripCon keeps these in its modules for the process: back as the next TripCon start expects them
+        TC.Run(Sub()
+                   TripCon.m_Tools.DirBackup = backups
+                   TripCon.m_Tools.TankVolumeInputType = 1
+                   TripCon.m_Tools.SetBarometerHeightNN(height.I > 0, height.F)
+               End Sub)
+    End Sub
+
+    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    <Fact>
+    Public Sub QuickStart_AStepButtonOpensItsSystemDialog()
+        Dim unitsShown As Integer
+        Failure = Nothing
+        TC.Answer(Acts(Of TripCon.frm_QuickStart)(Sub(q)
+                                                      Hit(q.btn_StepUnits)
+                                                      Hit(q.btn_Close)
+                                                  End Sub),
+                  Acts(Of TripCon.frmConfig)(Sub(c)
+                                                 unitsShown = c.lst_Distance.Items.Count
+                                                 Hit(c.btn_Close)
+                                             End Sub))
+        TC.Run(Sub() TC.Main.it_QuickstartInfo.PerformClick())
+        If Failure IsNot Nothing Then Throw Failure
+        Assert.Equal({"frm_QuickStart", "frmConfig"}, TC.Seen.Select(Function(s) s.Split(" "c)(0)))
+        Assert.Equal(2, unitsShown) ' the units page: nautical miles and kilometres
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub Ships_APhotoFromAFileAndDeletingAShipInUseKeepsItForItsTrips()
+        AddShip("Fotogen", "D-3333")
+        Dim ship As DC_Ship = Ships().Single(Function(x) x.ShipName = "Fotogen")
+        Dim file As String = Path.Combine(TripConHarness.DataDir, "schiff.png")
+        Using bmp As New Drawing.Bitmap(64, 48)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        ' the ship sailed a trip
+        Dim trip As New DV_Trip With {.Ship = ship, .Skipper = New DC_Person(), .Territory = New DV_ParamValue(), .FromLocation = "Kiel", .ToLocation = "Laboe",
+                                      .FromDZ = Date.UtcNow.AddDays(-2), .ToDZ = Date.UtcNow.AddDays(-1)}
+        TC.Run(Sub() TripCon.db.DK_Trips.Insert(trip))
+        TC.Seen.Clear()
+
+        Dim shown As Boolean
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Change)
+                    Hit(s.btn_Schiffsfoto)
+                    Hit(s.btn_Save)
+                    Hit(s.btn_Close)
+                End Sub,
+                Acts(Of TripCon.frm_AddPicture)(Sub(p)
+                                                    ' the camera is a licensed option: unlicensed, its notice opens
+                                                    p.Uc_AddFoto1.rb_PicFromCamera.Checked = True
+                                                    Hit(p.Uc_AddFoto1.btn_AddPicture)
+                                                    p.Uc_AddFoto1.rb_PicFromFile.Checked = True
+                                                    Hit(p.Uc_AddFoto1.btn_AddPicture)
+                                                    shown = p.Uc_AddFoto1.pic_Foto.Image IsNot Nothing
+                                                    Hit(p.btn_Save)
+                                                End Sub),
+                TripConHarness.Close(DialogResult.OK), TripConHarness.FileName(file))
+        Assert.Equal({"frmSchiffe2", "frm_AddPicture", "frm_MultiMediaMissing", "DialogForm"}, TC.Seen.Take(4).Select(Function(x) x.Split(" "c)(0)))
+        Assert.True(shown)
+        Assert.True(TC.Run(Function() TripCon.db.DK_Ships.GetShipImage(ship.ID).Length) > 0)
+
+        ' deleted: gone from the ship list, its trip still shows it
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Delete)
+                    Hit(s.btn_Close)
+                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+        Assert.Equal("Fotogen", TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip.ID).Ship.ShipName))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+End Class
+
+''' <summary>TripCon started when its backup reminder is on and the last manual backup is 30 days old (7 allowed).</summary>
+<Collection("CommonAppData")>
+Public Class BackupReminderTests
+    Implements IDisposable
+
+    Private ReadOnly TC As New TripConHarness()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TC.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BackupReminder_AtStartOffersTheBackupAndMakesIt()
+        Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+        Dim reminder As DV_Config = dbc.Config.GetConfig(TConfig.LastManualBackup)
+        reminder.S = "True"
+        reminder.I = 7
+        reminder.D = Date.UtcNow.AddDays(-30)
+        dbc.Config.Update(reminder, True)
+        dbc.CloseConnection()
+        Dim backup As String = Path.Combine(TripConHarness.DataDir, "Sicherung.tcdb")
+        TC.Answer(TripConHarness.Press("btn_CreateBackup"),
+                  TripConHarness.FileName(backup), TripConHarness.Result(1))
+        TC.Start()
+        Assert.Equal({"frm_BackupReminder", "DialogForm", "DialogBox"}, TC.Seen.Take(3).Select(Function(s) s.Split(" "c)(0)))
+        Assert.True(File.Exists(backup))
+        Assert.True(TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.LastManualBackup).D) > Date.UtcNow.AddDays(-1))
+    End Sub
+
 End Class
