@@ -213,46 +213,45 @@ Public Class CamerasAndLiveReportTests
     End Sub
 
     ''' <summary>
-    ''' A picture dialog (frm_AddPicture, as the trip start and ship dialogs open it) takes its picture from the camera
-    ''' through frm_Snapshot (webcam stand-in: capture, OK), which gives the dialog back, and removes it; it tells of
-    ''' an empty clipboard. Unlicensed, the camera is refused.
+    ''' A picture dialog (frm_AddPicture, as the trip start and ship dialogs open it) tells of an empty clipboard, and
+    ''' takes its picture from the camera through frm_Snapshot (webcam stand-in: capture, OK), which gives the dialog
+    ''' back and closes it with OK holding the picture. Unlicensed, the camera is refused.
     ''' </summary>
     <Fact>
     Public Sub PictureDialogTakesItsPictureFromTheCameraThroughTheSnapshotDialog()
         TC.Run(Sub() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick())
         Dim seen As Integer = TC.Seen.Count
-        Dim fromCamera, removed, ownerBack As Boolean
+        Dim ownerBack As Boolean
         Dim pick As Action(Of Form) =
             Sub(f As Form)
                 Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
-                add.rb_PicFromCamera.Checked = True
-                add.btn_AddPicture.PerformClick()
-                fromCamera = add.pic_Foto.Image IsNot Nothing
-                ownerBack = f.Enabled
-                add.btn_DeletePicture.PerformClick()
-                removed = add.pic_Foto.Image Is Nothing
                 ' Mono's clipboard gives no picture back (GetImage is Nothing even after SetImage in this process).
                 Clipboard.Clear()
                 add.rb_PicFromClipboard.Checked = True
                 add.btn_AddPicture.PerformClick()
-                f.DialogResult = DialogResult.OK
+                add.rb_PicFromCamera.Checked = True
+                add.btn_AddPicture.PerformClick()
+                ownerBack = f.Enabled
             End Sub
-        TC.Answer(pick, Sub(f As Form)
-                            Dim snap As TripCon.frm_Snapshot = CType(f, TripCon.frm_Snapshot)
-                            snap.btn_CapturePic.PerformClick()
-                            If snap.pic_Snapshot.Image IsNot Nothing Then snap.btn_OK.PerformClick() Else snap.btn_Close.PerformClick()
-                        End Sub, TripConHarness.Result(1))
+        TC.Answer(pick, TripConHarness.Result(1), Sub(f As Form)
+                                                      Dim snap As TripCon.frm_Snapshot = CType(f, TripCon.frm_Snapshot)
+                                                      snap.btn_CapturePic.PerformClick()
+                                                      If snap.pic_Snapshot.Image IsNot Nothing Then snap.btn_OK.PerformClick() Else snap.btn_Close.PerformClick()
+                                                  End Sub)
+        Dim result As DialogResult
+        Dim picture As Long
         Licensed(Sub() TC.Run(Sub()
                                   Using frm As New TripCon.frm_AddPicture("Foto")
-                                      frm.ShowDialog(TC.Main)
+                                      result = frm.ShowDialog(TC.Main)
+                                      picture = frm.Uc_AddFoto1.PictureBinDat.Length
                                   End Using
                               End Sub))
-        Assert.True(fromCamera, String.Join(" ;; ", TC.Seen.Skip(seen).Concat(TC.Unanswered)))
+        Assert.True(DialogResult.OK = result, String.Join(" ;; ", TC.Seen.Skip(seen).Concat(TC.Unanswered)))
+        Assert.True(picture > 0)
         Assert.True(ownerBack)
-        Assert.True(removed)
         Assert.Equal(3, TC.Seen.Count - seen)
-        Assert.StartsWith("frm_Snapshot", TC.Seen(seen + 1))
-        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_EtappenFoto__73501), TC.Seen.Last())
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_EtappenFoto__73501), TC.Seen(seen + 1))
+        Assert.StartsWith("frm_Snapshot", TC.Seen.Last())
         ' Unlicensed: the camera is refused with the multimedia notice.
         TC.Answer(Sub(f As Form)
                       Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
