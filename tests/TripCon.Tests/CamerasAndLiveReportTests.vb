@@ -17,6 +17,7 @@ Public Class CamerasFixture
     Public ReadOnly TC As New TripConHarness()
     Public ReadOnly Mobotix As New HttpListener()
     Public MobotixRequests As Integer
+    Public MobotixStreams As Integer
 
     Public Sub New()
         Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
@@ -24,12 +25,40 @@ Public Class CamerasFixture
         dbc.Camera.Insert(webcam, True)
         Dim mx As New DC_Camera With {.Name = "127.0.0.1", .Comment = "Mobotix", .Type = eCameraType.Mobotix}
         dbc.Camera.Insert(mx, True)
+        ' A GoFree plotter's video (MFD Vision): its stream's address, opened through 033 and the RTSP source's stand-in.
+        dbc.Camera.Insert(New DC_Camera With {.Name = "rtsp://127.0.0.1:8554/video", .Comment = "MFD Video", .Type = eCameraType.GoFree}, True)
+        ' A GoPro (as the camera dialog stores it, under its model's name), found by GoProLib's stand-in at the address
+        ' its setting names: the local HTTP peer answers its control page.
+        dbc.Camera.Insert(New DC_Camera With {.Name = "HERO5 Black", .Comment = "GoPro", .Type = eCameraType.GoProHero5}, True)
+        Environment.SetEnvironmentVariable("GOPRO_ADDRESS", "127.0.0.1")
         dbc.CloseConnection()
         ' The camera's picture: /cgi-bin/image.jpg on port 80 of its address.
         Mobotix.Prefixes.Add("http://127.0.0.1:80/cgi-bin/")
+        Mobotix.Prefixes.Add("http://127.0.0.1:80/gp/")
+        Mobotix.Prefixes.Add("http://127.0.0.1:80/control/")
         Mobotix.Start()
         Mobotix.BeginGetContext(AddressOf Serve, Nothing)
+        ' TripCon's upload thread ends with the TripCon that started it (the harness's Dispose) and stays kept as ended,
+        ' so a later TripCon in this process would not start its own: an ended one is cleared, as a fresh program has none.
+        Dim uploadThread As Reflection.FieldInfo = GetType(TripCon.th_AutoUpload).GetField("_Thread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim ended As Threading.Thread = CType(uploadThread.GetValue(Nothing), Threading.Thread)
+        If ended IsNot Nothing AndAlso ended.Join(5000) Then uploadThread.SetValue(Nothing, Nothing)
+        ' Each TripCon started in this process before leaves its main window and upload queue window subscribed to the
+        ' upload thread's shared events (nothing lets go of them while the program runs); a fresh program has none, and
+        ' an ended TripCon's handlers stopped the thread: they are let go before this TripCon subscribes its own.
+        For Each name As String In {"PauseCountdownEvent", "CountChangedEvent", "UploadStateChangedEvent", "StartCountdownEvent", "StopCountdownEvent", "FacebookUploadedEvent"}
+            GetType(TripCon.th_AutoUpload).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Next
+        GetType(FTP).GetField("OnTxBytes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         TC.Start()
+        ' A ship and two persons (skipper, helmsman), for the trip whose log entries store the pictures.
+        TC.Run(Sub()
+                   TripCon.db.DK_Ships.Insert(New DC_Ship With {.ShipName = "Albatros", .Number = "GER 1", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motor})
+                   For Each n As String In {"Anna", "Ben"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.FirstName = n, .LastName = "Kaul", .Active = eActive.Active, .Birthday = New Date(1980, 1, 1)}, False)
+                   Next
+                   TripCon.db.Commit()
+               End Sub)
     End Sub
 
     Private Sub Serve(ar As IAsyncResult)
@@ -48,6 +77,15 @@ Public Class CamerasFixture
                 ctx.Response.ContentType = "image/jpeg"
                 ctx.Response.OutputStream.Write(ms.ToArray(), 0, CInt(ms.Length))
             End Using
+        ElseIf ctx.Request.Url.PathAndQuery = "/control/faststream.jpg?stream=MxPEG" Then
+            ' The camera's MxPEG stream: a few bytes, then the end.
+            Dim stream As Byte() = System.Text.Encoding.ASCII.GetBytes("MXPEG-STREAM")
+            ctx.Response.OutputStream.Write(stream, 0, stream.Length)
+            Threading.Interlocked.Increment(MobotixStreams)
+        ElseIf ctx.Request.Url.AbsolutePath = "/gp/gpControl" Then
+            Dim info As Byte() = System.Text.Encoding.UTF8.GetBytes("{""info"":{""model_name"":""HERO5 Black""}}")
+            ctx.Response.ContentType = "application/json"
+            ctx.Response.OutputStream.Write(info, 0, info.Length)
         Else
             ctx.Response.StatusCode = 404
         End If
@@ -57,6 +95,7 @@ Public Class CamerasFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         TC.Dispose()
         Mobotix.Close()
+        Environment.SetEnvironmentVariable("GOPRO_ADDRESS", Nothing)
     End Sub
 End Class
 
@@ -127,6 +166,387 @@ Public Class CamerasAndLiveReportTests
         Assert.True(F.MobotixRequests > before)
         Assert.Equal(64, TC.Run(Function() TC.Main.clive.pic_Image.Image.Width))
         TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+    End Sub
+
+    ''' <summary>
+    ''' A snapshot in 30 s from the capture button's menu: the source menu goes, the countdown shows on the picture
+    ''' frame and no picture is taken yet; when its time has come (brought forward by the test, as the delay is fixed)
+    ''' the main window's timer takes it.
+    ''' </summary>
+    <Fact>
+    Public Sub DelayedSnapshotIsArmedFromTheCaptureMenuAndTakenByTheTimer()
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick()
+                   TC.Main.clive.btn_CapturePicture.ContextMenuStrip.Items(0).PerformClick()
+               End Sub)
+        Assert.Null(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
+        Assert.True(TC.WaitFor(Function() TC.Main.clive.gbx_Picture.Progress > 80, 5))
+        Assert.False(TC.Run(Function() TC.Main.clive.btn_TrashPicture.Enabled))
+        Dim due As Reflection.FieldInfo = GetType(TripCon.frmMain).GetField("_SnapshotInTime", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Assert.InRange(CDate(due.GetValue(TC.Main)).Subtract(Now).TotalSeconds, 25, 30)
+        TC.Run(Sub() due.SetValue(TC.Main, Now))
+        Assert.True(TC.WaitFor(Function() TC.Main.clive.btn_TrashPicture.Enabled, 10), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        Assert.Equal(Date.MaxValue, CDate(due.GetValue(TC.Main)))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence
+    ''' (multimedia and Live Report allowed), and puts the state back.
+    ''' </summary>
+    Private Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A picture dialog (frm_AddPicture, as the trip start and ship dialogs open it) tells of an empty clipboard, and
+    ''' takes its picture from the camera through frm_Snapshot (webcam stand-in: capture, OK), which gives the dialog
+    ''' back and closes it with OK holding the picture. Unlicensed, the camera is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub PictureDialogTakesItsPictureFromTheCameraThroughTheSnapshotDialog()
+        TC.Run(Sub() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick())
+        Dim seen As Integer = TC.Seen.Count
+        Dim ownerBack As Boolean
+        Dim pick As Action(Of Form) =
+            Sub(f As Form)
+                Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
+                ' Mono's clipboard gives no picture back (GetImage is Nothing even after SetImage in this process).
+                Clipboard.Clear()
+                add.rb_PicFromClipboard.Checked = True
+                add.btn_AddPicture.PerformClick()
+                add.rb_PicFromCamera.Checked = True
+                add.btn_AddPicture.PerformClick()
+                ownerBack = f.Enabled
+            End Sub
+        TC.Answer(pick, TripConHarness.Result(1), Sub(f As Form)
+                                                      Dim snap As TripCon.frm_Snapshot = CType(f, TripCon.frm_Snapshot)
+                                                      snap.btn_CapturePic.PerformClick()
+                                                      If snap.pic_Snapshot.Image IsNot Nothing Then snap.btn_OK.PerformClick() Else snap.btn_Close.PerformClick()
+                                                  End Sub)
+        Dim result As DialogResult
+        Dim picture As Long
+        Licensed(Sub() TC.Run(Sub()
+                                  Using frm As New TripCon.frm_AddPicture("Foto")
+                                      result = frm.ShowDialog(TC.Main)
+                                      picture = frm.Uc_AddFoto1.PictureBinDat.Length
+                                  End Using
+                              End Sub))
+        Assert.True(DialogResult.OK = result, String.Join(" ;; ", TC.Seen.Skip(seen).Concat(TC.Unanswered)))
+        Assert.True(picture > 0)
+        Assert.True(ownerBack)
+        Assert.Equal(3, TC.Seen.Count - seen)
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.frm_EtappenFoto__73501), TC.Seen(seen + 1))
+        Assert.StartsWith("frm_Snapshot", TC.Seen.Last())
+        ' Unlicensed: the camera is refused with the multimedia notice.
+        TC.Answer(Sub(f As Form)
+                      Dim add As TripCon.uc_AddFoto = CType(f, TripCon.frm_AddPicture).Uc_AddFoto1
+                      add.rb_PicFromCamera.Checked = True
+                      add.btn_AddPicture.PerformClick()
+                      f.DialogResult = DialogResult.Cancel
+                  End Sub, TripConHarness.Close(DialogResult.OK))
+        TC.Run(Sub()
+                   Using frm As New TripCon.frm_AddPicture("Foto")
+                       frm.ShowDialog(TC.Main)
+                   End Using
+               End Sub)
+        Assert.StartsWith("frm_MultiMediaMissing", TC.Seen.Last())
+        Assert.True(TC.Run(Function() TC.Main.Enabled))
+    End Sub
+
+    ''' <summary>
+    ''' A log entry written from the console with a snapshot from the webcam (multimedia licensed) stores the picture
+    ''' with its EXIF data (029), e.g. the entry's comment.
+    ''' </summary>
+    <Fact>
+    Public Sub LogEntryStoresTheSnapshotWithItsExifData()
+        Dim live As TripconConsole.uc_Console = TC.Main.clive
+        Dim trip As Integer = OpenTrip()
+        Assert.True(SnapshotFrom("Webcam"))
+        Licensed(Sub() TC.Run(Sub()
+                                  live.ILLatitude.Value = 54.3
+                                  live.ILLongitude.Value = 10.15
+                                  live.Comment = "Hafen in Sicht"
+                                  Press(live.btn_LiveWriteLogentry)
+                              End Sub))
+        Dim stored As Byte() = TC.Run(Function()
+                                          Dim l As DV_Log = TripCon.db.DK_Log.GetListeLog(trip).OrderBy(Function(x) x.ID).Last()
+                                          Return TripCon.db.DK_BinDat.GetListePictures(l.ID).Single().Value.ToArray()
+                                      End Function)
+        ' Mono's GDI+ reads no EXIF back: the JPEG's EXIF segment (APP1) is read as bytes.
+        Dim text As String = System.Text.Encoding.ASCII.GetString(stored)
+        Assert.Equal(New Byte() {&HFF, &HD8, &HFF, &HE1}, stored.Take(4).ToArray())
+        Assert.StartsWith("Exif", text.Substring(6))
+        Assert.Contains("Hafen in Sicht" & ChrW(0), text)
+        Assert.NotNull(Image.FromStream(New MemoryStream(stored)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>The open trip (started from the console with a skipper and a helmsman where none is open).</summary>
+    Private Function OpenTrip() As Integer
+        If Not TC.Run(Function() TC.Main.TripIsOpen) Then
+            TC.Answer(Sub(f As Form)
+                          Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                          s.edt_Startort.Text = "Kiel"
+                          s.edt_Zielort.Text = "Laboe"
+                          Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                          radios(0).PerformClick()
+                          radios(3).PerformClick()
+                          s.btn_StartTrip.PerformClick()
+                      End Sub)
+            TC.Run(Sub()
+                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                       Press(TC.Main.clive.btn_TripButton)
+                   End Sub)
+        End If
+        Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
+        Assert.True(trip > 0, String.Join(" ;; ", TC.Seen))
+        Return trip
+    End Function
+
+    ''' <summary>A click as a user gives it (an OfficeButton is pressed with the mouse).</summary>
+    Private Shared Sub Press(c As Control)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        If TypeOf c Is OBLEVIO.OfficeButton Then
+            Dim m As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(c, {m})
+            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(c, {m})
+        Else
+            GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The upload queue from the main window: an entry whose target can't be reached waits for its next try; removed
+    ''' after the question, it leaves the list, and "retry now" wakes the thread, which drops it from the queue.
+    ''' </summary>
+    <Fact>
+    Public Sub UploadQueueListsAWaitingEntryThatIsRemovedAndRetriedNow()
+        Dim upload As String = Path.GetTempFileName()
+        Dim job As New TripCon.th_AutoUpload.TAutoupload(2, Now, "Unreachable", "Text", TripCon.th_AutoUpload.eUploadTarget.CustomFTP)
+        job.AddFile(upload)
+        TC.Run(Sub()
+                   TripCon.m_Tools.CustomFTPServer = "127.0.0.2"
+                   TripCon.m_Tools.CustomFTPAnonymous = True
+                   TripCon.LiveReportStuff.SendToCustomFTP = True
+                   TripCon.th_AutoUpload.Add(job)
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.WaitingForNextTry, 30))
+        TC.Click("btn_TCWebWaitingQueue")
+        Dim queue As TripCon.frm_UploadQueue = TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_UploadQueue).Single())
+        Assert.Equal({"Unreachable"}, TC.Run(Function() queue.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray()))
+        TC.Answer(TripConHarness.Result(1))
+        TC.Run(Sub()
+                   queue.lv.Items(0).Selected = True
+                   queue.it_remove.PerformClick()
+               End Sub)
+        Assert.Equal(0, TC.Run(Function() queue.lv.Items.Count))
+        TC.Run(Sub() queue.btn_NextTry.PerformClick())
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+        TC.Run(Sub() queue.btn_Close.PerformClick())
+        File.Delete(upload)
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotNowFromAGoFreeVideoStreamComesThroughTheRtspControl()
+        Assert.Contains("MFD Video", SourceMenu())
+        Assert.True(SnapshotFrom("MFD Video"), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' A GoPro: chosen from the picture source menu, its live stream is opened through the RTSP control; a snapshot now
+    ''' comes from that stream; a click on the console's stream opens it in a window of its own (frm_Lifestream), which
+    ''' takes the stream control, and Esc gives it back to the console.
+    ''' </summary>
+    <Fact>
+    Public Sub GoProStreamGivesASnapshotAndOpensInItsOwnWindow()
+        Assert.True(SnapshotFrom("GoPro"), String.Join(", ", TC.Seen))
+        Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
+        TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
+        Dim panel As Panel = TC.Run(Function() TC.Main.clive.pnl_RtspStream)
+        TC.Run(Sub() Press(panel))
+        Dim stream As TripCon.frm_Lifestream = TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_Lifestream).Single())
+        Assert.True(TC.Run(Function() stream.Visible AndAlso stream.pnl_Stream.Controls.OfType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib).Any()))
+        Assert.Empty(TC.Run(Function() panel.Controls.Cast(Of Control).ToList()))
+        TC.Run(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(stream, {New KeyEventArgs(Keys.Escape)}))
+        Assert.False(TC.Run(Function() stream.Visible))
+        Assert.IsType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib)(TC.Run(Function() panel.Controls(0)))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The multimedia button with a Mobotix camera records its MxPEG stream (fetched over HTTP) until it is pressed again;
+    ''' the recording is then kept in a file and offered for playing, and the trash button discards it.
+    ''' </summary>
+    <Fact>
+    Public Sub MobotixRecordsItsMxpegStreamUntilStoppedAndDiscardsIt()
+        Dim live As TripconConsole.uc_Console = TC.Main.clive
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   live.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Mobotix").PerformClick()
+                   Press(live.btn_CaptureMM)
+               End Sub)
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmebeenden), TC.Run(Function() live.btn_CaptureMM.Text))
+        Assert.True(TC.WaitFor(Function() F.MobotixStreams > 0, 10))
+        Threading.Thread.Sleep(200)
+        TC.Run(Sub() Press(live.btn_CaptureMM))
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmeabspielen), TC.Run(Function() live.btn_CaptureMM.Text))
+        Dim recorded As String = TC.Run(Function() CStr(GetType(TripCon.frmMain).GetField("MediaFilename", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(TC.Main)))
+        Assert.EndsWith(".mxg", recorded)
+        Assert.Equal("MXPEG-STREAM", File.ReadAllText(recorded))
+        TC.Run(Sub() Press(live.btn_TrashMM))
+        Assert.False(File.Exists(recorded))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The web report button of the evaluation tab sends the chosen log entry to the custom FTP target (licensed): its
+    ''' files are queued for that target; with no entry chosen it says so.
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportQueuesTheChosenEntryForTheCustomFtpTarget()
+        Evaluate()
+        TC.Run(Sub()
+                   TripCon.m_Tools.CustomFTPServer = "127.0.0.2"
+                   TripCon.m_Tools.CustomFTPAnonymous = True
+                   TripCon.LiveReportStuff.SendToCustomFTP = True
+               End Sub)
+        ' No entry chosen: the harmless mistake.
+        TC.Answer(TripConHarness.Result(1))
+        Licensed(Sub() TC.Click("btn_WebReport"))
+        Assert.Contains(TripCon.m_Translation.TT.GetText(eLabelID.Msg_NoLogEntrySelected), TC.Seen.Last())
+        Dim before As Integer = TC.Run(Function() TripCon.th_AutoUpload.UploadQueue.Count)
+        TC.Run(Sub() TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Selected = True)
+        Licensed(Sub() TC.Click("btn_WebReport"))
+        Dim queued As List(Of TripCon.th_AutoUpload.TAutoupload) = TC.Run(Function() TripCon.th_AutoUpload.UploadQueue.ToList())
+        Assert.Equal(before + 1, queued.Count)
+        Assert.Equal(TripCon.th_AutoUpload.eUploadTarget.CustomFTP, queued.Last().UploadTarget)
+        ' Removed as the upload queue window removes it (once its first try has failed), so no later test finds it.
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.WaitingForNextTry, 30))
+        TC.Run(Sub()
+                   queued.Last().UploadState = TripCon.th_AutoUpload.eUploadState.ignore
+                   TripCon.th_AutoUpload.StartThread()
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = before, 30))
+        TC.Run(Sub() TripCon.LiveReportStuff.SendToCustomFTP = False)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The web report button with the Twitter target: its dialog's message is posted by the upload queue's thread,
+    ''' through 034 and TweetSharp's stand-in, to a local HTTP peer in Twitter's place (access keys stored as TripCon
+    ''' stores them after the sign-in).
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportPostsTheChosenEntryToTwitterWithItsDialogsMessage()
+        Dim port As Integer = 18000 + New Random().Next(1000)
+        Dim posted As New Concurrent.ConcurrentQueue(Of String)
+        Dim twitter As New HttpListener()
+        twitter.Prefixes.Add($"http://127.0.0.1:{port}/1.1/")
+        twitter.Start()
+        Dim serve As AsyncCallback = Nothing
+        serve = Sub(ar As IAsyncResult)
+                    Dim ctx As HttpListenerContext
+                    Try
+                        ctx = twitter.EndGetContext(ar)
+                    Catch
+                        Return
+                    End Try
+                    twitter.BeginGetContext(serve, Nothing)
+                    Dim answer As String = "{}"
+                    Select Case ctx.Request.Url.AbsolutePath
+                        Case "/1.1/account/verify_credentials.json"
+                            answer = "{""id"":1,""screen_name"":""albatros""}"
+                        Case "/1.1/media/upload.json"
+                            answer = "{""media_id_string"":""7""}"
+                        Case "/1.1/statuses/update.json"
+                            Dim form As String = New StreamReader(ctx.Request.InputStream).ReadToEnd()
+                            posted.Enqueue(Uri.UnescapeDataString(form.Replace("+", " ")))
+                            answer = "{""id"":9,""text"":""""}"
+                    End Select
+                    Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(answer)
+                    ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                    ctx.Response.Close()
+                End Sub
+        twitter.BeginGetContext(serve, Nothing)
+        Environment.SetEnvironmentVariable("TWITTER_API_BASE", $"http://127.0.0.1:{port}/")
+        Dim keys As Action(Of String) = Sub(v As String)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessToken", v)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessTokenSecret", v)
+                                        End Sub
+        Try
+            Evaluate()
+            TC.Run(Sub()
+                       keys("key")
+                       ' Twitter alone (an earlier test may have left the custom FTP target on).
+                       TripCon.LiveReportStuff.SendToCustomFTP = False
+                       TripCon.LiveReportStuff.LiveReportSendToTwitter = True
+                       TripCon.LiveReportStuff.TwitterShowMessageDialog = True
+                       TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Selected = True
+                   End Sub)
+            TC.Answer(Sub(f As Form)
+                          Dim frm As TripCon.frm_LiveReportSendToTwitter = CType(f, TripCon.frm_LiveReportSendToTwitter)
+                          frm.edt_Message.Text = "Ahoi aus Laboe"
+                          frm.btn_SendToTwitter.PerformClick()
+                      End Sub)
+            Licensed(Sub() TC.Click("btn_WebReport"))
+            Assert.True(TC.WaitFor(Function() posted.Count > 0, 30), String.Join(" ;; ", TC.Seen))
+            Assert.StartsWith("status=Ahoi aus Laboe", posted.First())
+            Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.UploadQueue.Count = 0, 30))
+            Assert.StartsWith("frm_LiveReportSendToTwitter", TC.Seen.Last())
+            Assert.Empty(TC.Unanswered)
+        Finally
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.LiveReportSendToTwitter = False
+                       keys(String.Empty)
+                   End Sub)
+            Environment.SetEnvironmentVariable("TWITTER_API_BASE", Nothing)
+            twitter.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The evaluation tab with the open trip found (a log entry with a position written from the console first) and
+    ''' the web report chosen in the report list (the entry that enables its button).
+    ''' </summary>
+    Private Sub Evaluate()
+        Dim trip As Integer = OpenTrip()
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.ILLatitude.Value = 54.4
+                   TC.Main.clive.ILLongitude.Value = 10.2
+                   Press(TC.Main.clive.btn_LiveWriteLogentry)
+               End Sub)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                   TC.Main.dtp_From.Value = Today.AddDays(-1)
+                   TC.Main.dtp_To.Value = Today.AddDays(1)
+               End Sub)
+        TC.Click("btn_SearchTrips")
+        TC.Run(Sub()
+                   For Each item As ListViewItem In TC.Main.lv_FoundTrips.Items
+                       item.Selected = CType(item.Tag, DV_TripDetails).ID = trip
+                   Next
+                   TC.Main.lst_Reports.SelectedItem = TC.Main.lst_Reports.Items.Cast(Of DV_ParamValue).First(Function(r) r.LabelID = eLabelID._316)
+               End Sub)
+        Assert.True(TC.WaitFor(Function() TC.Main.lv_Logentries.Items.Count > 0, 10))
     End Sub
 
     ''' <summary>The Live Report settings from the main window: the custom FTP target is refused while the licence lacks Live Report.</summary>
