@@ -72,7 +72,7 @@ Partial Module m_main1
         If rmc.isValid Then
             ' ti is filled whenever the RMC is valid, even if the function then returns False. A
             ' caller must use the return value, not the fields, to decide whether to store.
-            ti.CreateDZ = rmc.UTCTime.Value
+            ti.CreateDZ = Date.SpecifyKind(rmc.UTCTime.Value, DateTimeKind.Utc)
             ti.Latitude = rmc.Position.Value.getLatitude
             ti.Longitude = rmc.Position.Value.getLongitude
             ti.Speed = rmc.SoG
