@@ -667,7 +667,10 @@ Public Class TripsAndLogTests
                    Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
                    Dim dialog As FileDialog = CType(f.GetType().GetField("owner", flags).GetValue(f), FileDialog)
                    ' Mono's dialog makes thumbnails of the folder's pictures on a thread that waits for this one;
-                   ' closed meanwhile, the dialog waits for that thread: it is let finish first.
+                   ' closed meanwhile, the dialog waits for that thread: it is told to stop and let finish first.
+                   Dim view As Object = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(dialog)
+                   Dim creator As Object = view.GetType().GetField("thumbCreator", flags).GetValue(view)
+                   If creator IsNot Nothing Then creator.GetType().GetField("stopped", flags).SetValue(creator, True)
                    For i As Integer = 1 To 20
                        Application.DoEvents()
                        Threading.Thread.Sleep(25)
