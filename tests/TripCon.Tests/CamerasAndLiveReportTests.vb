@@ -193,24 +193,6 @@ Public Class CamerasAndLiveReportTests
         Assert.NotNull(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
     End Sub
 
-    ''' <summary>
-    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence
-    ''' (multimedia and Live Report allowed), and puts the state back.
-    ''' </summary>
-    Private Sub Licensed(Action As Action)
-        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
-        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
-        Dim oldExpiry As Object = expiry.GetValue(lic)
-        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
-        expiry.SetValue(lic, Date.Today.AddDays(30))
-        Try
-            Action()
-        Finally
-            lic.SerialNumbers = serials
-            expiry.SetValue(lic, oldExpiry)
-        End Try
-    End Sub
 
     ''' <summary>
     ''' A picture dialog (frm_AddPicture, as the trip start and ship dialogs open it) tells of an empty clipboard, and

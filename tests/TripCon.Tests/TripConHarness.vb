@@ -290,3 +290,25 @@ Public NotInheritable Class TripConHarness
     End Sub
 
 End Class
+
+''' <summary>The licence's state that tests set in this process by their own call, never through a key.</summary>
+Friend Module TestLicence
+    ''' <summary>
+    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence, and
+    ''' puts the state back.
+    ''' </summary>
+    Friend Sub Licensed(Action As Action)
+        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
+        Dim expiry As Reflection.FieldInfo = lic.GetType().GetField("_ExpirationDate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
+        Dim oldExpiry As Object = expiry.GetValue(lic)
+        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
+        expiry.SetValue(lic, Date.Today.AddDays(30))
+        Try
+            Action()
+        Finally
+            lic.SerialNumbers = serials
+            expiry.SetValue(lic, oldExpiry)
+        End Try
+    End Sub
+End Module

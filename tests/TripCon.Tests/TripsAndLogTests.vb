@@ -586,24 +586,6 @@ Public Class TripsAndLogTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Runs an action with the licence's state set in this process to an unexpired yearly Complete licence, and
-    ''' puts the state back.
-    ''' </summary>
-    Private Sub Licensed(Action As Action)
-        Dim lic As TripCon.Classes.TripConLizenzanforderung = TripCon.m_Tools.lic
-        Dim expiry As FieldInfo = lic.GetType().GetField("_ExpirationDate", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim serials As Dictionary(Of TripCon.Classes.eOption, String) = lic.SerialNumbers
-        Dim oldExpiry As Object = expiry.GetValue(lic)
-        lic.SerialNumbers = New Dictionary(Of TripCon.Classes.eOption, String) From {{TripCon.Classes.eOption.TCCompleteJahreslizenz, String.Empty}}
-        expiry.SetValue(lic, Date.Today.AddDays(30))
-        Try
-            Action()
-        Finally
-            lic.SerialNumbers = serials
-            expiry.SetValue(lic, oldExpiry)
-        End Try
-    End Sub
 
     Private Sub EnsureOpen()
         If Not TC.Run(Function() TC.Main.TripIsOpen) Then StartTrip("Kiel", "Laboe")
