@@ -2885,7 +2885,10 @@ Partial Public Module m_Tools
     Friend Sub StopDauerSubFunction(SenderString As String)
     End Sub
     Friend Function WmfIsInstalled() As Boolean
-        Return File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "WMVCORE.DLL"))
+        Dim SystemFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.System)
+        ' Mono names no system folder: there the Windows Media runtime stands beside the program.
+        If SystemFolder = String.Empty Then SystemFolder = Application.StartupPath
+        Return File.Exists(Path.Combine(SystemFolder, "WMVCORE.DLL"))
     End Function
 
     Friend Sub CompressWMV(filename As String, MediaAttributes As WM_Attr())

@@ -2,6 +2,7 @@
    report programs and TripCon call on their way under Mono on Linux. Mapped in by the Mono dllmap
    files OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the programs' <exe>.config. */
 #include <string.h>
+#include <strings.h>
 #include <stdio.h>
 #include <sys/utsname.h>
 #include <X11/Xlib.h>
@@ -178,3 +179,103 @@ void *FindWindowExA(void *parent, void *childAfter, const char *className, const
 void *SelectObject(void *hdc, void *obj) { return 0; }
 int DeleteObject(void *obj) { return 1; }
 int PathCompactPath(void *hdc, char *path, int width) { return 1; }
+
+/* kernel32's GetShortPathName: Linux paths have no short (8.3) form, so a path is its own short form.
+   Returns its length, or the size needed (with the terminating zero) when the buffer is too small. */
+unsigned int GetShortPathName(const char *longPath, char *shortPath, unsigned int size)
+{
+    unsigned int length = (unsigned int)strlen(longPath);
+    if (length + 1 > size)
+        return length + 1;
+    memcpy(shortPath, longPath, length + 1);
+    return length;
+}
+
+/* winmm's mciSendStringA for TripCon's sound recording ("open new type waveaudio alias <name>",
+   "record", "stop", "save <name> <file>", "close"). There is no sound device here: the stand-in
+   microphone hears silence, so a saved recording is as long as the device recorded (between "record"
+   and "stop") and silent, in the wave format of a new waveaudio device: PCM, mono, 8 bit, 11025 Hz.
+   A command that names no open device or that the stand-in doesn't know gives a nonzero error. */
+#define MCI_RATE 11025
+#define MCI_ERROR_COMMAND 1
+#define MCI_ERROR_DEVICE 2
+#define MCI_ERROR_FILE 3
+#define MCI_DEVICES 4
+
+typedef struct {
+    char alias[64];
+    int open, recording;
+    double started, recorded; /* seconds */
+} MCI_DEVICE;
+
+static MCI_DEVICE mci_devices[MCI_DEVICES];
+
+static double mci_now(void)
+{
+    struct timespec ts;
+    clock_gettime(CLOCK_MONOTONIC, &ts);
+    return ts.tv_sec + ts.tv_nsec / 1e9;
+}
+
+static MCI_DEVICE *mci_find(const char *alias)
+{
+    for (int i = 0; i < MCI_DEVICES; i++)
+        if (mci_devices[i].open && strcasecmp(mci_devices[i].alias, alias) == 0)
+            return &mci_devices[i];
+    return NULL;
+}
+
+static void put32(FILE *f, uint32_t v) { fputc(v & 255, f); fputc(v >> 8 & 255, f); fputc(v >> 16 & 255, f); fputc(v >> 24, f); }
+static void put16(FILE *f, uint16_t v) { fputc(v & 255, f); fputc(v >> 8, f); }
+
+static int mci_save(MCI_DEVICE *dev, const char *file)
+{
+    uint32_t samples = (uint32_t)(dev->recorded * MCI_RATE);
+    FILE *f = fopen(file, "wb");
+    if (f == NULL)
+        return MCI_ERROR_FILE;
+    fwrite("RIFF", 1, 4, f); put32(f, 36 + samples + (samples & 1)); fwrite("WAVE", 1, 4, f);
+    fwrite("fmt ", 1, 4, f); put32(f, 16);
+    put16(f, 1); put16(f, 1); put32(f, MCI_RATE); put32(f, MCI_RATE); put16(f, 1); put16(f, 8);
+    fwrite("data", 1, 4, f); put32(f, samples);
+    for (uint32_t i = 0; i < samples + (samples & 1); i++)
+        fputc(0x80, f); /* 8-bit silence */
+    return fclose(f) == 0 ? 0 : MCI_ERROR_FILE;
+}
+
+int mciSendStringA(const char *command, char *returnString, int returnLength, int callback)
+{
+    char verb[16] = "", name[64] = "", rest[1024] = "";
+    if (sscanf(command, "%15s %63s %1023[^\n]", verb, name, rest) < 2)
+        return MCI_ERROR_COMMAND;
+    if (strcasecmp(verb, "open") == 0) {
+        char type[32], alias[64];
+        if (strcasecmp(name, "new") != 0 || sscanf(rest, "type %31s alias %63s", type, alias) != 2 || strcasecmp(type, "waveaudio") != 0)
+            return MCI_ERROR_COMMAND;
+        if (mci_find(alias) != NULL)
+            return MCI_ERROR_DEVICE;
+        for (int i = 0; i < MCI_DEVICES; i++)
+            if (!mci_devices[i].open) {
+                memset(&mci_devices[i], 0, sizeof mci_devices[i]);
+                snprintf(mci_devices[i].alias, sizeof mci_devices[i].alias, "%s", alias);
+                mci_devices[i].open = 1;
+                return 0;
+            }
+        return MCI_ERROR_DEVICE;
+    }
+    MCI_DEVICE *dev = mci_find(name);
+    if (dev == NULL)
+        return MCI_ERROR_DEVICE;
+    if (strcasecmp(verb, "record") == 0) {
+        if (!dev->recording) { dev->recording = 1; dev->started = mci_now(); }
+    } else if (strcasecmp(verb, "stop") == 0) {
+        if (dev->recording) { dev->recording = 0; dev->recorded += mci_now() - dev->started; }
+    } else if (strcasecmp(verb, "save") == 0) {
+        return rest[0] != 0 ? mci_save(dev, rest) : MCI_ERROR_COMMAND;
+    } else if (strcasecmp(verb, "close") == 0) {
+        dev->open = 0;
+    } else {
+        return MCI_ERROR_COMMAND;
+    }
+    return 0;
+}

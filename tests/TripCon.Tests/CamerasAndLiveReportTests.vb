@@ -50,6 +50,8 @@ Public Class CamerasFixture
             GetType(TripCon.th_AutoUpload).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         Next
         GetType(FTP).GetField("OnTxBytes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        ' TripCon finds the Windows Media runtime (its stand-in) beside itself: started as from bin/ (see ReportsAndExportsFixture).
+        ExInstAppFormTests.mono_runtime_set_main_args(1, {Path.Combine(ExInstAppTests.Bin, "TripCon.exe")})
         TC.Start()
         ' A ship and two persons (skipper, helmsman), for the trip whose log entries store the pictures.
         TC.Run(Sub()
@@ -390,10 +392,79 @@ Public Class CamerasAndLiveReportTests
         Threading.Thread.Sleep(200)
         TC.Run(Sub() Press(live.btn_CaptureMM))
         Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmeabspielen), TC.Run(Function() live.btn_CaptureMM.Text))
-        Dim recorded As String = TC.Run(Function() CStr(GetType(TripCon.frmMain).GetField("MediaFilename", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(TC.Main)))
+        Dim recorded As String = MediaFile()
         Assert.EndsWith(".mxg", recorded)
         Assert.Equal("MXPEG-STREAM", File.ReadAllText(recorded))
         TC.Run(Sub() Press(live.btn_TrashMM))
+        Assert.False(File.Exists(recorded))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>The recording the multimedia button keeps (its file).</summary>
+    Private Function MediaFile() As String
+        Return TC.Run(Function() CStr(GetType(TripCon.frmMain).GetField("MediaFilename", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(TC.Main)))
+    End Function
+
+    ''' <summary>Chooses a picture source and presses the multimedia button: recording starts.</summary>
+    Private Sub StartRecording(Source As String)
+        TC.Run(Sub()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                   TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source).PerformClick()
+                   Press(TC.Main.clive.btn_CaptureMM)
+               End Sub)
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmebeenden), TC.Run(Function() TC.Main.clive.btn_CaptureMM.Text))
+    End Sub
+
+    ''' <summary>
+    ''' Sound (a source that records no video, here the plotter's): recorded through winmm's MCI (its stand-in's silent
+    ''' microphone) until the button is pressed again, kept as Windows Media audio (the stand-in writes it as a wave) and
+    ''' stored with the next log entry (licensed), which then lets the recording go.
+    ''' </summary>
+    <Fact>
+    Public Sub SoundIsRecordedUntilStoppedAndStoredWithTheLogEntry()
+        Dim trip As Integer = OpenTrip()
+        StartRecording("MFD Video")
+        Threading.Thread.Sleep(1000)
+        TC.Run(Sub() Press(TC.Main.clive.btn_CaptureMM))
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmeabspielen), TC.Run(Function() TC.Main.clive.btn_CaptureMM.Text))
+        Dim recorded As String = MediaFile()
+        Assert.EndsWith(".wma", recorded)
+        Dim sound As Byte() = File.ReadAllBytes(recorded)
+        ' At least the second recorded, at 11025 one-byte samples a second.
+        Dim data As Integer = System.Text.Encoding.ASCII.GetString(sound).IndexOf("data")
+        Assert.InRange(BitConverter.ToInt32(sound, data + 4), 11025, 3 * 11025)
+        Licensed(Sub() TC.Run(Sub() Press(TC.Main.clive.btn_LiveWriteLogentry)))
+        Dim stored As DV_BinDat = TC.Run(Function() TripCon.db.DK_BinDat.GetListeMultimedia(TripCon.db.DK_Log.GetListeLog(trip).Max(Function(l) l.ID)).Single())
+        Assert.Equal(eBinType.WAV, stored.BinType)
+        Assert.Equal(sound, stored.Value.ToArray())
+        Assert.False(File.Exists(recorded))
+        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Multimediadateiaufnehmen), TC.Run(Function() TC.Main.clive.btn_CaptureMM.Text))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' The webcam's video with the microphone chosen in the multimedia box's menu (the choice is kept): recorded through
+    ''' 035 until the button is pressed again, kept as a Windows Media video and discarded with the trash button.
+    ''' </summary>
+    <Fact>
+    Public Sub WebcamVideoIsRecordedWithTheChosenMicrophoneAndDiscarded()
+        Dim microphone As ToolStripMenuItem = TC.Run(Function()
+                                                         TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick()
+                                                         Return TC.Main.clive.gbx_Multimedia.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem).Single()
+                                                     End Function)
+        TC.Run(Sub()
+                   microphone.PerformClick()
+                   microphone.PerformClick()
+               End Sub)
+        Assert.Equal("Test Microphone", TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.LastMicrophone).S))
+        StartRecording("Webcam")
+        Threading.Thread.Sleep(500)
+        TC.Run(Sub() Press(TC.Main.clive.btn_CaptureMM))
+        Assert.True(TC.WaitFor(Function() TC.Main.clive.btn_CaptureMM.Text = TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmeabspielen), 10))
+        Dim recorded As String = MediaFile()
+        Assert.EndsWith(".wmv", recorded)
+        Assert.True(New FileInfo(recorded).Length > 0)
+        TC.Run(Sub() Press(TC.Main.clive.btn_TrashMM))
         Assert.False(File.Exists(recorded))
         Assert.Empty(TC.Unanswered)
     End Sub
