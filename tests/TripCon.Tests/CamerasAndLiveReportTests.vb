@@ -433,7 +433,12 @@ Public Class CamerasAndLiveReportTests
         ' At least the second recorded, at 11025 one-byte samples a second.
         Dim data As Integer = System.Text.Encoding.ASCII.GetString(sound).IndexOf("data")
         Assert.InRange(BitConverter.ToInt32(sound, data + 4), 11025, 3 * 11025)
-        Licensed(Sub() TC.Run(Sub() Press(TC.Main.clive.btn_LiveWriteLogentry)))
+        ' With a position, as the other entries of this trip (the web report tests send the last one).
+        Licensed(Sub() TC.Run(Sub()
+                                  TC.Main.clive.ILLatitude.Value = 54.4
+                                  TC.Main.clive.ILLongitude.Value = 10.2
+                                  Press(TC.Main.clive.btn_LiveWriteLogentry)
+                              End Sub))
         Dim stored As DV_BinDat = TC.Run(Function() TripCon.db.DK_BinDat.GetListeMultimedia(TripCon.db.DK_Log.GetListeLog(trip).Max(Function(l) l.ID)).Single())
         Assert.Equal(eBinType.WAV, stored.BinType)
         Assert.Equal(sound, stored.Value.ToArray())
@@ -616,6 +621,44 @@ Public Class CamerasAndLiveReportTests
         Assert.DoesNotContain(TC.Seen, Function(s) s.StartsWith("frm_LiveReportCustomFTP"))
     End Sub
 
+    ''' <summary>
+    ''' The Live Report settings (licensed): the retry interval is stored; the custom e-mail recipients' dialog refuses an
+    ''' address that isn't one and an OK with no recipient ticked, keeps the one added, and switches custom e-mail on.
+    ''' </summary>
+    <Fact>
+    Public Sub LiveReportConfigKeepsTheRetryIntervalAndTheCustomEMailRecipients()
+        Dim added As Boolean
+        Dim pause As Integer = TripCon.th_AutoUpload.PauseDuration
+        TC.Answer(Sub(f As Form)
+                      CType(f, TripCon.frm_LiveReportConfig).lst_AutoUploadRetryInterval.SelectedIndex = 2
+                      TripConHarness.Press("btn_ConfigureEmailRecipients")(f)
+                      TripConHarness.Press("btn_Close")(f)
+                  End Sub,
+                  Sub(f As Form)
+                      Dim mail As TripCon.frm_LiveReportCustomEMail = CType(f, TripCon.frm_LiveReportCustomEMail)
+                      mail.edt_Name.Text = "Anna Kaul"
+                      mail.edt_Email.Text = "anna at example.org"
+                      mail.btn_Add.PerformClick()
+                      added = mail.lv_Receiver.Items.Count > 0
+                      mail.btn_OK.PerformClick()
+                      mail.edt_Email.Text = "anna@example.org"
+                      mail.btn_Add.PerformClick()
+                      mail.btn_OK.PerformClick()
+                  End Sub,
+                  TripConHarness.Close(DialogResult.OK))
+        Licensed(Sub() TC.Click("btn_ConfigLivereport"))
+        Assert.False(added)
+        Assert.Contains(TC.Seen, Function(s) s.StartsWith("MessageBox"))
+        Assert.Equal(3600, TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.TCWebAutoUpload).F))
+        Assert.Equal({"anna@example.org"}, TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray()))
+        Assert.True(TC.Run(Function() TripCon.LiveReportStuff.LiveReportSendToCustomEmail))
+        TC.Run(Sub()
+                   TripCon.LiveReportStuff.LiveReportSendToCustomEmail = False
+                   TripCon.th_AutoUpload.PauseDuration = pause
+               End Sub)
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
     ''' <summary>Runs a command and waits for it.</summary>
     Private Shared Sub Shell(File As String, Args As String)
         Using p As Process = Process.Start(New ProcessStartInfo(File, Args) With {.UseShellExecute = False, .RedirectStandardError = True})
@@ -709,6 +752,7 @@ Public Class CamerasAndLiveReportTests
             Assert.Equal(3, TC.Seen.Count - seen)
             Assert.Equal("127.0.0.1", TC.Run(Function() TripCon.m_Tools.CustomFTPServer))
         Finally
+            TC.Run(Sub() TripCon.LiveReportStuff.SendToCustomFTP = False)
             server.Kill()
             server.WaitForExit()
             ServicePointManager.ServerCertificateValidationCallback = check
