@@ -1,4 +1,4 @@
-/* Stand-in for the few Windows API functions (kernel32, user32) that the OBLEVIO controls, the
+/* Stand-in for the few Windows API functions (kernel32, user32, winmm) that the OBLEVIO controls, the
    report programs and TripCon call on their way under Mono on Linux. Mapped in by the Mono dllmap
    files OBLEVIO.Common.dll.config, OBLEVIO.ButtonDropDown.dll.config and the programs' <exe>.config. */
 #include <string.h>
