@@ -84,6 +84,14 @@ Public Class AisGoFreeWeatherTests
         Return TC.Run(Function() CStr(map.GetType().GetField("_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(map)))
     End Function
 
+    ''' <summary>TripCon lets go of the plotters it connected to (as when a test's peers are gone).</summary>
+    Private Sub DisconnectPlotters()
+        TC.Run(Sub()
+                   TripCon.m_Tools.DisconnectMFD()
+                   TripCon.m_Tools.goFree.DisconnectAllDevices()
+               End Sub)
+    End Sub
+
     Private Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
@@ -271,10 +279,7 @@ Public Class AisGoFreeWeatherTests
             first.Stop()
             second.Stop()
             nmeaServer.Stop()
-            TC.Run(Sub()
-                       TripCon.m_Tools.DisconnectMFD()
-                       TripCon.m_Tools.goFree.DisconnectAllDevices()
-                   End Sub)
+            DisconnectPlotters()
         End Try
     End Sub
 
@@ -364,10 +369,7 @@ Public Class AisGoFreeWeatherTests
             Assert.Empty(TC.Unanswered)
         Finally
             plotter.Stop()
-            TC.Run(Sub()
-                       TripCon.m_Tools.DisconnectMFD()
-                       TripCon.m_Tools.goFree.DisconnectAllDevices()
-                   End Sub)
+            DisconnectPlotters()
         End Try
     End Sub
 

@@ -97,6 +97,15 @@ Public Class AutologAndImportTests
         Return NMEAFixture.Sentence(String.Format("GPRMC,{0:HHmmss},A,{1},N,01015.000,E,6.5,123.0,{0:ddMMyy},,,A", t, lat))
     End Function
 
+    ''' <summary>The dialog of an import's points: all of them ticked and taken as log entries.</summary>
+    Private Shared Sub AcceptAllPoints(frm As Form)
+        Dim dlg = CType(frm, TripCon.frm_AddOLEntry)
+        For i As Integer = 0 To dlg.lst_Logdata.Items.Count - 1
+            dlg.lst_Logdata.SetItemChecked(i, True)
+        Next
+        dlg.btn_Accept.PerformClick()
+    End Sub
+
     ''' <summary>The trip chosen in the trip list, then the trip menu's NMEA import of the file, unlicensed.</summary>
     Private Sub Import(FileName As String, ParamArray More() As Action(Of Form))
         SelectTrip()
@@ -201,13 +210,7 @@ Public Class AutologAndImportTests
                           dlg.lst_Files.SelectedIndex = 0
                           dlg.btn_accept.PerformClick()
                       End Sub,
-                      Sub(frm As Form)
-                          Dim dlg = CType(frm, TripCon.frm_AddOLEntry)
-                          For i As Integer = 0 To dlg.lst_Logdata.Items.Count - 1
-                              dlg.lst_Logdata.SetItemChecked(i, True)
-                          Next
-                          dlg.btn_Accept.PerformClick()
-                      End Sub)
+                      AddressOf AcceptAllPoints)
             TC.Run(Sub() TC.Main.it_Magicplex.PerformClick())
 
             Assert.True(0 = TC.Unanswered.Count, String.Join(" ;; ", TC.Seen.Concat(serverLog)))
@@ -248,13 +251,7 @@ Public Class AutologAndImportTests
                       listed.AddRange(dlg.lst_Files.Items.Cast(Of Object).Select(Function(o) o.ToString()))
                       dlg.btn_accept.PerformClick()
                   End Sub,
-                  Sub(frm As Form)
-                      Dim dlg = CType(frm, TripCon.frm_AddOLEntry)
-                      For i As Integer = 0 To dlg.lst_Logdata.Items.Count - 1
-                          dlg.lst_Logdata.SetItemChecked(i, True)
-                      Next
-                      dlg.btn_Accept.PerformClick()
-                  End Sub)
+                  AddressOf AcceptAllPoints)
         TC.Run(Sub() TC.Main.it_EasyLogbook.PerformClick())
 
         Assert.Empty(TC.Unanswered)

@@ -121,12 +121,16 @@ Public Class CamerasAndLiveReportTests
         Return TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).Where(Function(i) i.Available).Select(Function(i) i.Text).ToList())
     End Function
 
+    ''' <summary>Chooses a source from the picture source menu (on TripCon's thread).</summary>
+    Private Sub ChooseSource(Source As String)
+        TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source).PerformClick()
+    End Sub
+
     ''' <summary>Chooses a source from the menu and takes a snapshot now with the capture button.</summary>
     Private Function SnapshotFrom(Source As String) As Boolean
         TC.Run(Sub()
                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                   Dim item As ToolStripItem = TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source)
-                   item.PerformClick()
+                   ChooseSource(Source)
                    ControlTest.Click(TC.Main.clive.btn_CapturePicture, 10, 15)
                End Sub)
         Return TC.WaitFor(Function() TC.Main.clive.btn_TrashPicture.Enabled, 20)
@@ -179,7 +183,7 @@ Public Class CamerasAndLiveReportTests
     Public Sub DelayedSnapshotIsArmedFromTheCaptureMenuAndTakenByTheTimer()
         TC.Run(Sub()
                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                   TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick()
+                   ChooseSource("Webcam")
                    TC.Main.clive.btn_CapturePicture.ContextMenuStrip.Items(0).PerformClick()
                End Sub)
         Assert.Null(TC.Run(Function() TC.Main.clive.gbx_Picture.ContextMenuStrip))
@@ -203,7 +207,7 @@ Public Class CamerasAndLiveReportTests
     ''' </summary>
     <Fact>
     Public Sub PictureDialogTakesItsPictureFromTheCameraThroughTheSnapshotDialog()
-        TC.Run(Sub() TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick())
+        TC.Run(Sub() ChooseSource("Webcam"))
         Dim seen As Integer = TC.Seen.Count
         Dim ownerBack As Boolean
         Dim pick As Action(Of Form) =
@@ -302,18 +306,6 @@ Public Class CamerasAndLiveReportTests
         Return trip
     End Function
 
-    ''' <summary>A click as a user gives it (an OfficeButton is pressed with the mouse).</summary>
-    Private Shared Sub Press(c As Control)
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        If TypeOf c Is OBLEVIO.OfficeButton Then
-            Dim m As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
-            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(c, {m})
-            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(c, {m})
-        Else
-            GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
-        End If
-    End Sub
-
     ''' <summary>
     ''' The upload queue from the main window: an entry whose target can't be reached waits for its next try; removed
     ''' after the question, it leaves the list, and "retry now" wakes the thread, which drops it from the queue.
@@ -365,7 +357,9 @@ Public Class CamerasAndLiveReportTests
         Assert.NotNull(TC.Run(Function() TC.Main.clive.pic_Image.Image))
         TC.Run(Sub() TC.Main.clive.btn_TrashPicture.PerformClick())
         Dim panel As Panel = TC.Run(Function() TC.Main.clive.pnl_RtspStream)
-        TC.Run(Sub() Press(panel))
+        ' Clicked as before Press checked visibility: after the discard the console keeps the stream panel hidden
+        ' (ReviewCamera has no GoPro case), so it is raised on the panel itself.
+        TC.Run(Sub() Raise(panel, "OnClick", EventArgs.Empty))
         Dim stream As TripCon.frm_Lifestream = TC.Run(Function() Application.OpenForms.OfType(Of TripCon.frm_Lifestream).Single())
         Assert.True(TC.Run(Function() stream.Visible AndAlso stream.pnl_Stream.Controls.OfType(Of OBLEVIO.RtspMediaControl.RtspMediaControlLib).Any()))
         Assert.Empty(TC.Run(Function() panel.Controls.Cast(Of Control).ToList()))
@@ -382,12 +376,7 @@ Public Class CamerasAndLiveReportTests
     <Fact>
     Public Sub MobotixRecordsItsMxpegStreamUntilStoppedAndDiscardsIt()
         Dim live As TripconConsole.uc_Console = TC.Main.clive
-        TC.Run(Sub()
-                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                   live.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Mobotix").PerformClick()
-                   Press(live.btn_CaptureMM)
-               End Sub)
-        Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmebeenden), TC.Run(Function() live.btn_CaptureMM.Text))
+        StartRecording("Mobotix")
         Assert.True(TC.WaitFor(Function() F.MobotixStreams > 0, 10))
         Threading.Thread.Sleep(200)
         TC.Run(Sub() Press(live.btn_CaptureMM))
@@ -409,7 +398,7 @@ Public Class CamerasAndLiveReportTests
     Private Sub StartRecording(Source As String)
         TC.Run(Sub()
                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                   TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = Source).PerformClick()
+                   ChooseSource(Source)
                    Press(TC.Main.clive.btn_CaptureMM)
                End Sub)
         Assert.Equal(TripCon.m_Translation.TT.GetText(eLabelID.Aufnahmebeenden), TC.Run(Function() TC.Main.clive.btn_CaptureMM.Text))
@@ -454,7 +443,7 @@ Public Class CamerasAndLiveReportTests
     <Fact>
     Public Sub WebcamVideoIsRecordedWithTheChosenMicrophoneAndDiscarded()
         Dim microphone As ToolStripMenuItem = TC.Run(Function()
-                                                         TC.Main.clive.gbx_Picture.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Webcam").PerformClick()
+                                                         ChooseSource("Webcam")
                                                          Return TC.Main.clive.gbx_Multimedia.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem).Single()
                                                      End Function)
         TC.Run(Sub()

@@ -15,6 +15,16 @@ Friend Module ControlTest
         Raise(c, "OnMouseUp", e)
     End Sub
 
+    ''' <summary>A click as a user gives it, on a control that is shown and enabled (an OfficeButton is pressed with the mouse).</summary>
+    Friend Sub Press(c As Control)
+        Xunit.Assert.True(c.Visible AndAlso c.Enabled, c.Name & " can't be clicked")
+        If TypeOf c Is OBLEVIO.OfficeButton Then
+            Click(c, 2, 2)
+        Else
+            Raise(c, "OnClick", EventArgs.Empty)
+        End If
+    End Sub
+
     Friend Function Paint(c As Control) As Bitmap
         Dim bmp As New Bitmap(c.Width, c.Height)
         c.DrawToBitmap(bmp, New Rectangle(0, 0, c.Width, c.Height))

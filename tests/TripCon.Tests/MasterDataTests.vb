@@ -75,6 +75,16 @@ Public Class MasterDataTests
         Open("btn_EdtSchiffsdaten", steps.ToArray())
     End Sub
 
+    ''' <summary>Deletes a ship in the ship dialog (both questions answered yes): it is gone from the ship list.</summary>
+    Private Sub DeleteShip(ship As DC_Ship)
+        InShips(Sub(s)
+                    Pick(s.lst_Schiffe, ship.ToString())
+                    Hit(s.btn_Delete)
+                    Hit(s.btn_Close)
+                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
+        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+    End Sub
+
     Private Failure As Exception
 
     ''' <summary>A step that acts in a dialog; what fails in it is kept (Open throws it) and the dialog is hidden.</summary>
@@ -163,12 +173,7 @@ Public Class MasterDataTests
         Assert.Equal("Bavaria 32", Ships().Single(Function(x) x.ID = ship.ID).ShipType)
 
         ' delete
-        InShips(Sub(s)
-                    Pick(s.lst_Schiffe, ship.ToString())
-                    Hit(s.btn_Delete)
-                    Hit(s.btn_Close)
-                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
-        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+        DeleteShip(ship)
         Assert.Empty(TC.Unanswered)
     End Sub
 
@@ -304,15 +309,6 @@ Public Class MasterDataTests
         Assert.DoesNotContain(Persons(eActive.active), Function(x) x.LastName = "Kante")
         Assert.Contains(Persons(eActive.deleted), Function(x) x.LastName = "Haken")
         Assert.DoesNotContain(Persons(eActive.deleted), Function(x) x.LastName = "Leer")
-    End Sub
-
-    ''' <summary>Presses an OfficeButton as a mouse click does (OB_Pressed on mouse down).</summary>
-    Private Shared Sub Press(b As OBLEVIO.OfficeButton)
-        Assert.True(b.Visible AndAlso b.Enabled, b.Name & " cannot be pressed")
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
-        For Each m As String In {"OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(m, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(b, {e})
-        Next
     End Sub
 
     ''' <summary>Opens a list's context menu (its Opening runs) and clicks its available entry.</summary>
@@ -561,12 +557,7 @@ Public Class MasterDataTests
         Assert.True(TC.Run(Function() TripCon.db.DK_Ships.GetShipImage(ship.ID).Length) > 0)
 
         ' deleted: gone from the ship list, its trip still shows it
-        InShips(Sub(s)
-                    Pick(s.lst_Schiffe, ship.ToString())
-                    Hit(s.btn_Delete)
-                    Hit(s.btn_Close)
-                End Sub, TripConHarness.Result(1), TripConHarness.Result(1))
-        Assert.DoesNotContain(Ships(), Function(x) x.ID = ship.ID)
+        DeleteShip(ship)
         Assert.Equal("Fotogen", TC.Run(Function() TripCon.db.DK_Trips.GetTrip(trip.ID).Ship.ShipName))
         Assert.Empty(TC.Unanswered)
     End Sub

@@ -617,19 +617,6 @@ Public Class TripsAndLogTests
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TC.Main, {New KeyEventArgs(k)})
     End Sub
 
-    ''' <summary>A click as a user gives it, on a control that is shown and enabled (an OfficeButton is pressed with the mouse).</summary>
-    Private Shared Sub Press(c As Control)
-        Assert.True(c.Visible AndAlso c.Enabled, c.Name & " can't be clicked")
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        If TypeOf c Is OBLEVIO.OfficeButton Then
-            Dim m As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
-            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(c, {m})
-            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(c, {m})
-        Else
-            GetType(Control).GetMethod("OnClick", flags).Invoke(c, {EventArgs.Empty})
-        End If
-    End Sub
-
     Friend Shared ReadOnly PictureFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TripsAndLogTests")
 
     ''' <summary>A small picture file.</summary>
