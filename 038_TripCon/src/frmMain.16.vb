@@ -235,7 +235,8 @@ Partial Public Class frmMain
         ViewConsole.LabelHeaderTriplog = m_Translation.TT.GetText(eLabelID.TripLog)
         Dim ILTripLog As Double? = Nothing
         If Not _ViewLogentry.TripLog Is Nothing Then
-            If m_Tools.UnitDistance = eLabelID.nm Then
+            If m_Tools.UnitDistance = eLabelID.Kilometer Then
+                ' Convert to kilometres (stored in nautical miles)
                 ILTripLog = _ViewLogentry.TripLog.Value * m_Tools.NmToKm
             Else
                 ILTripLog = _ViewLogentry.TripLog.Value

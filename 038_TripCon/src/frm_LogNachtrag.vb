@@ -381,10 +381,8 @@ Public Class frm_LogNachtrag
 	''' 10 gives keel 8.2 and transducer 9.5, and from keel 8.2 the transducer value is again 9.5.
 	''' </summary>
 	Private Sub SetDepth(ByVal LabelID As eLabelID)
-		' With an empty field nothing changes, not even the menu checks or the frame title.
-		If console.ILWassertiefe.Value Is Nothing Then
-		Else
-			Dim Wassertiefe As Double = console.ILWassertiefe.Value
+		' With an empty field the arithmetic keeps Nothing, and the menu checks and the frame title still change.
+			Dim Wassertiefe As System.Nullable(Of Double) = console.ILWassertiefe.Value
 			Select Case LabelID
 				Case eLabelID.Keel
 					Select Case True
@@ -469,7 +467,6 @@ Public Class frm_LogNachtrag
 					Me.it_WTSurface.Checked = False
 			End Select
 			console.ILWassertiefe.Value = Wassertiefe
-		End If
 	End Sub
 
 	Private Sub InitDepthMenu()

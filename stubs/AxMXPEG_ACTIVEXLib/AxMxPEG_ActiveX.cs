@@ -20,5 +20,8 @@ namespace AxMXPEG_ACTIVEXLib
 
         // Mono's AxHost refuses to be shown or hidden (no ActiveX): the window shows nothing either way.
         protected override void SetVisibleCore(bool value) { }
+
+        // Mono's AxHost throws on the mnemonics of every key typed in the form: it has none, as a plain control.
+        protected override bool ProcessMnemonic(char charCode) { return false; }
     }
 }

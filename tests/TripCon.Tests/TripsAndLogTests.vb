@@ -495,6 +495,75 @@ Public Class TripsAndLogTests
         Assert.Equal(trips, TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Count))
     End Sub
 
+#Region "issue 22"
+    <Fact>
+    Public Sub DigitsTypedOnTheConsoleStayInTheField()
+        EnsureOpen()
+        TC.Run(Sub()
+                   Dim f As Control = Live.ILWassertiefe
+                   f.Focus()
+                   ' a typed key as the message loop hands it on: the form's mnemonics first, then the field
+                   For Each c As Char In "7"
+                       Dim m As Message = Message.Create(f.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)
+                       If f.PreProcessControlMessage(m) <> PreProcessControlState.MessageProcessed Then
+                           GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {m})
+                       End If
+                   Next
+                   Raise(f, "OnLeave", EventArgs.Empty)
+                   Assert.Equal(7.0, Live.ILWassertiefe.Value.Value)
+                   Live.ILWassertiefe.Value = Nothing
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnEditedEntryKeepsItsDepth()
+        EnsureOpen()
+        Dim trip As Integer = OpenTrip()
+        TC.Run(Sub()
+                   Live.ILWassertiefe.Value = 10.2
+                   Press(Live.btn_LiveWriteLogentry)
+                   Live.ILWassertiefe.Value = Nothing
+               End Sub)
+        Dim count As Integer = Logs(trip).Count
+        Tab("tab_Eintragungen")
+        TC.Answer(Sub(f As Form)
+                      Dim con As TripconConsole.uc_Console = CType(f, TripCon.frm_LogNachtrag).console
+                      con.ILLufttemperatur.Value = 21
+                      Press(con.btn_EditWriteLogentry)
+                      If f.Visible Then f.Close()
+                  End Sub)
+        TC.Run(Sub()
+                   If View.btnLast.Enabled Then Press(View.btnLast)
+                   Press(View.btn_EditLogEntry)
+               End Sub)
+        Tab("tab_Console")
+        ' the edited entry is stored anew in its place
+        Assert.Equal(count, Logs(trip).Count)
+        Dim l As DV_Log = Logs(trip).Last()
+        Assert.Equal(21.0, l.AirTemp.Value)
+        Assert.Equal(10.2, l.DepthBelowSurface.Value, 6)
+    End Sub
+
+    <Fact>
+    Public Sub TheEntriesTabShowsTheStoredDistance()
+        EnsureOpen()
+        Dim trip As Integer = OpenTrip()
+        Dim unit As eLabelID = TC.Run(Function() TripCon.m_Tools.UnitDistance)
+        TC.Run(Sub()
+                   Live.ILTriplog.Value = Live.ILTriplog.MinValue + 12
+                   Press(Live.btn_LiveWriteLogentry)
+               End Sub)
+        Dim stored As Double = Logs(trip).Last().TripLog.Value
+        Tab("tab_Eintragungen")
+        Assert.Equal(eLabelID.nm, unit)
+        Assert.Equal(stored, TC.Run(Function()
+                                        If View.btnLast.Enabled Then Press(View.btnLast)
+                                        Return View.ILTriplog.Value.Value
+                                    End Function), 6)
+        Tab("tab_Console")
+    End Sub
+#End Region
+
 #Region "steps"
     Private Function OpenTrip() As Integer
         Return TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
