@@ -378,7 +378,7 @@ Partial Public Class frmMain
         If Console.ILTriplog.Value IsNot Nothing Then
             Dim tmp As New DC_VTriplog
             tmp.Value = Console.ILTriplog.Value
-            If UnitDistance = eLabelID.AL_UnitNM Then
+            If UnitDistance = eLabelID.Kilometer Then
                 tmp.Value *= KmToNm
             End If
             ' A value is flagged as auto-recorded only when the instrument test passes and the

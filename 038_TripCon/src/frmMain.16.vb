@@ -235,7 +235,7 @@ Partial Public Class frmMain
         ViewConsole.LabelHeaderTriplog = m_Translation.TT.GetText(eLabelID.TripLog)
         Dim ILTripLog As Double? = Nothing
         If Not _ViewLogentry.TripLog Is Nothing Then
-            If m_Tools.UnitDistance = eLabelID.nm Then
+            If m_Tools.UnitDistance = eLabelID.km Then
                 ILTripLog = _ViewLogentry.TripLog.Value * m_Tools.NmToKm
             Else
                 ILTripLog = _ViewLogentry.TripLog.Value
@@ -266,7 +266,7 @@ Partial Public Class frmMain
             If Not _ViewLogentry.WaterSpeed Is Nothing Then
 
 
-                If m_Tools.UnitSpeed = eLabelID.kn Then
+                If m_Tools.UnitSpeed = eLabelID.kmh Then
                     ILSpeed = _ViewLogentry.WaterSpeed.Value * m_Tools.KnToKmh
                 Else
                     ILSpeed = _ViewLogentry.WaterSpeed.Value
@@ -275,7 +275,7 @@ Partial Public Class frmMain
             End If
         ElseIf it_ViewGroundSpeed.CheckState = CheckState.Checked Then
             If Not _ViewLogentry.GroundSpeed Is Nothing Then
-                If m_Tools.UnitSpeed = eLabelID.kn Then
+                If m_Tools.UnitSpeed = eLabelID.kmh Then
                     ILSpeed = _ViewLogentry.GroundSpeed.Value * m_Tools.KnToKmh
                 Else
                     ILSpeed = _ViewLogentry.GroundSpeed.Value
@@ -684,7 +684,7 @@ Partial Public Class frmMain
                 GSpeed = _ViewLogentry.TrueWind.Speed
                 If m_Tools.UnitWindspeed = eLabelID.ms Then
                     GSpeed *= m_Tools.KnToMs
-                ElseIf m_Tools.UnitWindspeed = eLabelID.kmh Then
+                ElseIf m_Tools.UnitWindspeed = eLabelID.kmh_Wind Then
                     GSpeed *= m_Tools.KnToKmh
                 ElseIf m_Tools.UnitWindspeed = eLabelID.Bft Then
                     ' WindToBft receives the speed in knots, because no other conversion applies
@@ -703,7 +703,7 @@ Partial Public Class frmMain
                 GSpeed = _ViewLogentry.ApparentWind.Speed
                 If m_Tools.UnitWindspeed = eLabelID.ms Then
                     GSpeed *= m_Tools.KnToMs
-                ElseIf m_Tools.UnitWindspeed = eLabelID.kmh Then
+                ElseIf m_Tools.UnitWindspeed = eLabelID.kmh_Wind Then
                     GSpeed *= m_Tools.KnToKmh
                 ElseIf m_Tools.UnitWindspeed = eLabelID.Bft Then
                     GSpeed = m_Tools.WindToBft(GSpeed)

@@ -562,6 +562,127 @@ Public Class MasterDataTests
         Assert.Empty(TC.Unanswered)
     End Sub
 
+#Region "units (issue 21)"
+    ''' <summary>Chooses the units in the configuration by their place in its lists.</summary>
+    Private Sub ChooseUnits(Distance As Integer, Speed As Integer, Temperature As Integer, Pressure As Integer, Depth As Integer, Wind As Integer)
+        Open("btn_ConfigUnits", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                               c.lst_Distance.SelectedIndex = Distance
+                                                               c.lst_Speed.SelectedIndex = Speed
+                                                               c.lst_Temperature.SelectedIndex = Temperature
+                                                               c.lst_BaroPressure.SelectedIndex = Pressure
+                                                               c.lst_WaterDepth.SelectedIndex = Depth
+                                                               c.lst_WindSpeed.SelectedIndex = Wind
+                                                               Hit(c.btn_Close)
+                                                           End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' With km, km/h, °F, Torr, feet and wind in km/h chosen, a trip (a new ship, two persons) is started and an entry
+    ''' written from the console: 37 km, 18.5 km/h, 50 °F, 760 Torr, wind 18.5 km/h, depth 10. The steps get the
+    ''' entry; then the trip is ended and the default units are chosen again.
+    ''' </summary>
+    Private Sub WithAnEntryInOtherUnits(Steps As Action(Of DV_Log))
+        Dim live As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("clive")
+        ChooseUnits(1, 1, 1, 2, 1, 1)
+        TC.Run(Sub()
+                   Dim ship As New DC_Ship With {.ShipName = "Einheit", .Number = "GER 21", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motorschiff}
+                   ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = TripCon.db.DK_Engine.GetListeEngine()(0)})
+                   TripCon.db.DK_Ships.Insert(ship)
+                   For Each n As String In {"Carl", "Dora"}
+                       TripCon.db.DK_Persons.Insert(New DC_Person With {.FirstName = n, .LastName = "Maass", .Active = eActive.Active, .Birthday = New Date(1980, 1, 1)}, False)
+                   Next
+                   TripCon.db.Commit()
+                   TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+               End Sub)
+        TC.Answer(Sub(f As Form)
+                      Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                      s.lst_Schiffe.SelectedIndex = s.lst_Schiffe.Items.Cast(Of DC_Ship).ToList().FindIndex(Function(x) x.ShipName = "Einheit")
+                      s.edt_Startort.Text = "Einheiten"
+                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                      radios(0).PerformClick()
+                      radios(3).PerformClick()
+                      s.btn_StartTrip.PerformClick()
+                  End Sub)
+        TC.Run(Sub() Press(live.btn_TripButton))
+        Try
+            Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
+            Assert.True(trip > 0, "no trip")
+            TC.Run(Sub()
+                       live.ILTriplog.Value = 37
+                       live.ILSpeed.Value = 18.5
+                       live.ILLufttemperatur.Value = 50
+                       live.ILLuftdruck.Value = 760
+                       live.ILWindspeed.Value = 18.5
+                       live.ILWassertiefe.Value = 10
+                       Press(live.btn_LiveWriteLogentry)
+                   End Sub)
+            Steps(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(trip).Last()))
+        Finally
+            TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console)
+            TC.Answer(Sub(f As Form)
+                          Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
+                          c.edt_Zielort.Text = "Laboe"
+                          c.btn_EndTrip.PerformClick()
+                      End Sub)
+            TC.Run(Sub() Press(live.btn_TripButton))
+            TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
+            ChooseUnits(0, 0, 0, 1, 0, 3)
+        End Try
+    End Sub
+
+    ''' <summary>A console's distance, speed, air temperature, pressure and wind speed, rounded to 2 places.</summary>
+    Private Shared Function Shown(c As TripconConsole.uc_Console) As Double()
+        Return {c.ILTriplog.Value.Value, c.ILSpeed.Value.Value, c.ILLufttemperatur.Value.Value, c.ILLuftdruck.Value.Value, c.ILWindspeed.Value.Value}.Select(Function(v) Math.Round(v, 2)).ToArray()
+    End Function
+
+    ''' <summary>The same values of an entry as stored (nm, kn, °C, hPa, kn), rounded to 2 places.</summary>
+    Private Shared Function Stored(l As DV_Log) As Double()
+        Return {l.TripLog.Value, l.GroundSpeed.Value, l.AirTemp.Value, l.AirPressure.Value, l.TrueWind.Speed}.Select(Function(v) Math.Round(v, 2)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Units_AnEntryIsStoredInTheBaseUnitsAndShownInTheChosenOnes()
+        WithAnEntryInOtherUnits(Sub(l)
+                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99}, Stored(l))
+                                    Dim view As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("ViewConsole")
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
+                                               Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5}, Shown(view))
+                                               Assert.Equal(Math.Round(l.DepthBelowSurface.Value * TripCon.m_Tools.MToFt), view.ILWassertiefe.Value.Value)
+                                           End Sub)
+                                    ' the trip's entries in the evaluation tab
+                                    Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Auswertung
+                                               Press(TC.Find(Of Button)("btn_SearchTrips"))
+                                               TC.Find(Of ListView)("lv_FoundTrips").Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, DV_TripDetails).ID = l.Trip.ID).Selected = True
+                                           End Sub)
+                                    Dim km As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID.Unit_Distance_km))
+                                    Assert.Contains(TC.Run(Function() entries.Items.Cast(Of ListViewItem).SelectMany(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)).Select(Function(x) x.Text).ToList()), Function(t) t = "37.00 " & km)
+                                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Units_AnEditedEntryShowsTheChosenUnitsAndKeepsItsValues()
+        WithAnEntryInOtherUnits(Sub(l)
+                                    Dim seen As Double() = Nothing
+                                    TC.Answer(Sub(f As Form)
+                                                  Dim con As TripconConsole.uc_Console = CType(f.Controls.Find("console", True)(0), TripconConsole.uc_Console)
+                                                  seen = Shown(con)
+                                                  Press(con.btn_EditWriteLogentry)
+                                                  If f.Visible Then f.Close()
+                                              End Sub)
+                                    Dim view As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("ViewConsole")
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
+                                               Press(view.btn_EditLogEntry)
+                                           End Sub)
+                                    Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5}, seen)
+                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99}, Stored(TC.Run(Function() TripCon.db.DK_Log.GetLog(l.ID))))
+                                End Sub)
+    End Sub
+#End Region
+
 End Class
 
 ''' <summary>TripCon started when its backup reminder is on and the last manual backup is 30 days old (7 allowed).</summary>
