@@ -650,4 +650,75 @@ Public Class TripsAndLogTests
     End Function
 #End Region
 
+#Region "issue 21: names compared with stored values"
+    <Fact>
+    Public Sub StoresTheHelmsmansJobAtTripStart()
+        EnsureClosed()
+        ' licensed, so that the leg's first entry (with autolog) is written, and with it the crew's jobs
+        Licensed(Sub()
+                     StartTrip("Kiel", "Damp")
+                     Dim trip As Integer = OpenTrip()
+                     TC.Run(Sub()
+                                Dim ben As DV_Crew = TripCon.db.DK_Crew.GetListeCrew(trip).Single(Function(c) c.Person.FirstName = "Ben")
+                                Assert.Equal(eLabelID.Label_Job_Steuermann, ben.Job.Last().Job.LabelID)
+                            End Sub)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LateAndEditedEntriesKeepTheirSails()
+        EnsureClosed()
+        Dim day As Date = Date.Today.AddDays(-11)
+        Dim trip As Integer = PastTrip(day, "Arnis", "Maasholm")
+        Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+        ' the first entry shows no drive; one after the late entry that follows it gets the ship's sails,
+        ' the roller reefed one and the one without reefing
+        For Each c As String In {"eins", "zwei"}
+            LateEntry(Sub()
+                          entries.SelectedItems.Clear()
+                          entries.Items(0).Selected = True
+                          TC.Main.it_AddLogAfter.PerformClick()
+                      End Sub, c)
+        Next
+        Dim late As Integer = Logs(trip).Last().ID
+        Assert.Equal(2, TC.Run(Function() TripCon.db.DK_SetSails.GetListeSails(late).Count))
+        ' that entry, chosen, viewed and edited
+        TC.Answer(Sub(f As Form)
+                      Press(CType(f, TripCon.frm_LogNachtrag).console.btn_EditWriteLogentry)
+                      If f.Visible Then f.Close()
+                  End Sub)
+        TC.Run(Sub()
+                   TC.Main.it_ViewLog.PerformClick()
+                   Press(View.btn_EditLogEntry)
+               End Sub)
+        Dim edited As Integer = Logs(trip).Last().ID
+        Assert.NotEqual(late, edited)
+        Assert.Equal(2, TC.Run(Function() TripCon.db.DK_SetSails.GetListeSails(edited).Count))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
+    Public Sub WritesTheJobsOfADutyChangeFromTheConsole()
+        EnsureClosed()
+        StartTrip("Kiel", "Schilksee")
+        Dim trip As Integer = OpenTrip()
+        ' the duty change: in the crew dialog Anna takes the helm
+        TC.Answer(Sub(f As Form)
+                      TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()(1).PerformClick()
+                      CType(f, TripCon.frm_CrewInfo).btn_Save.PerformClick()
+                      If f.Visible Then f.Close()
+                  End Sub)
+        TC.Run(Sub()
+                   Live.lst_Logevent.SelectedItem = Live.lstLogevents.Cast(Of DV_ParamValue).Single(Function(e) e.LabelID = eLabelID.Label_LogEvent_Dienstwechsel)
+                   Press(Live.btn_CrewButton)
+                   Press(Live.btn_LiveWriteLogentry)
+               End Sub)
+        Assert.Empty(TC.Unanswered)
+        TC.Run(Sub()
+                   Dim anna As DV_Crew = TripCon.db.DK_Crew.GetListeCrew(trip).Single(Function(c) c.Person.FirstName = "Anna")
+                   Assert.Equal(eLabelID.Label_Job_Steuermann, anna.Job.Last().Job.LabelID)
+               End Sub)
+    End Sub
+#End Region
+
 End Class
