@@ -570,6 +570,47 @@ Public Class CamerasAndLiveReportTests
     End Sub
 
     ''' <summary>
+    ''' The web report button with the custom e-mail target (licensed): the chosen entry with its snapshot goes as one
+    ''' mail to the custom recipient through MAPI, whose stand-in keeps it in its outbox; the entry is marked uploaded.
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportMailsTheChosenEntryToTheCustomRecipient()
+        Dim outbox As String = Path.Combine(Path.GetTempPath(), "tcmail-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
+        Dim recipients As String() = TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray())
+        Try
+            Assert.True(SnapshotFrom("Webcam"))
+            Licensed(Sub() Evaluate())
+            Dim entry As DC_LogDetails = TC.Run(Function()
+                                                    TripCon.LiveReportStuff.SendToCustomFTP = False
+                                                    TripCon.LiveReportStuff.EMailRecipients.Clear()
+                                                    TripCon.LiveReportStuff.EMailRecipients.Add("crew@example.org")
+                                                    TripCon.LiveReportStuff.LiveReportSendToCustomEmail = True
+                                                    Dim item As ListViewItem = TC.Main.lv_Logentries.Items.Cast(Of ListViewItem).Last(Function(i) CType(i.Tag, DC_LogDetails).Bilder > 0)
+                                                    item.Selected = True
+                                                    Return CType(item.Tag, DC_LogDetails)
+                                                End Function)
+            Licensed(Sub() TC.Click("btn_WebReport"))
+            Dim mail As MimeKit.MimeMessage = MimeKit.MimeMessage.Load(Directory.GetFiles(outbox).Single())
+            Assert.Equal("crew@example.org", mail.To.ToString())
+            Assert.Equal(TripCon.m_Translation.TT.GetText(72558), mail.Subject)
+            Assert.Contains("Albatros", mail.TextBody)
+            Assert.Contains(entry.LogEvent, mail.TextBody)
+            Assert.Equal(entry.TripDZ.ToString("yyyyMMddHHmmss") & "-1.jpg", mail.Attachments.Single().ContentDisposition.FileName)
+            Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
+            Assert.Empty(TC.Unanswered)
+        Finally
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.LiveReportSendToCustomEmail = False
+                       TripCon.LiveReportStuff.EMailRecipients.Clear()
+                       TripCon.LiveReportStuff.EMailRecipients.AddRange(recipients)
+                   End Sub)
+            Environment.SetEnvironmentVariable("MAPI_OUTBOX", Nothing)
+            If Directory.Exists(outbox) Then Directory.Delete(outbox, True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The evaluation tab with the open trip found (a log entry with a position written from the console first) and
     ''' the web report chosen in the report list (the entry that enables its button).
     ''' </summary>
