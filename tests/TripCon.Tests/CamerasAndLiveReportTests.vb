@@ -579,6 +579,8 @@ Public Class CamerasAndLiveReportTests
         Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
         Dim recipients As String() = TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray())
         Try
+            ' The trip is opened as the other tests open it (unlicensed); the entry is written licensed, with its snapshot.
+            OpenTrip()
             Assert.True(SnapshotFrom("Webcam"))
             Licensed(Sub() Evaluate())
             Dim entry As DC_LogDetails = TC.Run(Function()
