@@ -583,6 +583,8 @@ Public Class TripsAndLogTests
                       s.edt_Zielort.Text = [To]
                       Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
                       radios(0).PerformClick()
+                      ' The helmsman's button is the control that a click on it reaches.
+                      Assert.Same(radios(3), TripCon.SharedVar.JobInfo.GetChildAtPoint(radios(3).Location + New Drawing.Size(5, 5)))
                       radios(3).PerformClick()
                       s.btn_StartTrip.PerformClick()
                   End Sub)

@@ -369,6 +369,8 @@ Public Class CrewPanel
                 .Skipper.Enabled = Not [ReadOnly]
                 .Skipper.Text = ""
                 .Skipper.AutoSize = True
+                ' Mono keeps a radio button's default size despite AutoSize: without a text it would cover the next column.
+                .Skipper.Size = .Skipper.PreferredSize
                 ' All radio buttons sit directly on this panel, and WinForms groups every radio
                 ' button in one container. With automatic checking the skipper and helmsman
                 ' columns would clear each other, so Skipper_Click and Helmsman_Click keep one
@@ -381,6 +383,7 @@ Public Class CrewPanel
                 .Helmsman.Enabled = Not [ReadOnly]
                 .Helmsman.Text = ""
                 .Helmsman.AutoSize = True
+                .Helmsman.Size = .Helmsman.PreferredSize
                 .Helmsman.AutoCheck = False
                 .Helmsman.Tag = idx
                 AddHandler .Helmsman.Click, AddressOf Helmsman_Click
