@@ -257,12 +257,12 @@ public class NMEA0183Tests : IClassFixture<NmeaThreadFixture>
 		yield return Row(new[] { "!AIVDM,1,1,,A,239>JhP01sPh4;0O;nH3Q2lt0000,0*3D" }, 211000002, d => F(d.GetType().Name, ((AisMessageType1)d).Latitude), "AisMessageType2 3270");
 		yield return Row(new[] { "!AIVDM,1,1,,A,339>Jhh01sPh4;0O;nH3Q2lt0000,0*04" }, 211000003, d => F(d.GetType().Name, ((AisMessageType1)d).Longitude), "AisMessageType3 630");
 		yield return Row(new[] { "!AIVDM,1,1,,A,402<HHAvQPdN0Ph4;0O;nH100000,0*54" }, 2300001, d => { var m = (AisMessageType4)d; return F(m.Year, m.Month, m.Day, m.Hour, m.Minute, m.Latitude); }, "2024 6 1 12 30 3270");
-		yield return Row(new[] { "!AIVDM,2,1,3,A,539>Ji@29E44@48<001@E=B1HE=<Dh000000,0*10", "!AIVDM,2,2,3,A,000T1@5225Q8?6BjAC00000000000000000,2*78" }, 211000005, d => { var m = (AisMessageType5)d; return F(m.IMO, m.CallSign, m.VesselName, m.Shiptype, m.ETA_Month, m.ETA_Day, m.Draught, m.Destination); }, "9000001 DABC TEST VESSEL Sailing 6 2 2.5 KIEL");
+		yield return Row(new[] { "!AIVDM,2,1,3,A,539>Ji@29E44@77;?@0dtLLF380000000000,0*53", "!AIVDM,2,2,3,A,000T1@5225Q8?6@@DR5Dp<@000000000000,2*09" }, 211000005, d => { var m = (AisMessageType5)d; return F(m.IMO, m.CallSign, m.VesselName, m.Shiptype, m.ETA_Month, m.ETA_Day, m.Draught, m.Destination); }, "9000001 DA1234 KOGGE 2 Sailing 6 2 2.5 AARHUS 1");
 		yield return Row(new[] { "!AIVDM,1,1,,A,91anqjA;1T0h4;0O;nH722P00000,0*47" }, 111000009, d => { var m = (AisMessageType9)d; return F(m.Altitude, m.Speed, m.Course, m.Latitude); }, "300 10 180 3270");
 		yield return Row(new[] { "!AIVDM,1,1,,A,B39>JlP0=h<12h7juV2`kwb00000,0*76" }, 211000018, d => { var m = (AisMessageType18)d; return F(m.Speed, m.Course, m.Longitude); }, "5.5 270 630");
 		yield return Row(new[] { "!AIVDM,1,1,,A,C39>Jlh0:0<12h7juV0L8FRP6H2VW040000000000000BPD2PPRP,0*13" }, 211000019, d => { var m = (AisMessageType19)d; return F(m.Speed, m.Course, m.VesselName, m.Shiptype); }, "4 45 CLASS B Pleasure_craft");
 		yield return Row(new[] { "!AIVDM,1,1,,A,E>j9Ui@Q:Wdh77a:40000000000@H25P?Us<000003v000,4*16" }, 992110021, d => { var m = (AisMessageType21)d; return F(m.AidType, m.Name, m.Latitude, m.PositionFixType); }, "1 BUOY NORTH 3270 Surveyed");
-		yield return Row(new[] { "!AIVDM,1,1,,A,H39>Jn1<4Thu8000000000000000,0*06" }, 211000024, d => { var m = (AisMessageType24)d; return F(m.PartNumber, m.VesselName); }, "0 SAILOR");
+		yield return Row(new[] { "!AIVDM,1,1,,A,H39>Jn1<4Thu:3L0000000000000,0*7B" }, 211000024, d => { var m = (AisMessageType24)d; return F(m.PartNumber, m.VesselName); }, "0 SAILOR 7");
 		yield return Row(new[] { "!AIVDM,1,1,,A,H39>Jn4T123430q4HIJ0000h4210,0*78" }, 211000024, d => { var m = (AisMessageType24)d; return F(m.PartNumber, m.Shiptype, m.VendorId, m.Serial, m.CallSign, m.DimensionToBow); }, "1 Sailing ABC 12345 DXYZ 6");
 	}
 

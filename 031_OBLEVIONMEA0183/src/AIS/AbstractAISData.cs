@@ -405,7 +405,7 @@ namespace OBLEVIO.NMEA0183.AIS
 
             while (i < length)
             {
-                int value = extractIntValue(6);
+                int value = (int)extractUintValue(6);
                 if (value >= 0 && value <= sixbitAscii.Length - 1)
                     result += sixbitAscii[value];
                 else
