@@ -750,9 +750,9 @@ Partial Public Class frmMain
 
     Private Sub CheckGoFree()
         ' The checks short-circuit, so the MFD is only queried when it exists. The JSON connection
-        ' is opened only if it is not already open.
+        ' is opened only if it is not already open, and not while tmrGoFreeReconnect makes the attempts.
         If m_Tools.UsingGoFree AndAlso m_Tools.goFree IsNot Nothing AndAlso m_Tools.SelectedMFD IsNot Nothing AndAlso m_Tools.SelectedMFD.isServiceAvailable(OBLEVIO.GoFreeLibrary.eService.JSON) Then
-            If m_Tools.SelectedMFD.isJsonOpened = False Then m_Tools.SelectedMFD.openJsonConnection()
+            If m_Tools.SelectedMFD.isJsonOpened = False AndAlso Not tmrGoFreeReconnect.Enabled Then m_Tools.SelectedMFD.openJsonConnection()
         End If
     End Sub
 

@@ -325,14 +325,15 @@ Partial Public Class frmMain
     End Sub
 
     Sub Handle_JsonConnectionClosed(sender As Object, e As EventArgs)
-        ' Requires m_Tools.SelectedMFD to be set. One synchronous reconnect attempt is made; after a
-        ' failure tmrGoFreeReconnect tries again in the background.
+        ' Requires m_Tools.SelectedMFD to be set. One reconnect attempt is made, and tmrGoFreeReconnect,
+        ' started before it, tries again at its interval until the websocket is open. The open is
+        ' asynchronous (True only means it started), and a refused one closes again: while the timer
+        ' runs, that close makes no attempt of its own.
+        If tmrGoFreeReconnect.Enabled Then Exit Sub
         m_Tools.LogInfo(String.Format("Die Verbindung {0}:{1} wurde getrennt. Versuche reconnect ...", m_Tools.SelectedMFD.IP, m_Tools.SelectedMFD.getPort(eService.Json)), m_Tools.eLogInfoType.info, 0)
-        If (m_Tools.SelectedMFD.openJsonConnection) Then
-            m_Tools.LogInfo("   ... die Verbindung wurde wiederhergestellt.", m_Tools.eLogInfoType.info, 0)
-        Else
+        Invoke(New MethodInvoker(AddressOf tmrGoFreeReconnect.Start))
+        If Not (m_Tools.SelectedMFD.openJsonConnection) Then
             m_Tools.LogInfo("   ... die Verbindung konnte nicht wiederhergestellt werden.", m_Tools.eLogInfoType.error, 0)
-            BeginInvoke(New MethodInvoker(AddressOf tmrGoFreeReconnect.Start))
         End If
     End Sub
 

@@ -84,7 +84,7 @@ Public Class AisGoFreeWeatherTests
         Return TC.Run(Function() CStr(map.GetType().GetField("_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(map)))
     End Function
 
-    ''' <summary>TripCon lets go of the plotters it connected to (as when a test's peers are gone).</summary>
+    ''' <summary>TripCon lets go of the plotters it connected to (before the test's peers go, so that no reconnect starts).</summary>
     Private Sub DisconnectPlotters()
         TC.Run(Sub()
                    TripCon.m_Tools.DisconnectMFD()
@@ -266,20 +266,16 @@ Public Class AisGoFreeWeatherTests
             Assert.Equal(2, TC.Seen.Count)
             Assert.StartsWith("MessageBoxForm", TC.Seen.Last())
 
-            ' The plotter drops the websocket: TripCon connects again at once, and the timer does while it stays closed.
+            ' The plotter drops the websocket: TripCon connects again at once, and the timer it started stops at its next tick.
             Dim before As Integer = second.Clients.Count
             second.Drop()
-            WaitFor(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened())
-            before = second.Clients.Count
-            TC.Run(Sub() TripCon.m_Tools.SelectedMFD.closeJsonConnection())
-            TC.Run(Sub() TC.Main.tmrGoFreeReconnect.Start())
             WaitFor(Function() TC.Run(Function() second.Clients.Count > before AndAlso TripCon.m_Tools.SelectedMFD.isJsonOpened()))
             WaitFor(Function() Not TC.Run(Function() TC.Main.tmrGoFreeReconnect.Enabled))
         Finally
+            DisconnectPlotters()
             first.Stop()
             second.Stop()
             nmeaServer.Stop()
-            DisconnectPlotters()
         End Try
     End Sub
 
@@ -368,8 +364,40 @@ Public Class AisGoFreeWeatherTests
             WaitFor(Function() plotter.Texts.Contains("{""EventSet"":[{""id"":6}]}"))
             Assert.Empty(TC.Unanswered)
         Finally
-            plotter.Stop()
             DisconnectPlotters()
+            plotter.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub APlotterThatRefusesIsTriedAgainAtTheTimersInterval()
+        Dim plotter As New PlotterPeer("127.0.0.4")
+        Dim attempts As Func(Of Integer) = Function()
+                                               Using r As New StreamReader(New FileStream(TripCon.m_Tools.DirLogfiles & "TripCon.txt", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                                                   Return Text.RegularExpressions.Regex.Matches(r.ReadToEnd(), "openJsonConnection.*127\.0\.0\.4").Count
+                                               End Using
+                                           End Function
+        Try
+            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
+                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.4", "00:11:22:33:44:88")
+                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
+                                                                        End Function)
+            TC.Run(Sub()
+                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
+                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+                   End Sub)
+            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            ' The plotter goes away and its port refuses: one attempt at once, the next ones at the timer's interval.
+            Dim before As Integer = attempts()
+            plotter.Stop()
+            TC.WaitFor(Function() attempts() > before + 1, 2)
+            Assert.Equal(before + 1, attempts())
+            plotter = New PlotterPeer("127.0.0.4")
+            WaitFor(Function() TC.Run(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened() AndAlso Not TC.Main.tmrGoFreeReconnect.Enabled), 15)
+            Assert.Equal(before + 2, attempts())
+        Finally
+            DisconnectPlotters()
+            plotter.Stop()
         End Try
     End Sub
 
