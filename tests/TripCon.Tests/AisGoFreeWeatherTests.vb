@@ -372,11 +372,7 @@ Public Class AisGoFreeWeatherTests
     <Fact>
     Public Sub APlotterThatRefusesIsTriedAgainAtTheTimersInterval()
         Dim plotter As New PlotterPeer("127.0.0.4")
-        Dim attempts As Func(Of Integer) = Function()
-                                               Using r As New StreamReader(New FileStream(TripCon.m_Tools.DirLogfiles & "TripCon.txt", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                                                   Return Text.RegularExpressions.Regex.Matches(r.ReadToEnd(), "openJsonConnection.*127\.0\.0\.4").Count
-                                               End Using
-                                           End Function
+        Dim attempts As Integer = 0
         Try
             Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
                                                                             TripCon.m_Tools.goFree.addStaticDevice("127.0.0.4", "00:11:22:33:44:88")
@@ -387,14 +383,15 @@ Public Class AisGoFreeWeatherTests
                        handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
                    End Sub)
             WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
-            ' The plotter goes away and its port refuses: one attempt at once, the next ones at the timer's interval.
-            Dim before As Integer = attempts()
+            ' The plotter goes away and its port refuses: one attempt at once, the next ones at the timer's interval
+            ' (counted by the line the plotter gives TripCon's log for each).
+            AddHandler TripCon.m_Tools.SelectedMFD.AddInfo, Sub(o, e) If e.Value.Contains("openJsonConnection") Then Interlocked.Increment(attempts)
             plotter.Stop()
-            TC.WaitFor(Function() attempts() > before + 1, 2)
-            Assert.Equal(before + 1, attempts())
+            TC.WaitFor(Function() attempts > 1, 2)
+            Assert.Equal(1, attempts)
             plotter = New PlotterPeer("127.0.0.4")
             WaitFor(Function() TC.Run(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened() AndAlso Not TC.Main.tmrGoFreeReconnect.Enabled), 15)
-            Assert.Equal(before + 2, attempts())
+            Assert.Equal(2, attempts)
         Finally
             DisconnectPlotters()
             plotter.Stop()
