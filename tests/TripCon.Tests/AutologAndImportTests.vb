@@ -56,10 +56,13 @@ Public Class TripFixture
         Return SendUntil(Function(i) Sentences, Condition)
     End Function
 
-    ''' <summary>Sends the i-th sentences (i counting from 0) until the condition, read on TripCon's thread, holds.</summary>
+    ''' <summary>
+    ''' Sends the i-th sentences (i counting from 0) until the condition, read on TripCon's thread, holds: for longer
+    ''' than the track log's interval (30 s), which an earlier test's point may have just started.
+    ''' </summary>
     Public Function SendUntil(Sentences As Func(Of Integer, IEnumerable(Of String)), Condition As Func(Of Boolean)) As Boolean
         Using u As New Net.Sockets.UdpClient()
-            Dim until As Date = Now.AddSeconds(30)
+            Dim until As Date = Now.AddSeconds(45)
             Dim i As Integer = 0
             While Now < until
                 Dim data As Byte() = Text.Encoding.ASCII.GetBytes(String.Join(vbCrLf, Sentences(i)) & vbCrLf)
