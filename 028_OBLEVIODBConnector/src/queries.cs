@@ -364,7 +364,7 @@ namespace OBLEVIO.DBConnector
                         [FromDZ]		TEXT,
                         [CreateDZ]		TEXT,
                         [EditDZ]		TEXT);
-                      CREATE UNIQUE INDEX index20 ON B002_Jobs(Member);";
+                      CREATE INDEX index20 ON B002_Jobs(Member);";
         public const string CREATE_TABLE_B109_Weather = @"CREATE TABLE B109_Weather
                       ( [ID] 			INTEGER PRIMARY KEY AUTOINCREMENT,
                         [Comment]		TEXT,
@@ -1289,7 +1289,7 @@ namespace OBLEVIO.DBConnector
                         [FromDZ]		TEXT,
                         [CreateDZ]		TEXT,
                         [EditDZ]		TEXT);
-                      CREATE UNIQUE INDEX index20 ON B002_Jobs(Member);",
+                      CREATE INDEX index20 ON B002_Jobs(Member);",
 @"CREATE TABLE B109_Weather
                       ( [ID] 			INTEGER PRIMARY KEY AUTOINCREMENT,
                         [Comment]		TEXT,
