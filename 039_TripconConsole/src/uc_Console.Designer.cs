@@ -390,9 +390,12 @@ namespace TripconConsole
             // 
             // inp_Triplog
             // 
+            this.inp_Triplog.DecimalCount = ((byte)(1));
             this.inp_Triplog.Location = new System.Drawing.Point(8, 24);
+            this.inp_Triplog.MaxValue = double.MaxValue;
             this.inp_Triplog.Name = "inp_Triplog";
             this.inp_Triplog.Size = new System.Drawing.Size(228, 28);
+            this.inp_Triplog.SmallChange = new decimal(new int[] { 1, 0, 0, 65536 });
             this.inp_Triplog.TabIndex = 28;
             this.inp_Triplog.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
             this.inp_Triplog.Enter += new System.EventHandler(this.KeyboardInputControl_Enter);

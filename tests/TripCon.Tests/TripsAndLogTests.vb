@@ -549,11 +549,14 @@ Public Class TripsAndLogTests
         EnsureOpen()
         Dim trip As Integer = OpenTrip()
         Dim unit As eLabelID = TC.Run(Function() TripCon.m_Tools.UnitDistance)
+        ' a trip log past 100 with a tenth, as the console takes it
+        Dim typed As Double = TC.Run(Function() Live.ILTriplog.MinValue + 112.5)
         TC.Run(Sub()
-                   Live.ILTriplog.Value = Live.ILTriplog.MinValue + 12
+                   Live.ILTriplog.Value = typed
                    Press(Live.btn_LiveWriteLogentry)
                End Sub)
         Dim stored As Double = Logs(trip).Last().TripLog.Value
+        Assert.Equal(typed, stored, 6)
         Tab("tab_Eintragungen")
         Assert.Equal(eLabelID.nm, unit)
         Assert.Equal(stored, TC.Run(Function()
