@@ -31,6 +31,9 @@ Public Class frmConfig
 
 		' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
 		ConfigStyle = cfgStyle
+		' Mono lays out no child of an AutoSize form whose size already holds its content: the panels docked in
+		' the form keep the designed size and the OK button lies outside the page's window. Lay them out for it.
+		Me.LayoutEngine.Layout(Me, New LayoutEventArgs(Me, "Bounds"))
 
 	End Sub
 

@@ -205,6 +205,7 @@ Public Class MasterDataTests
                                                                c.lst_Distance.SelectedIndex = 1
                                                                c.lst_Temperature.SelectedIndex = 1
                                                                c.lst_WindSpeed.SelectedIndex = 3
+                                                               Assert.True(c.ClientRectangle.Contains(c.RectangleToClient(c.btn_Close.RectangleToScreen(c.btn_Close.ClientRectangle))), "OK lies outside the window")
                                                                Hit(c.btn_Close)
                                                            End Sub))
         Assert.Equal(eLabelID.Unit_Distance_km, TC.Run(Function() TripCon.m_Tools.UnitDistance))
