@@ -287,15 +287,7 @@ Public Class CamerasAndLiveReportTests
     ''' <summary>The open trip (started from the console with a skipper and a helmsman where none is open).</summary>
     Private Function OpenTrip() As Integer
         If Not TC.Run(Function() TC.Main.TripIsOpen) Then
-            TC.Answer(Sub(f As Form)
-                          Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
-                          s.edt_Startort.Text = "Kiel"
-                          s.edt_Zielort.Text = "Laboe"
-                          Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
-                          radios(0).PerformClick()
-                          radios(3).PerformClick()
-                          s.btn_StartTrip.PerformClick()
-                      End Sub)
+            TC.Answer(TripConHarness.TripStart("Kiel", "Laboe"))
             TC.Run(Sub()
                        TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
                        Press(TC.Main.clive.btn_TripButton)

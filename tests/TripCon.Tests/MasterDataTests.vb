@@ -595,15 +595,7 @@ Public Class MasterDataTests
                    TripCon.db.Commit()
                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
                End Sub)
-        TC.Answer(Sub(f As Form)
-                      Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
-                      s.lst_Schiffe.SelectedIndex = s.lst_Schiffe.Items.Cast(Of DC_Ship).ToList().FindIndex(Function(x) x.ShipName = "Einheit")
-                      s.edt_Startort.Text = "Einheiten"
-                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
-                      radios(0).PerformClick()
-                      radios(3).PerformClick()
-                      s.btn_StartTrip.PerformClick()
-                  End Sub)
+        TC.Answer(TripConHarness.TripStart("Einheiten", "", Sub(s) s.lst_Schiffe.SelectedIndex = s.lst_Schiffe.Items.Cast(Of DC_Ship).ToList().FindIndex(Function(x) x.ShipName = "Einheit")))
         TC.Run(Sub() Press(live.btn_TripButton))
         Try
             Dim trip As Integer = TC.Run(Function() TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip).I)
@@ -620,11 +612,7 @@ Public Class MasterDataTests
             Steps(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(trip).Last()))
         Finally
             TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console)
-            TC.Answer(Sub(f As Form)
-                          Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
-                          c.edt_Zielort.Text = "Laboe"
-                          c.btn_EndTrip.PerformClick()
-                      End Sub)
+            TC.Answer(TripConHarness.TripConclude("Laboe"))
             TC.Run(Sub() Press(live.btn_TripButton))
             TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Configuration)
             ChooseUnits(0, 0, 0, 1, 0, 3)

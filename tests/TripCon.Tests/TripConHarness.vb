@@ -244,6 +244,33 @@ Public NotInheritable Class TripConHarness
         Return Sub(f As Form) Buttons(f).First(Function(b) b.Name = NameOrText OrElse b.Text = NameOrText).PerformClick()
     End Function
 
+    ''' <summary>
+    ''' frm_TripStart: More first, then the places, the first person skipper and the second helmsman (the button that a
+    ''' click on it reaches), and the start.
+    ''' </summary>
+    Public Shared Function TripStart(From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripStart) = Nothing) As Action(Of Form)
+        Return Sub(f As Form)
+                   Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
+                   If More IsNot Nothing Then More(s)
+                   s.edt_Startort.Text = From
+                   s.edt_Zielort.Text = [To]
+                   Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
+                   radios(0).PerformClick()
+                   Xunit.Assert.Same(radios(3), TripCon.SharedVar.JobInfo.GetChildAtPoint(radios(3).Location + New Drawing.Size(5, 5)))
+                   radios(3).PerformClick()
+                   s.btn_StartTrip.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>frm_TripConclude: the destination typed in, then the trip ended.</summary>
+    Public Shared Function TripConclude([To] As String) As Action(Of Form)
+        Return Sub(f As Form)
+                   Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
+                   c.edt_Zielort.Text = [To]
+                   c.btn_EndTrip.PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>A file dialog (open or save): the file name typed in, then its open/save button.</summary>
     Public Shared Function FileName(Name As String) As Action(Of Form)
         Return Sub(f As Form)

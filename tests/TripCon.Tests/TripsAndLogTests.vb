@@ -76,11 +76,7 @@ Public Class TripsAndLogTests
         TC.Run(Sub() Press(Live.btn_CrewButton))
         Assert.StartsWith("frm_CrewInfo", TC.Seen.Last())
 
-        TC.Answer(Sub(f As Form)
-                      Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
-                      c.edt_Zielort.Text = "Heiligenhafen"
-                      c.btn_EndTrip.PerformClick()
-                  End Sub)
+        TC.Answer(TripConHarness.TripConclude("Heiligenhafen"))
         TC.Run(Sub() Press(Live.btn_TripButton))
 
         Assert.Equal(0, OpenTrip())
@@ -579,18 +575,7 @@ Public Class TripsAndLogTests
     ''' <summary>The console's trip button, answering frm_TripStart: places, the first person skipper, the second helmsman.</summary>
     Private Sub StartTrip(From As String, [To] As String, Optional More As Action(Of TripCon.frm_TripStart) = Nothing)
         Tab("tab_Console")
-        TC.Answer(Sub(f As Form)
-                      Dim s As TripCon.frm_TripStart = CType(f, TripCon.frm_TripStart)
-                      If More IsNot Nothing Then More(s)
-                      s.edt_Startort.Text = From
-                      s.edt_Zielort.Text = [To]
-                      Dim radios As List(Of RadioButton) = TripCon.SharedVar.JobInfo.Controls.OfType(Of RadioButton)().ToList()
-                      radios(0).PerformClick()
-                      ' The helmsman's button is the control that a click on it reaches.
-                      Assert.Same(radios(3), TripCon.SharedVar.JobInfo.GetChildAtPoint(radios(3).Location + New Drawing.Size(5, 5)))
-                      radios(3).PerformClick()
-                      s.btn_StartTrip.PerformClick()
-                  End Sub)
+        TC.Answer(TripConHarness.TripStart(From, [To], More))
         TC.Run(Sub() Press(Live.btn_TripButton))
     End Sub
 
@@ -669,11 +654,7 @@ Public Class TripsAndLogTests
     Private Sub EnsureClosed()
         If Not TC.Run(Function() TC.Main.TripIsOpen) Then Return
         Tab("tab_Console")
-        TC.Answer(Sub(f As Form)
-                      Dim c As TripCon.frm_TripConclude = CType(f, TripCon.frm_TripConclude)
-                      c.edt_Zielort.Text = "Laboe"
-                      c.btn_EndTrip.PerformClick()
-                  End Sub)
+        TC.Answer(TripConHarness.TripConclude("Laboe"))
         TC.Run(Sub() Press(Live.btn_TripButton))
         TC.Seen.Clear()
     End Sub
