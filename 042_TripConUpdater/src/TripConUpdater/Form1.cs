@@ -429,7 +429,14 @@ namespace TripConUpdater
 				for (int i = 0; i < processes.Length; i++)
 				{
 					Process process = processes[i];
-					flag |= string.Compare(process.ProcessName, "TripCon", ignoreCase: true) == 0;
+					try
+					{
+						flag |= string.Compare(process.ProcessName, "TripCon", ignoreCase: true) == 0;
+					}
+					catch (InvalidOperationException)
+					{
+						// the process has ended since the listing
+					}
 				}
 				return flag;
 			}
