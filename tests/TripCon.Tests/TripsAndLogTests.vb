@@ -778,4 +778,26 @@ Public Class TripsAndLogTests
     End Sub
 #End Region
 
+#Region "issue 28: a late entry between local and UTC midnight"
+    <Fact>
+    Public Sub TakesALateEntryBetweenLocalAndUtcMidnight()
+        ' a trip from 00:10 to 00:50 in TripCon's zone (W. Europe): in UTC it lies on the day before
+        InBerlin(Sub()
+                     EnsureClosed()
+                     Dim day As Date = Date.Today.AddDays(-13)
+                     Dim trip As Integer = PastTrip(day, "Heiligenhafen", "Orth", Sub(t)
+                                                                                    t.dtp_StartTime.Value = day.AddMinutes(10)
+                                                                                    t.dtp_ZielTime.Value = day.AddMinutes(50)
+                                                                                End Sub)
+                     Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+                     LateEntry(Sub()
+                                   entries.Items(0).Selected = True
+                                   TC.Main.it_AddLogAfter.PerformClick()
+                               End Sub, "nach Mitternacht")
+                     Assert.Equal(2, Logs(trip).Count)
+                     Assert.Empty(TC.Unanswered)
+                 End Sub)
+    End Sub
+#End Region
+
 End Class
