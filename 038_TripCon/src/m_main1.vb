@@ -1033,9 +1033,9 @@ Partial Module m_main1
         If MainForm.clive.ILSpeed.Value.HasValue Then
             val = MainForm.clive.ILSpeed.Value.Value
             If lastUnit = eLabelID.LID_Kmh Then
-                val *= NmToKm
+                val *= KmhToKn
             Else
-                val *= KmToNm
+                val *= KnToKmh
             End If
         End If
         MainForm.InitMMSpeed()
@@ -1158,8 +1158,8 @@ Partial Module m_main1
                 Else
                     val = val * KmhToMs
                 End If
-            ElseIf lastUnit = eLabelID.LID_MeterPerSecond Then
-                If UnitWindspeed = eLabelID.LID_KPH Then
+            ElseIf lastUnit = eLabelID.LID_Knots Then
+                If UnitWindspeed = eLabelID.LID_Beaufort Then
                     val = WindToBft(val)
                 ElseIf UnitWindspeed = eLabelID.LID_KPH Then
                     val = val * KnToKmh

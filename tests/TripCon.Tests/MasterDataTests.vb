@@ -670,6 +670,32 @@ Public Class MasterDataTests
                                     Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99}, Stored(TC.Run(Function() TripCon.db.DK_Log.GetLog(l.ID))))
                                 End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Issue 28: with speed and wind on the console, the units are changed (speed and wind to kn and kn, km/h and m/s,
+    ''' km/h and km/h): each time the console shows the same speed and wind in the new units (to its 0.1 steps),
+    ''' and an entry written then stores them in knots.
+    ''' </summary>
+    <Fact>
+    Public Sub Units_AChangeShowsTheConsolesSpeedAndWindInTheNewUnitsAndStoresThemInKnots()
+        WithAnEntryInOtherUnits(Sub(l)
+                                    Dim live As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("clive")
+                                    Dim kn As Double() = {l.GroundSpeed.Value, l.TrueWind.Speed}
+                                    For Each u As Double() In {({0, 3, 1.0, 1.0}), ({1, 2, TripCon.m_Tools.KnToKmh, TripCon.m_Tools.KnToMs}), ({1, 1, TripCon.m_Tools.KnToKmh, TripCon.m_Tools.KnToKmh})}
+                                        ChooseUnits(1, CInt(u(0)), 1, 2, 1, CInt(u(1)))
+                                        Dim shown As Double() = TC.Run(Function() {live.ILSpeed.Value.Value, live.ILWindspeed.Value.Value})
+                                        Assert.Equal(kn(0) * u(2), shown(0), 0.051)
+                                        Assert.Equal(kn(1) * u(3), shown(1), 0.051)
+                                        kn = {shown(0) / u(2), shown(1) / u(3)}
+                                    Next
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                               Press(live.btn_LiveWriteLogentry)
+                                           End Sub)
+                                    Dim written As DV_Log = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Last())
+                                    Assert.Equal({Math.Round(kn(0), 2), Math.Round(kn(1), 2)}, {Math.Round(written.GroundSpeed.Value, 2), Math.Round(written.TrueWind.Speed, 2)})
+                                End Sub)
+    End Sub
 #End Region
 
 End Class
