@@ -514,6 +514,11 @@ Partial Public Class frmMain
 
                 Select Case True
                     Case it_WTTransducer.CheckState = CheckState.Checked
+                        If m_Tools.UnitWaterDepth = eLabelID.fathom Then
+                            lWtDepth = lWtDepth * m_Tools.MToFaden
+                        ElseIf m_Tools.UnitWaterDepth = eLabelID.feet Then
+                            lWtDepth = lWtDepth * m_Tools.MToFt
+                        End If
                         clive.ILWassertiefe.Value = lWtDepth
                     Case it_WTSurface.CheckState = CheckState.Checked
                         If m_Tools.UnitWaterDepth = eLabelID.fathom Then

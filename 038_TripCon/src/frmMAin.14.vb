@@ -455,9 +455,9 @@ Partial Public Class frmMain
             Dim tmpValue = Console.ILWassertiefe.Value
 
             ' The reading is shifted to the chosen reference. Draught or transducer depth is held
-            ' in metres, so it is scaled into the display unit first. For example, 10 ft read at
-            ' the keel with 1.5 m draught stores 10 + 1.5 * MToFt. With no reference checked, the
-            ' value is stored as read.
+            ' in metres, so it is scaled into the display unit first, and the sum is stored in
+            ' metres. For example, 10 ft read at the keel with 1.5 m draught stores
+            ' (10 + 1.5 * MToFt) * FtToM. With no reference checked, the reading is only turned into metres.
             Select Case True
                 Case it_WTKeel.Checked
                     Select Case UnitWaterDepth
@@ -477,6 +477,12 @@ Partial Public Class frmMain
                         Case eLabelID.AL_UnitMtr
                             tmpValue += CalcWaterDepth.EinbautiefeSensor
                     End Select
+            End Select
+            Select Case UnitWaterDepth
+                Case eLabelID.AL_UnitFath
+                    tmpValue *= FadenToM
+                Case eLabelID.AL_UnitFeet
+                    tmpValue *= FtToM
             End Select
 
 

@@ -721,16 +721,16 @@ Public Class frm_LogNachtrag
 	End Sub
 
 	''' <summary>
-	''' Lists each calendar day from _MinDZ through _MaxDZ. The start is cut to midnight so the
-	''' first day is included even when _MinDZ has a time. From 14:00 on day 1 to 09:00 on day 3
-	''' this gives three days.
+	''' Lists each calendar day from _MinDZ through _MaxDZ (UTC) in the program's time zone, in which
+	''' the console shows and reads the time. The start is cut to midnight so the first day is
+	''' included even when _MinDZ has a time. From 14:00 on day 1 to 09:00 on day 3 this gives three days.
 	''' </summary>
 	Private Sub InitDate()
 		Dim lstDZ As List(Of String) = New List(Of String)
 		Dim ctDZ As Date
 
-		ctDZ = New Date(Me._MinDZ.Year, Me._MinDZ.Month, Me._MinDZ.Day, 0, 0, 0, 0)
-		While ctDZ <= Me._MaxDZ
+		ctDZ = TimeZoneInfo.ConvertTimeFromUtc(Me._MinDZ, OBLEVIO.DBConnector.converter.defaultTimeZone).Date
+		While ctDZ <= TimeZoneInfo.ConvertTimeFromUtc(Me._MaxDZ, OBLEVIO.DBConnector.converter.defaultTimeZone)
 			lstDZ.Add(ctDZ.ToShortDateString)
 			ctDZ = ctDZ.AddDays(1)
 		End While
@@ -1671,8 +1671,8 @@ Public Class frm_LogNachtrag
 		Else
 			Dim wDepth As Double = ucConsole.ILWassertiefe.Value
 
-			' A surface reading is stored as entered. Keel and transducer readings get the
-			' CalcWaterDepth values added, scaled to the display unit.
+			' Keel and transducer readings get the CalcWaterDepth values added, scaled to the
+			' display unit; the depth is then stored in metres.
 			Select Case True
 				Case it_WTKeel.Checked = True
 					Select Case m_Tools.UnitWaterDepth
@@ -1692,6 +1692,12 @@ Public Class frm_LogNachtrag
 						Case (def.eLabelID.Meter)
 							wDepth += CalcWaterDepth.EinbautiefeSensor
 					End Select
+			End Select
+			Select Case m_Tools.UnitWaterDepth
+				Case def.eLabelID.Faden
+					wDepth *= m_Tools.FadenToM
+				Case (def.eLabelID.Foot)
+					wDepth *= m_Tools.FtToM
 			End Select
 
 			Dim _WaterDepth As New def.DC_VWaterDepth

@@ -579,7 +579,7 @@ Public Class MasterDataTests
 
     ''' <summary>
     ''' With km, km/h, °F, Torr, feet and wind in km/h chosen, a trip (a new ship, two persons) is started and an entry
-    ''' written from the console: 37 km, 18.5 km/h, 50 °F, 760 Torr, wind 18.5 km/h, depth 10. The steps get the
+    ''' written from the console: 37 km, 18.5 km/h, 50 °F, 760 Torr, wind 18.5 km/h, depth 10 ft. The steps get the
     ''' entry; then the trip is ended and the default units are chosen again.
     ''' </summary>
     Private Sub WithAnEntryInOtherUnits(Steps As Action(Of DV_Log))
@@ -619,25 +619,24 @@ Public Class MasterDataTests
         End Try
     End Sub
 
-    ''' <summary>A console's distance, speed, air temperature, pressure and wind speed, rounded to 2 places.</summary>
+    ''' <summary>A console's distance, speed, air temperature, pressure, wind speed and depth, rounded to 2 places.</summary>
     Private Shared Function Shown(c As TripconConsole.uc_Console) As Double()
-        Return {c.ILTriplog.Value.Value, c.ILSpeed.Value.Value, c.ILLufttemperatur.Value.Value, c.ILLuftdruck.Value.Value, c.ILWindspeed.Value.Value}.Select(Function(v) Math.Round(v, 2)).ToArray()
+        Return {c.ILTriplog.Value.Value, c.ILSpeed.Value.Value, c.ILLufttemperatur.Value.Value, c.ILLuftdruck.Value.Value, c.ILWindspeed.Value.Value, c.ILWassertiefe.Value.Value}.Select(Function(v) Math.Round(v, 2)).ToArray()
     End Function
 
-    ''' <summary>The same values of an entry as stored (nm, kn, °C, hPa, kn), rounded to 2 places.</summary>
+    ''' <summary>The same values of an entry as stored (nm, kn, °C, hPa, kn, m), rounded to 2 places.</summary>
     Private Shared Function Stored(l As DV_Log) As Double()
-        Return {l.TripLog.Value, l.GroundSpeed.Value, l.AirTemp.Value, l.AirPressure.Value, l.TrueWind.Speed}.Select(Function(v) Math.Round(v, 2)).ToArray()
+        Return {l.TripLog.Value, l.GroundSpeed.Value, l.AirTemp.Value, l.AirPressure.Value, l.TrueWind.Speed, l.DepthBelowSurface.Value}.Select(Function(v) Math.Round(v, 2)).ToArray()
     End Function
 
     <Fact>
     Public Sub Units_AnEntryIsStoredInTheBaseUnitsAndShownInTheChosenOnes()
         WithAnEntryInOtherUnits(Sub(l)
-                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99}, Stored(l))
+                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99, 3.05}, Stored(l))
                                     Dim view As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("ViewConsole")
                                     TC.Run(Sub()
                                                TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
-                                               Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5}, Shown(view))
-                                               Assert.Equal(Math.Round(l.DepthBelowSurface.Value * TripCon.m_Tools.MToFt), view.ILWassertiefe.Value.Value)
+                                               Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5, 10.0}, Shown(view))
                                            End Sub)
                                     ' the trip's entries in the evaluation tab
                                     Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
@@ -666,8 +665,8 @@ Public Class MasterDataTests
                                                TC.Main.TabControl1.SelectedTab = TC.Main.tab_Eintragungen
                                                Press(view.btn_EditLogEntry)
                                            End Sub)
-                                    Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5}, seen)
-                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99}, Stored(TC.Run(Function() TripCon.db.DK_Log.GetLog(l.ID))))
+                                    Assert.Equal({37.0, 18.5, 50.0, 760.0, 18.5, 10.0}, seen)
+                                    Assert.Equal({19.98, 9.99, 10.0, 1013.25, 9.99, 3.05}, Stored(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Single(Function(x) x.ParentID = l.ID))))
                                 End Sub)
     End Sub
 #End Region

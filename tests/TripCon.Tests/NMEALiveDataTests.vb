@@ -127,6 +127,18 @@ Public Class NMEALiveDataTests
                    TripCon.CalcWaterDepth.Tiefgang = 0
                    TripCon.CalcWaterDepth.EinbautiefeSensor = 0
                End Sub)
+
+        ' the transducer's own reading in feet
+        Dim depthUnit = TC.Run(Function() TripCon.m_Tools.UnitWaterDepth)
+        TC.Run(Sub()
+                   TripCon.m_Tools.UnitWaterDepth = OBLEVIO.DBConnector.def.eLabelID.feet
+                   TC.Main.it_WTTransducer.PerformClick()
+               End Sub)
+        Assert.True(F.SendUntil(Instruments(), Function() Math.Abs(clive.ILWassertiefe.Value.GetValueOrDefault() - 32.8) < 0.5))
+        TC.Run(Sub()
+                   TripCon.m_Tools.UnitWaterDepth = depthUnit
+                   TC.Main.it_WTSurface.PerformClick()
+               End Sub)
     End Sub
 
     <Fact>
