@@ -1671,8 +1671,8 @@ Public Class frm_LogNachtrag
 		Else
 			Dim wDepth As Double = ucConsole.ILWassertiefe.Value
 
-			' A surface reading is stored as entered. Keel and transducer readings get the
-			' CalcWaterDepth values added, scaled to the display unit.
+			' Keel and transducer readings get the CalcWaterDepth values added, scaled to the
+			' display unit; the depth is then stored in metres.
 			Select Case True
 				Case it_WTKeel.Checked = True
 					Select Case m_Tools.UnitWaterDepth
@@ -1692,6 +1692,12 @@ Public Class frm_LogNachtrag
 						Case (def.eLabelID.Meter)
 							wDepth += CalcWaterDepth.EinbautiefeSensor
 					End Select
+			End Select
+			Select Case m_Tools.UnitWaterDepth
+				Case def.eLabelID.Faden
+					wDepth *= m_Tools.FadenToM
+				Case (def.eLabelID.Foot)
+					wDepth *= m_Tools.FtToM
 			End Select
 
 			Dim _WaterDepth As New def.DC_VWaterDepth
