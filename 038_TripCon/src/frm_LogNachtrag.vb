@@ -1997,7 +1997,7 @@ Public Class frm_LogNachtrag
 						_FoundTrip = m_Tools.MainForm.lv_FoundTrips.Items(iTrip).Tag
 						If _FoundTrip.ID = _template.Trip.ID Then
 							_TripLarge = db.DK_Trips.GetTripDetails(_template.Trip.ID)
-							_NewItem = New ListViewItem(_TripLarge.StartDZ.ToShortDateString)
+							_NewItem = New ListViewItem(m_Translation.TT.convertDateTime(_TripLarge.StartDZ).ToShortDateString)
 							_NewItem.Tag = _TripLarge
 							Dim Itemstring(4) As String
 
@@ -2187,7 +2187,7 @@ Public Class frm_LogNachtrag
 						_FoundTrip = m_Tools.MainForm.lv_FoundTrips.Items(iTrip).Tag
 						If _FoundTrip.ID = _template.Trip.ID Then
 							_TripLarge = db.DK_Trips.GetTripDetails(_template.Trip.ID)
-							_NewItem = New ListViewItem(_TripLarge.StartDZ.ToShortDateString)
+							_NewItem = New ListViewItem(m_Translation.TT.convertDateTime(_TripLarge.StartDZ).ToShortDateString)
 							_NewItem.Tag = _TripLarge
 							Dim Itemstring(4) As String
 

@@ -302,6 +302,9 @@ Public NotInheritable Class TripConHarness
             Run(Sub()
                     Main.tmr_GetNMEA.Stop()
                     TripCon.NMEA_Stuff.nmea.stopThread()
+                    ' a new process starts with no instrument values: the next TripCon in this process gets none of these
+                    Dim listener As OBLEVIO.NMEA0183.NMEAListenerThread = CType(TripCon.NMEA_Stuff.nmea, OBLEVIO.NMEA0183.NMEAThreadHandler).nmeathread
+                    GetType(OBLEVIO.NMEA0183.NMEAListenerThread).GetField("_connection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(listener, New OBLEVIO.NMEA0183.Connection())
                     TripCon.WeatherStuff.StopWIBThread()
                     TripCon.th_AutoUpload.ExitThread()
                     TripCon.db.CloseConnection()

@@ -795,6 +795,8 @@ Public Class TripsAndLogTests
                                    TC.Main.it_AddLogAfter.PerformClick()
                                End Sub, "nach Mitternacht")
                      Assert.Equal(2, Logs(trip).Count)
+                     ' the trip's row, rebuilt after the entry, keeps the day in TripCon's zone
+                     Assert.Equal(day.ToShortDateString, TC.Run(Function() TC.Find(Of ListView)("lv_FoundTrips").Items.Cast(Of ListViewItem).Single(Function(i) CType(i.Tag, DV_TripDetails).ID = trip).Text))
                      Assert.Empty(TC.Unanswered)
                  End Sub)
     End Sub
