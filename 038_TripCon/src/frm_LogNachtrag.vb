@@ -2009,6 +2009,7 @@ Public Class frm_LogNachtrag
 							_NewItem.SubItems.AddRange(Itemstring)
 							' The trip row is rebuilt from fresh details and put back at the same
 							' index, so the list order and selection stay in place.
+							_NewItem.Group = m_Tools.MainForm.lv_FoundTrips.Items(iTrip).Group
 							m_Tools.MainForm.lv_FoundTrips.Items.RemoveAt(iTrip)
 							m_Tools.MainForm.lv_FoundTrips.Items.Insert(iTrip, _NewItem)
 							_NewItem.Selected = True
@@ -2197,6 +2198,7 @@ Public Class frm_LogNachtrag
 							Itemstring(3) = _TripLarge.ToLocation
 							Itemstring(4) = Math.Round(_TripLarge.TripDistance, 2).ToString & " " & m_Translation.TT.GetText(def.eLabelID.Nm)
 							_NewItem.SubItems.AddRange(Itemstring)
+							_NewItem.Group = m_Tools.MainForm.lv_FoundTrips.Items(iTrip).Group
 							m_Tools.MainForm.lv_FoundTrips.Items.RemoveAt(iTrip)
 							m_Tools.MainForm.lv_FoundTrips.Items.Insert(iTrip, _NewItem)
 							_NewItem.Selected = True

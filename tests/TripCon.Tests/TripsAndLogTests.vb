@@ -800,6 +800,27 @@ Public Class TripsAndLogTests
                      Assert.Empty(TC.Unanswered)
                  End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TheOpenTripsRowStaysInItsGroupAfterALateEntry()
+        EnsureClosed()
+        StartTrip("Kappeln", "Arnis")
+        TC.Run(Sub() Press(Live.btn_LiveWriteLogentry))
+        ' a late entry after the last one needs 3 s up to now
+        TC.WaitFor(Function() False, 4)
+        Tab("tab_Auswertung")
+        Dim trips As ListView = TC.Find(Of ListView)("lv_FoundTrips")
+        Dim group As ListViewGroup = TC.Run(Function() trips.Items(0).Group)
+        Assert.NotNull(group)
+        LateEntry(Sub()
+                      Dim entries As ListView = TC.Find(Of ListView)("lv_Logentries")
+                      entries.SelectedItems.Clear()
+                      entries.Items(0).Selected = True
+                      TC.Main.it_AddLogAfter.PerformClick()
+                  End Sub, "nachgetragen")
+        Assert.Same(group, TC.Run(Function() trips.Items(0).Group))
+        EnsureClosed()
+    End Sub
 #End Region
 
 End Class
