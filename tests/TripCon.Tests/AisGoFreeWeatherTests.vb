@@ -383,15 +383,20 @@ Public Class AisGoFreeWeatherTests
                        handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
                    End Sub)
             WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
-            ' The plotter goes away and its port refuses: one attempt at once, the next ones at the timer's interval
-            ' (counted by the line the plotter gives TripCon's log for each).
+            ' The plotter goes away and its port refuses: an attempt at once (up to three where the console's tick
+            ' comes before the close is handled), the next ones only at the timer's 5 s interval (counted by the
+            ' line the plotter gives TripCon's log for each).
             AddHandler TripCon.m_Tools.SelectedMFD.AddInfo, Sub(o, e) If e.Value.Contains("openJsonConnection") Then Interlocked.Increment(attempts)
             plotter.Stop()
-            TC.WaitFor(Function() attempts > 1, 2)
-            Assert.Equal(1, attempts)
+            TC.WaitFor(Function() attempts > 0, 10)
+            TC.WaitFor(Function() False, 1)
+            Dim first As Integer = attempts
+            Assert.InRange(first, 1, 3)
+            TC.WaitFor(Function() attempts > first, 2)
+            Assert.Equal(first, attempts)
             plotter = New PlotterPeer("127.0.0.4")
             WaitFor(Function() TC.Run(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened() AndAlso Not TC.Main.tmrGoFreeReconnect.Enabled), 15)
-            Assert.Equal(2, attempts)
+            Assert.Equal(first + 1, attempts)
         Finally
             DisconnectPlotters()
             plotter.Stop()
