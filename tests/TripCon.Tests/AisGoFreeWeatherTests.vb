@@ -84,6 +84,19 @@ Public Class AisGoFreeWeatherTests
         Return TC.Run(Function() CStr(map.GetType().GetField("_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(map)))
     End Function
 
+    ''' <summary>A plotter added by its address, handed to frmMain as the search's only find, and connected.</summary>
+    Private Sub ConnectPlotter(Address As String, Mac As String)
+        Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
+                                                                        TripCon.m_Tools.goFree.addStaticDevice(Address, Mac)
+                                                                        Return TripCon.m_Tools.goFree.Devices.ToList()
+                                                                    End Function)
+        TC.Run(Sub()
+                   Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
+                   handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
+               End Sub)
+        WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+    End Sub
+
     ''' <summary>TripCon lets go of the plotters it connected to (before the test's peers go, so that no reconnect starts).</summary>
     Private Sub DisconnectPlotters()
         TC.Run(Sub()
@@ -346,15 +359,7 @@ Public Class AisGoFreeWeatherTests
     Public Sub ALogEntrySetsAWaypointOnThePlotter()
         Dim plotter As New PlotterPeer("127.0.0.3")
         Try
-            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
-                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.3", "00:11:22:33:44:77")
-                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
-                                                                        End Function)
-            TC.Run(Sub()
-                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
-                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
-                   End Sub)
-            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            ConnectPlotter("127.0.0.3", "00:11:22:33:44:77")
             Dim before As Integer = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(Fixture.Trip.ID).Count)
             Licensed(Sub() TC.Run(Sub()
                                       TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
@@ -374,15 +379,7 @@ Public Class AisGoFreeWeatherTests
         Dim plotter As New PlotterPeer("127.0.0.4")
         Dim attempts As Integer = 0
         Try
-            Dim devices As List(Of OBLEVIO.GoFreeLibrary.MFD) = TC.Run(Function()
-                                                                            TripCon.m_Tools.goFree.addStaticDevice("127.0.0.4", "00:11:22:33:44:88")
-                                                                            Return TripCon.m_Tools.goFree.Devices.ToList()
-                                                                        End Function)
-            TC.Run(Sub()
-                       Dim handlers = CType(GetType(OBLEVIO.GoFreeLibrary.GoFree).GetField("EventSearchCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(TripCon.m_Tools.goFree), [Delegate])
-                       handlers.GetInvocationList().Single(Function(h) h.Target Is TC.Main).DynamicInvoke(TripCon.m_Tools.goFree, New OBLEVIO.GoFreeLibrary.GoFreeSearchResultEventArgs(devices))
-                   End Sub)
-            WaitFor(Function() TripCon.m_Tools.SelectedMFD.isJsonOpened())
+            ConnectPlotter("127.0.0.4", "00:11:22:33:44:88")
             ' The plotter goes away and its port refuses: an attempt at once (up to three where the console's tick
             ' comes before the close is handled), the next ones only at the timer's 5 s interval (counted by the
             ' line the plotter gives TripCon's log for each).
