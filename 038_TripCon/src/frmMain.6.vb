@@ -627,16 +627,18 @@ Partial Public Class frmMain
 
                 Dim dbs As DC_VWaterDepth = oLogEntry.DepthBelowSurface
                 If dbs IsNot Nothing Then
+                    ' Stored depths are metres; the console shows the chosen unit.
+                    Dim df As Double = If(m_Tools.UnitWaterDepth = eLabelID.fathom, m_Tools.MToFaden, If(m_Tools.UnitWaterDepth = eLabelID.feet, m_Tools.MToFt, 1.0))
                     If it_WTKeel.CheckState = CheckState.Checked Then
                         ' Depth below keel is the surface depth minus Draft_Max, so 12.5 m with a
                         ' 1.8 m draft shows 10.7. The transducer case subtracts TransInstDepth in
                         ' the same way. When none of the three items is checked, the field keeps
                         ' its old value.
-                        clive.ILWassertiefe.Value = dbs.Value - oLogEntry.Trip.Ship.Draft_Max
+                        clive.ILWassertiefe.Value = (dbs.Value - oLogEntry.Trip.Ship.Draft_Max) * df
                     ElseIf it_WTSurface.CheckState = CheckState.Checked Then
-                        clive.ILWassertiefe.Value = dbs.Value
+                        clive.ILWassertiefe.Value = dbs.Value * df
                     ElseIf it_WTTransducer.CheckState = CheckState.Checked Then
-                        clive.ILWassertiefe.Value = dbs.Value - CDbl(oLogEntry.Trip.Ship.TransInstDepth)
+                        clive.ILWassertiefe.Value = (dbs.Value - CDbl(oLogEntry.Trip.Ship.TransInstDepth)) * df
                     End If
                 Else
                     clive.ILWassertiefe.Value = Nothing

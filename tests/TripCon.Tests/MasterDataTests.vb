@@ -611,6 +611,7 @@ Public Class MasterDataTests
                    End Sub)
             Steps(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(trip).Last()))
         Finally
+            live = TC.Find(Of TripconConsole.uc_Console)("clive")
             TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console)
             TC.Answer(TripConHarness.TripConclude("Laboe"))
             TC.Run(Sub() Press(live.btn_TripButton))
@@ -693,6 +694,24 @@ Public Class MasterDataTests
                                            End Sub)
                                     Dim written As DV_Log = TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Last())
                                     Assert.Equal({Math.Round(kn(0), 2), Math.Round(kn(1), 2)}, {Math.Round(written.GroundSpeed.Value, 2), Math.Round(written.TrueWind.Speed, 2)})
+                                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Issue 31: TripCon started again fills its console from the last entry with the depth in the chosen unit
+    ''' (10 ft, stored as 3.05 m), and an entry written then stores it unchanged.
+    ''' </summary>
+    <Fact>
+    Public Sub Units_ANewStartShowsTheLastEntrysDepthInTheChosenUnit()
+        WithAnEntryInOtherUnits(Sub(l)
+                                    TC.Restart()
+                                    Dim live As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("clive")
+                                    Assert.Equal(10.0, TC.Run(Function() Math.Round(live.ILWassertiefe.Value.Value, 2)))
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                               Press(live.btn_LiveWriteLogentry)
+                                           End Sub)
+                                    Assert.Equal(3.05, Math.Round(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Last().DepthBelowSurface.Value), 2))
                                 End Sub)
     End Sub
 #End Region

@@ -293,11 +293,17 @@ Public NotInheritable Class TripConHarness
     End Function
 #End Region
 
+    ''' <summary>Ends TripCon, keeping its data folder, and starts it again as a new process would.</summary>
+    Public Sub Restart()
+        [End]()
+        Start()
+    End Sub
+
     ''' <summary>
     ''' Stops what frmMain started (its timer, the NMEA, barometer and upload threads), closes the database and
-    ''' the window without its FormClosed (which ends the process), and puts the data folder back.
+    ''' the window without its FormClosed (which ends the process).
     ''' </summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Private Sub [End]()
         If Main IsNot Nothing Then
             Run(Sub()
                     Main.tmr_GetNMEA.Stop()
@@ -314,6 +320,11 @@ Public NotInheritable Class TripConHarness
                     Next
                 End Sub)
         End If
+    End Sub
+
+    ''' <summary>Ends TripCon and puts the data folder back.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        [End]()
         Current = Nothing
         If Directory.Exists(Company) Then Directory.Delete(Company, True)
         If Directory.Exists(Aside) Then Directory.Move(Aside, Company)
