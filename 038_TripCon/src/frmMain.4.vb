@@ -693,14 +693,16 @@ Partial Public Class frmMain
             ' one. The checkmarks must therefore change only after the arithmetic. With no depth
             ' value the arithmetic keeps Nothing, and the choice still applies and is saved.
             Dim Tiefe As System.Nullable(Of Double) = clive.ILWassertiefe.Value
+            ' Draught and transducer depth are metres; the console shows the chosen unit.
+            Dim df As Double = If(m_Tools.UnitWaterDepth = eLabelID.fathom, m_Tools.MToFaden, If(m_Tools.UnitWaterDepth = eLabelID.feet, m_Tools.MToFt, 1.0))
                 Select Case LabelID
                     Case eLabelID.Depth_Keel
                         If it_WTSurface.Checked Then
-                            Tiefe = Tiefe - CalcWaterDepth.Tiefgang
+                            Tiefe = Tiefe - CalcWaterDepth.Tiefgang * df
                         ElseIf it_WTTransducer.Checked Then
                             ' Example with Tiefgang 2.0 and EinbautiefeSensor 0.5: a transducer
                             ' reading of 10.0 becomes 10.0 - 1.5 = 8.5 below the keel.
-                            Tiefe = Tiefe - (CalcWaterDepth.Tiefgang - CalcWaterDepth.EinbautiefeSensor)
+                            Tiefe = Tiefe - (CalcWaterDepth.Tiefgang - CalcWaterDepth.EinbautiefeSensor) * df
                         End If
                         it_WTKeel.Checked = True
                         clive.gbx_Wassertiefe.Text = m_Translation.TT.GetText(eLabelID.Depth_Keel)
@@ -710,10 +712,10 @@ Partial Public Class frmMain
                     Case eLabelID.Depth_Surface
                         If it_WTKeel.Checked Then
                             ' Keel to surface with Tiefgang 2.0: 8.5 + 2.0 = 10.5.
-                            Tiefe = Tiefe + CalcWaterDepth.Tiefgang
+                            Tiefe = Tiefe + CalcWaterDepth.Tiefgang * df
                         ElseIf it_WTTransducer.Checked Then
                             ' Transducer to surface with EinbautiefeSensor 0.5: 10.0 + 0.5 = 10.5.
-                            Tiefe = Tiefe + CalcWaterDepth.EinbautiefeSensor
+                            Tiefe = Tiefe + CalcWaterDepth.EinbautiefeSensor * df
                         End If
                         it_WTSurface.Checked = True
                         clive.gbx_Wassertiefe.Text = m_Translation.TT.GetText(eLabelID.Depth_Surface)
@@ -724,10 +726,10 @@ Partial Public Class frmMain
                         ' das ist der Echtwert
                         If it_WTSurface.Checked Then
                             ' Surface to transducer: 10.5 - 0.5 = 10.0.
-                            Tiefe = Tiefe - CalcWaterDepth.EinbautiefeSensor
+                            Tiefe = Tiefe - CalcWaterDepth.EinbautiefeSensor * df
                         ElseIf it_WTKeel.Checked Then
                             ' Keel to transducer: 8.5 + (2.0 - 0.5) = 10.0.
-                            Tiefe = Tiefe + (CalcWaterDepth.Tiefgang - CalcWaterDepth.EinbautiefeSensor)
+                            Tiefe = Tiefe + (CalcWaterDepth.Tiefgang - CalcWaterDepth.EinbautiefeSensor) * df
                         End If
                         it_WTTransducer.Checked = True
                         clive.gbx_Wassertiefe.Text = m_Translation.TT.GetText(eLabelID.Depth_Transducer)

@@ -579,14 +579,15 @@ Public Class MasterDataTests
 
     ''' <summary>
     ''' With km, km/h, °F, Torr, feet and wind in km/h chosen, a trip (a new ship, two persons) is started and an entry
-    ''' written from the console: 37 km, 18.5 km/h, 50 °F, 760 Torr, wind 18.5 km/h, depth 10 ft. The steps get the
+    ''' written from the console: 37 km, 18.5 km/h, 50 °F, 760 Torr, wind 18.5 km/h, depth 10 ft (at the surface; the
+    ''' ship's draught is 1.5 m). The steps get the
     ''' entry; then the trip is ended and the default units are chosen again.
     ''' </summary>
     Private Sub WithAnEntryInOtherUnits(Steps As Action(Of DV_Log))
         Dim live As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("clive")
         ChooseUnits(1, 1, 1, 2, 1, 1)
         TC.Run(Sub()
-                   Dim ship As New DC_Ship With {.ShipName = "Einheit", .Number = "GER 21", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motorschiff}
+                   Dim ship As New DC_Ship With {.ShipName = "Einheit", .Number = "GER 21", .Draft_Max = 1.5, .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motorschiff}
                    ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = TripCon.db.DK_Engine.GetListeEngine()(0)})
                    TripCon.db.DK_Ships.Insert(ship)
                    For Each n As String In {"Carl", "Dora"}
@@ -711,6 +712,28 @@ Public Class MasterDataTests
                                                TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
                                                Press(live.btn_LiveWriteLogentry)
                                            End Sub)
+                                    Assert.Equal(3.05, Math.Round(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Last().DepthBelowSurface.Value), 2))
+                                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Issue 34: the console's 10 ft at the surface shows 10 ft less the draught of 1.5 m at the keel (to its 0.5 ft steps), 10.0 again at the
+    ''' surface, and an entry written then stores 3.05 m.
+    ''' </summary>
+    <Fact>
+    Public Sub Units_AChangedDepthReferenceMovesTheDepthByTheDraughtInTheChosenUnit()
+        WithAnEntryInOtherUnits(Sub(l)
+                                    Dim live As TripconConsole.uc_Console = TC.Find(Of TripconConsole.uc_Console)("clive")
+                                    TC.Run(Sub()
+                                               TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                               TC.Main.it_WTKeel.PerformClick()
+                                           End Sub)
+                                    Assert.Equal(10.0 - 1.5 * TripCon.m_Tools.MToFt, TC.Run(Function() live.ILWassertiefe.Value.Value), 0.25)
+                                    TC.Run(Sub()
+                                               TC.Main.it_WTSurface.PerformClick()
+                                               Press(live.btn_LiveWriteLogentry)
+                                           End Sub)
+                                    Assert.Equal(10.0, TC.Run(Function() Math.Round(live.ILWassertiefe.Value.Value, 1)))
                                     Assert.Equal(3.05, Math.Round(TC.Run(Function() TripCon.db.DK_Log.GetListeLog(l.Trip.ID).Last().DepthBelowSurface.Value), 2))
                                 End Sub)
     End Sub
