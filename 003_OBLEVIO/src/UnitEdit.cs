@@ -166,7 +166,7 @@ namespace OBLEVIO
             double dValue = 0.0;
             double.TryParse(Value, out dValue);
 
-            return (dValue >= this.MinValue & dValue <= this.MaxValue);
+            return ((dValue >= this.MinValue | dValue >= 0) & dValue <= this.MaxValue);
         }
 
         private enum ASCII
@@ -188,7 +188,7 @@ namespace OBLEVIO
                     // counts as 0 here.
                     if (this.IsInRange(this.Text.Insert(this.SelectionStart, Conversions.ToString(e.KeyChar)))) {
 
-                        int TM_CommaPos = Strings.InStr(this.Text, ",");
+                        int TM_CommaPos = Strings.InStr(this.Text, this.DecSep.ToString());
                         // Once the part after the comma is DecimalCount long, the last character
                         // is dropped before the new digit goes in. Example: DecimalCount 2 and
                         // "1,23" gives comma position 2 and 4 - 2 = 2, so the text becomes "1,2"
@@ -207,10 +207,12 @@ namespace OBLEVIO
                 }
             } else if (((Asc == Strings.Asc(".")) | (Asc == Strings.Asc(",")))) {
                 // A separator is let through only on empty text, or when there is no comma yet,
-                // the text has at most 6 characters and DecimalCount is above 0. Only "," is
-                // counted as an existing separator, and the '.' key is still accepted.
-                if (((this.Text != "") & !((this.Text.Length > 0 & this.GetStrCount(",", this.Text) == 0 & this.Text.Length <= 6 & this.pDecimalCount > 0)))) {
+                // the text has at most 6 characters and DecimalCount is above 0. Either key is
+                // entered as the culture's decimal separator.
+                if (((this.Text != "") & !((this.Text.Length > 0 & this.GetStrCount(this.DecSep.ToString(), this.Text) == 0 & this.Text.Length <= 6 & this.pDecimalCount > 0)))) {
                     e.Handled = true;
+                } else {
+                    e.KeyChar = this.DecSep;
                 }
             } else if (Asc == Strings.Asc("-")) {
                 // A minus is accepted only at position 0, only once, and only when MinValue is
