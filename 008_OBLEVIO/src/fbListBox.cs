@@ -61,8 +61,10 @@ namespace OBLEVIO
 
         private void Repaint()
         {
-            Graphics g = Graphics.FromHwnd(this.Handle);
-            MaleBild(g);
+            using (Graphics g = Graphics.FromHwnd(this.Handle))
+            {
+                MaleBild(g);
+            }
         }
 
         protected override void WndProc(ref Message m)
