@@ -77,6 +77,7 @@ namespace OBLEVIO
 
 			g = System.Drawing.Graphics.FromHwnd(this.Handle);
 			MaleBild(g);
+			g.Dispose();
 
 		}
 
