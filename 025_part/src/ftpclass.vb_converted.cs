@@ -321,20 +321,23 @@ public class FTP
 	{
 		var FtpWebRequest = (System.Net.FtpWebRequest)System.Net.FtpWebRequest.Create(new System.Uri(Source));
 		int Length = 0;
+		System.IO.FileStream Filewriter = null;
+		System.Net.FtpWebResponse Response = null;
+		System.IO.Stream Download = null;
 
 		try
 		{
 			// FileMode.Create truncates or creates the local file before the server is contacted.
 			// A failed download can therefore leave an empty or partial file behind.
-			var Filewriter = new System.IO.FileStream(Target, System.IO.FileMode.Create);
+			Filewriter = new System.IO.FileStream(Target, System.IO.FileMode.Create);
 			FtpWebRequest.Method = System.Net.WebRequestMethods.Ftp.DownloadFile;
 			FtpWebRequest.UseBinary = true;
 			FtpWebRequest.Credentials = LoginData == null || string.IsNullOrEmpty(LoginData.UserName) ? FtpWebRequest.Credentials : LoginData;
 			FtpWebRequest.UsePassive = !UseActive;
 			FtpWebRequest.KeepAlive = false;
 			FtpWebRequest.EnableSsl = true;
-			var Response = (System.Net.FtpWebResponse)FtpWebRequest.GetResponse();
-			System.IO.Stream Download = Response.GetResponseStream();
+			Response = (System.Net.FtpWebResponse)FtpWebRequest.GetResponse();
+			Download = Response.GetResponseStream();
 
 			const int BufferSize = 2048;
 			var Buffer = new byte[BufferSize];
@@ -354,6 +357,15 @@ public class FTP
 		catch (System.Exception ex)
 		{
 			throw new FtpException("Fehler beim download der Datei " + FtpWebRequest.RequestUri.OriginalString, ex);
+		}
+		finally
+		{
+			if (Download != null)
+				Download.Close();
+			if (Filewriter != null)
+				Filewriter.Close();
+			if (Response != null)
+				Response.Close();
 		}
 		return Length;
 	}
