@@ -288,9 +288,9 @@ namespace OBLEVIO
 
                     if ((pic.Width > Width) || (pic.Height > Hight))
                     {
-                        // The longer side fills the canvas. Example: 640x480 gives height
+                        // The side that limits the fit fills the canvas. Example: 640x480 gives height
                         // 320*0.75=240 at y 0, so the bars are zero.
-                        if (pic.Width > pic.Height)
+                        if ((float)pic.Width / (float)pic.Height >= (float)Width / (float)Hight)
                         {
 
                             float tempVar = (float)pic.Height / (float)pic.Width;
