@@ -296,6 +296,7 @@ namespace DBAccess
                                 _Command.Transaction = _Connection.BeginTransaction();
                             }
                             _Command.CommandText = sql;
+                            _Command.Parameters.Clear();
                             if (parameters != null)
                             {
                                 foreach (TParamDetails detail in parameters)
@@ -325,13 +326,18 @@ namespace DBAccess
                         {
                             try
                             {
-                                // A failed commit is swallowed, and the steps below still run. The
-                                // caller gets no signal, and the next ExecuteUsingTransaction
+                                // A failed commit releases the transaction and command and is
+                                // rethrown to the caller, and the next ExecuteUsingTransaction
                                 // starts a new command and a new transaction.
                                 _Command.Transaction.Commit();
                             }
                             catch (Exception)
                             {
+                                _Command.Transaction.Dispose();
+                                _Command.Transaction = null;
+                                _Command.Dispose();
+                                _Command = null;
+                                throw;
                             }
                             // The transaction is disposed and the command is cleared in every
                             // case. This is so a later ExecuteUsingTransaction never reuses a
