@@ -69,7 +69,7 @@ namespace OBLEVIO.DBConnector
                 DatabaseQuery q = this.Query;
                 try
                 {
-                    // Failures are only written to the console; the caller gets no signal.
+                    // Failures are written to the console and passed on to the caller.
                     q.ExecuteUsingTransaction(sql);
                 }
                 catch (Exception ex)
@@ -77,6 +77,7 @@ namespace OBLEVIO.DBConnector
                     Console.WriteLine("DBCPersonalLanguageSkills.executeStatement");
                     Console.WriteLine(ex.Message);
                     Console.WriteLine(sql);
+                    throw;
                 }
             }
         }
