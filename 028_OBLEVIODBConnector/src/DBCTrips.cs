@@ -29,6 +29,10 @@ namespace OBLEVIO.DBConnector
       StringBuilder sl = new StringBuilder();
       try
       {
+        // A failure undoes the writes from this savepoint on, and keeps what the caller left
+        // pending before.
+        Qry.ExecuteUsingTransaction("SAVEPOINT TripInsert");
+
         // SQL-Statement zusammenbauen
         sl.AppendLine("INSERT INTO B105_Trips");
         sl.AppendLine("(FromLocation, FromDZ, ToLocation, ToDZ, Ship, Territory, Skipper, CreateDZ, Active, Status)");
@@ -84,6 +88,7 @@ namespace OBLEVIO.DBConnector
           // Enginewerte für den neuen Trip anlegen
           ShipEngine.SetEnginesOnStartTrip(obj.ID, obj.Ship.ID);
         }
+        Qry.ExecuteUsingTransaction("RELEASE TripInsert");
 
         if (commit)
           Qry.Commit();
@@ -92,6 +97,11 @@ namespace OBLEVIO.DBConnector
       }
       catch (Exception ex)
       {
+        // A failed commit has already undone the whole transaction.
+        if (Qry.DbCommand != null)
+        {
+          try { Qry.ExecuteUsingTransaction("ROLLBACK TO TripInsert; RELEASE TripInsert"); } catch (Exception) { }
+        }
         Console.WriteLine("Insert");
         Console.WriteLine(ex.Message);
         Console.WriteLine(sl.ToString());
