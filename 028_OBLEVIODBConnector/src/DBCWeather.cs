@@ -224,12 +224,11 @@ namespace OBLEVIO.DBConnector
             try
             {
                 sbCmd.AppendLine("SELECT COUNT(ID) Anz FROM B109_Weather");
-                // This check compares CreateDZ against the report time, not the creation time, so
-                // a duplicate is only caught when both times are equal.
+                // This check compares the stored CreateDZ against the creation time of the object.
                 sbCmd.AppendLine(string.Format("WHERE Active={0} AND Filename = {1} AND CreateDZ = '{2}'",
                                                1,
                                                tools.SQLStr(obj.Filename),
-                                               getUTCTimeString(obj.ReportDZ.ToUniversalTime(), eTimeAccuracy.exact)));
+                                               getUTCTimeString(obj.CreateDZ.ToUniversalTime(), eTimeAccuracy.exact)));
 
                 var reader = query.getReader(sbCmd.ToString());
                 if (reader.getNext())
