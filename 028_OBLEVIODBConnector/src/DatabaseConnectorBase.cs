@@ -563,10 +563,15 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
         public bool CreateEmptyDatabase(String fn_Database)
         {
             // Closes the current connection before the file is created, so the next Query access
-            // opens the new file. The connection string itself is not rebuilt here; it keeps the
-            // path given to the constructor.
+            // opens the new file. For a new path the connection string is rebuilt and a new query
+            // object made; for the same path the query, shared by the table connectors, is kept.
             filename = fn_Database;
             CloseConnection();
+            if (connectionString != String.Format("Data Source='{0}';", fn_Database))
+            {
+                connectionString = String.Format("Data Source='{0}';", fn_Database);
+                _query = null;
+            }
             return DBAccess.SQLite.CreateDatabase(fn_Database);
         }
 
