@@ -309,6 +309,8 @@ namespace OBLEVIO.DBConnector
             int minDirection = Int32.MaxValue;
             int maxDirection = Int32.MinValue;
             double avgDirection = 0;
+            double sinDirection = 0;
+            double cosDirection = 0;
             double avgSpeed = 0;
             foreach (def.DC_VWind w in wind)
             {
@@ -316,12 +318,15 @@ namespace OBLEVIO.DBConnector
                 maxSpeed = Math.Max(w.Speed, maxSpeed);
                 minDirection = Math.Min(w.Direction, minDirection);
                 maxDirection = Math.Max(w.Direction, maxDirection);
-                avgDirection += w.Direction;
+                sinDirection += Math.Sin(w.Direction * Math.PI / 180.0);
+                cosDirection += Math.Cos(w.Direction * Math.PI / 180.0);
                 avgSpeed += w.Speed;
             }
-            // Plain arithmetic mean, truncated to whole degrees; readings of 350 and 10 average to
-            // 180, not north.
-            int avgDir = (int)(avgDirection / wind.Count);
+            // Circular mean, truncated to whole degrees once the rounding error of Atan2 is
+            // taken off (a lone 12 gives 11.999...); readings of 350 and 10 average to north.
+            avgDirection = Math.Atan2(sinDirection, cosDirection) * 180.0 / Math.PI;
+            if (avgDirection < 0) { avgDirection += 360; }
+            int avgDir = (int)Math.Round(avgDirection, 6);
             double avgSpe = avgSpeed / wind.Count;
             switch (targetSpeedUnit)
             {
@@ -359,7 +364,7 @@ namespace OBLEVIO.DBConnector
             string dirStr = string.Empty;
             // The mean lies strictly between min and max, so the readings are taken as one
             // continuous sector.
-            if ((avgDir > minDirection) && (avgDir < maxDirection))
+            if ((avgDirection > minDirection) && (avgDirection < maxDirection))
             {
                 //Wind dreht sich innerhalb der Messwerte...
                 if ((maxDirection - minDirection) > 25)
