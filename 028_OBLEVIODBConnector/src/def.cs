@@ -3962,13 +3962,13 @@ namespace OBLEVIO.DBConnector
                     if (source.Sails == null || source.Sails.Count == 0) source.Sails = entry.Sails;
                     if (source.AirPressure == null) source.AirPressure = entry.AirPressure;
                     if (source.AirTemp == null) source.AirTemp = entry.AirTemp;
-                    // Clouds, Precipitation and Sight are dereferenced without a null check, so
-                    // this line throws if source holds a null DV_ParamValue. A DV_ParamValue that
+                    // A null Clouds, Precipitation or Sight counts as missing and gets replaced.
+                    // A DV_ParamValue that
                     // has been created but never filled has IsNull true and therefore gets
                     // replaced.
-                    if (source.Clouds.IsNull) source.Clouds = entry.Clouds;
-                    if (source.Precipitation.IsNull) source.Precipitation = entry.Precipitation;
-                    if (source.Sight.IsNull) source.Sight = entry.Sight;
+                    if (source.Clouds == null || source.Clouds.IsNull) source.Clouds = entry.Clouds;
+                    if (source.Precipitation == null || source.Precipitation.IsNull) source.Precipitation = entry.Precipitation;
+                    if (source.Sight == null || source.Sight.IsNull) source.Sight = entry.Sight;
                     if (source.LogWriter == null) source.LogWriter = entry.LogWriter;
                     if (source.ApparentWind == null) source.ApparentWind = entry.ApparentWind;
                     if (source.TrueWind == null) source.TrueWind = entry.TrueWind;
