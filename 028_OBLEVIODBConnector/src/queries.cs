@@ -2841,7 +2841,7 @@ namespace OBLEVIO.DBConnector
             OR Active = 0
         );
 
-    UPDATE B100_Log SET Parent = NULL WHERE Parent IS NOT NULL;
+    UPDATE B100_Log SET Parent = NULL WHERE Parent IN (SELECT ID FROM B100_Log WHERE Trip IN (SELECT ID FROM B105_Trips WHERE Active = 0) OR Active = 0);
 
     DELETE FROM B104_BinDat
     WHERE LogID IN 
