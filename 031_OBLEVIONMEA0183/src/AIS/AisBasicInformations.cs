@@ -48,10 +48,13 @@ namespace OBLEVIO.NMEA0183.AIS
         /// </summary>
         public AisBasicEntry getInfoFor(uint MMSI)
         {
-            if (dict.ContainsKey(MMSI))
-                return dict[MMSI];
-            else
-                return null;
+            lock (lockUpdate)
+            {
+                if (dict.ContainsKey(MMSI))
+                    return dict[MMSI];
+                else
+                    return null;
+            }
         }
         #endregion
     }
