@@ -39,7 +39,7 @@ namespace OBLEVIO.NMEA0183.AIS
         protected int sequentialMessageId;             // Sequential message ID for multi-sentence messages (0-9); else null 
         protected int requiredFillBits;                // Number of pad bits at end of payload 0-5 (2-5 if 0 length payload) 
         private int messageType;
-        private uint repeat;
+        protected uint repeat;
         protected uint mmsi;
         #endregion
 

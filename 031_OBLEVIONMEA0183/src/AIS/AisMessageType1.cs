@@ -54,9 +54,10 @@ namespace OBLEVIO.NMEA0183.AIS
         /// reads as -1.
         /// </summary>
         public AisMessageType1(AbstractAISData uni)
-            : base(1)
+            : base(uni.MessageType)
         {
             mmsi = uni.MMSI;
+            repeat = uni.Repeat;
             rawdata = uni.getRawdata();
 
             this.status = (eNavigationStatus)uni.extractUintValue(4);
