@@ -51,7 +51,7 @@ namespace OBLEVIO.NMEA0183.AIS
             // degrees. For example, 36000000 / 10000 = 3600 minutes, which is 60°.
             longitude = ((float)uni.extractIntValue(28)) / 10000;
             latitude = ((float)uni.extractIntValue(27)) / 10000;
-            positionFixType = (eEPFDFixType)uni.extractIntValue(4);
+            positionFixType = (eEPFDFixType)uni.extractUintValue(4);
 
             // The spare bits are still read so that the RAIM flag and the 19-bit state land at the
             // right offsets.
