@@ -196,9 +196,9 @@ namespace OBLEVIO.NMEA0183.AIS
             data += encodeUInt(this.eta_day, 5);
             data += encodeUInt(this.eta_hour, 5);
             data += encodeUInt(this.eta_minute, 6);
-            // Multiplies the draught back to tenths, and the cast truncates it. For example, 7.5
+            // Multiplies the draught back to tenths, and rounds it to the nearest whole tenth. For example, 7.5
             // becomes 75.
-            data += encodeUInt((uint)(this.draught * 10), 8);
+            data += encodeUInt((uint)Math.Round(this.draught * 10), 8);
             data += encodeString(this.destination, 20);
             data += encodeBool(this.dte);
             data += encodeUInt(this.spare, 1);
