@@ -59,7 +59,7 @@ namespace OBLEVIO.NMEA0183.AIS
             dimStern = uni.extractUintValue(9);
             dimPort = uni.extractUintValue(6);
             dimStarboard = uni.extractUintValue(6);
-            positionFixType = (eEPFDFixType)uni.extractIntValue(4);
+            positionFixType = (eEPFDFixType)uni.extractUintValue(4);
 
             // Packed as month 4 bits, day 5, hour 5, minute 6. For example, month = (eta >> 16) &
             // 0xF, day = (eta >> 11) & 0x1F, hour = (eta >> 6) & 0x1F, minute = eta & 0x3F.
