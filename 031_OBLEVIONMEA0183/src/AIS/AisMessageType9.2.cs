@@ -34,8 +34,8 @@ namespace OBLEVIO.NMEA0183.AIS
             this.rawdata = uni.getRawdata();
 
             this.altitude = uni.extractUintValue(12);
-            // Speed is read in tenths. For example, a raw 123 gives 12.3.
-            this.speed = (float)uni.extractUintValue(10) / 10;
+            // Speed is read in whole knots. For example, a raw 123 gives 123.
+            this.speed = (float)uni.extractUintValue(10);
             this.accuracy = uni.extractUintValue(1);
 
             // Coordinates are signed fields divided by 10000. For example, a raw 600000 gives
