@@ -53,6 +53,7 @@ namespace OBLEVIO.NMEA0183.AIS
             this.course = (uint)Math.Round(((float)uni.extractUintValue(12)) / 10);
             this.second = uni.extractUintValue(6);
             this.reserved = uni.extractStringValue(8);
+            uni.extractUintValue(5);            // DTE (1), spare (3), assigned (1)
             this.raim = uni.getBoolValue();
             this.radio = uni.extractUintValue(20);
         }
