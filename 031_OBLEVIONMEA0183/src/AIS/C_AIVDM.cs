@@ -125,6 +125,10 @@ namespace OBLEVIO.NMEA0183.AIS
 
             if (vdm.CountOfFragments > 1)
             {
+                // A first fragment starts a new message, so older buffered parts with its id are stale.
+                if (vdm.FragmentNumber == 1)
+                    this.temp.RemoveAll(item => item.SequentialMessageId == vdm.SequentialMessageId);
+
                 List<AbstractAISData> fragments = new List<AbstractAISData>();
                 fragments.Add(vdm);
                 //collect all fragments from temp..
@@ -164,17 +168,17 @@ namespace OBLEVIO.NMEA0183.AIS
                         merged = new AIVDM(sorted);
                     }
 
-                    // Fragments leave temp only after a valid merge. After a failed merge they
-                    // stay buffered and will be matched again.
+                    // Fragments leave temp once the full set is present, whether or not the
+                    // merge is valid.
+                    //delete the used part..
+                    foreach (AbstractAISData item in fragments)
+                    {
+                        if (this.temp.Contains(item))
+                            this.temp.Remove(item);
+                    }
+
                     if (merged != null && merged.isValid)
                     {
-                        //delete the used part..
-                        foreach (AbstractAISData item in fragments)
-                        {
-                            if (this.temp.Contains(item))
-                                this.temp.Remove(item);
-                        }
-                        
                         return merged;
                     }
 
