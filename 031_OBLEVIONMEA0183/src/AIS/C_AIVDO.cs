@@ -92,6 +92,8 @@ namespace OBLEVIO.NMEA0183.AIS
             {
                 List<AbstractAISData> fragments = new List<AbstractAISData>();
                 fragments.Add(vdo);
+                // An older buffered part with the same number is replaced by the current one.
+                this.temp.RemoveAll(item => item.MessageType == vdo.MessageType && item.MMSI == vdo.MMSI && item.SequentialMessageId == vdo.SequentialMessageId && item.FragmentNumber == vdo.FragmentNumber);
                 //collect all fragments from temp..
                 foreach (AbstractAISData item in this.temp)
                 {
