@@ -4,8 +4,8 @@ using System.Collections.Generic;
 namespace OBLEVIO.NMEA0183
 {
     /// <summary>
-    /// Same histories as C_TCLOC plus a UTC time history; add takes a lock, but the query methods
-    /// read the lists without it.
+    /// Same histories as C_TCLOC plus a UTC time history; add, the query methods and the clearing
+    /// take the same lock.
     /// </summary>
     public class C_RMC : TrackInfoBase
     {
@@ -62,7 +62,10 @@ namespace OBLEVIO.NMEA0183
         }
         public TPosition? getPosition()
         {
-            return getNewestValue(pPosition);
+            lock (lockObj)
+            {
+                return getNewestValue(pPosition);
+            }
         }
         #endregion
         #region UTCTime
@@ -80,7 +83,11 @@ namespace OBLEVIO.NMEA0183
         public bool getUTCTime(ref DateTime result)
         {
             result = DateTime.UtcNow;
-            DateTime? dt = getNewestValue(pUTCTime) as DateTime?;
+            DateTime? dt;
+            lock (lockObj)
+            {
+                dt = getNewestValue(pUTCTime) as DateTime?;
+            }
             if (dt != null)
             {
                 result = (DateTime)dt;
@@ -100,7 +107,10 @@ namespace OBLEVIO.NMEA0183
         }
         public double? getGroundSpeed()
         {
-            return getNewestValue(pGroundSpeed);
+            lock (lockObj)
+            {
+                return getNewestValue(pGroundSpeed);
+            }
         }
         /// <summary>
         /// Returns null on an empty list and double.MaxValue when nothing lies within ts.
@@ -108,6 +118,7 @@ namespace OBLEVIO.NMEA0183
         public double? getMinGroundSpeed(TimeSpan ts)
         {
             double? minGroundSpeed = null;
+            lock (lockObj)
             if (pGroundSpeed.Count > 0)
             {
                 int idx = pGroundSpeed.Count - 1;
@@ -131,6 +142,7 @@ namespace OBLEVIO.NMEA0183
         public double? GetMaxGroundSpeed(TimeSpan ts)
         {
             double? maxGroundSpeed = null;
+            lock (lockObj)
             if (pGroundSpeed.Count > 0)
             {
                 int idx = pGroundSpeed.Count - 1;
@@ -160,7 +172,11 @@ namespace OBLEVIO.NMEA0183
         }
         public int? getGroundCourse()
         {
-            int? course = getNewestValue(pGroundCourse) as int?;
+            int? course;
+            lock (lockObj)
+            {
+                course = getNewestValue(pGroundCourse) as int?;
+            }
             if (course != null)
             {
                 return new int?((int)course);
@@ -174,6 +190,7 @@ namespace OBLEVIO.NMEA0183
         public int? GetMinGroundCourse(TimeSpan ts)
         {
             int? minGroundCourse = null;
+            lock (lockObj)
             if (pGroundCourse.Count > 0)
             {
                 int idx = pGroundCourse.Count - 1;
@@ -197,6 +214,7 @@ namespace OBLEVIO.NMEA0183
         public int? GetMaxGroundCourse(TimeSpan ts)
         {
             int? maxGroundCourse = null;
+            lock (lockObj)
             if (pGroundCourse.Count > 0)
             {
                 int idx = pGroundCourse.Count - 1;
@@ -405,6 +423,7 @@ namespace OBLEVIO.NMEA0183
         public void ClearGroundCourse()
         {
             // Keeps only the newest course as the new reference.
+            lock (lockObj)
             if (pGroundCourse.Count > 0)
             {
                 TTimeValue<int> pLastGroundCourse = pGroundCourse[pGroundCourse.Count - 1];
@@ -419,10 +438,13 @@ namespace OBLEVIO.NMEA0183
         #endregion
         public override void clearData()
         {
-            pPosition.Clear();
-            pUTCTime.Clear();
-            pGroundSpeed.Clear();
-            pGroundCourse.Clear();
+            lock (lockObj)
+            {
+                pPosition.Clear();
+                pUTCTime.Clear();
+                pGroundSpeed.Clear();
+                pGroundCourse.Clear();
+            }
         }
     }
 }
