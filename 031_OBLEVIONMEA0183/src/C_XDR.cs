@@ -17,7 +17,7 @@ namespace OBLEVIO.NMEA0183
             if (XDR != null)
             {
                 // Both values from one sentence are added together under the lock; the getters and
-                // clearData do not take this lock.
+                // clearData take the same lock.
                 lock (this.lockObj)
                 {
                     addLuftdruck(XDR.AirPressure);
@@ -37,7 +37,10 @@ namespace OBLEVIO.NMEA0183
         /// </summary>
         public double? getLastLuftdruck()
         {
-            return getNewestValue(this._Luftdruck);
+            lock (this.lockObj)
+            {
+                return getNewestValue(this._Luftdruck);
+            }
         }
         private void addLufttemperatur(double? value)
         {
@@ -51,12 +54,18 @@ namespace OBLEVIO.NMEA0183
         /// </summary>
         public double? getLastLufttemperatur()
         {
-            return getNewestValue(this._Lufttemperatur);
+            lock (this.lockObj)
+            {
+                return getNewestValue(this._Lufttemperatur);
+            }
         }
         public override void clearData()
         {
-            _Luftdruck.Clear();
-            _Lufttemperatur.Clear();
+            lock (this.lockObj)
+            {
+                _Luftdruck.Clear();
+                _Lufttemperatur.Clear();
+            }
         }
     }
 }
