@@ -28,8 +28,8 @@ namespace OBLEVIO.NMEA0183
 			for (int i = 0; i < (raw.Length / 2); i++)
 			{
 				String unit = getParam(raw, i * 2 + 2);
-				// Parsed as an integer, so decimal depths are truncated or lost, unlike DBT.
-				Double ? val = getParamAsInt(raw, i * 2 + 1);
+				// Parsed as a decimal number, like DBT.
+				Double ? val = getParamAsDouble(raw, i * 2 + 1);
 				if (val.HasValue)
 				{
 					switch (unit)
