@@ -26,8 +26,8 @@ namespace OBLEVIO.NMEA0183
 			for (int i = 0; i < (raw.Length / 2); i++)
 			{
 				String unit = getParam(raw, i * 2 + 2);
-				// Read as an integer like DBK, so fractions do not survive.
-				Double ? val = getParamAsInt(raw, i * 2 + 1);
+				// Read as a decimal number, so fractions survive.
+				Double ? val = getParamAsDouble(raw, i * 2 + 1);
 				if (val.HasValue)
 				{
 					switch (unit)
