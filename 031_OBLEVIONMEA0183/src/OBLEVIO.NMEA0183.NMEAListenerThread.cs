@@ -59,6 +59,7 @@ namespace OBLEVIO.NMEA0183
 		public event NMEAListenerStringHandler DataReceived;
 		public event NMEAListenerHandler DataProcessed;
 		public event NMEAListenerDataHandler RawDataReceived;
+		public event NMEAListenerDataHandler VPortRawDataReceived;
 		public event StringEventHandler AddInfo;
 
 		private void addInfo(string info)
@@ -753,9 +754,13 @@ namespace OBLEVIO.NMEA0183
 				{
 					byte[] data = new byte[vport.BytesToRead];
 					int count = vport.Read(data, 0, data.Length);
+					Array.Resize(ref data, count);
+					if (this.VPortRawDataReceived != null && count > 0)
+					{
+						this.VPortRawDataReceived(vport, new NMEAListenerDataEventArgs(data));
+					}
 					if (AllowDataTransferToSourcePort && count > 0)
 					{
-						Array.Resize(ref data, count);
 						foreach (INMEAReader reader in getListenerArray())
 						{
 							reader.Send(data);

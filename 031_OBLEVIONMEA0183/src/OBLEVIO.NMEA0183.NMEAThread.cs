@@ -33,8 +33,7 @@ namespace OBLEVIO.NMEA0183
 			// the thread side.
 			nmeathread.DataProcessed += nmeathread_DataProcessed;
 			nmeathread.DataReceived += Handle_DataReceived;
-			// VPortRawDataReceived is not wired to the thread here, so its handler is never
-			// attached.
+			nmeathread.VPortRawDataReceived += Handle_NMEAVPortRawDataReceived;
 			nmeathread.RawDataReceived += Handle_NMEARawDataReceived;
 
 			nmeathread.AddInfo += Handle_AddInfo;
