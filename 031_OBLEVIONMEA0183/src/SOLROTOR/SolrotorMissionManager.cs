@@ -36,13 +36,16 @@ namespace OBLEVIO.NMEA0183.SOLROTOR
         private Object lockMission = new Object();
 
         /// <summary>
-        /// Changes the dictionary without taking lockMission.
+        /// Changes the dictionary under lockMission.
         /// </summary>
         public void removeMission(uint mmsi)
         {
-            if (this.missions.ContainsKey(mmsi))
+            lock (this.lockMission)
             {
-                this.missions.Remove(mmsi);
+                if (this.missions.ContainsKey(mmsi))
+                {
+                    this.missions.Remove(mmsi);
+                }
             }
         }
 
@@ -57,16 +60,17 @@ namespace OBLEVIO.NMEA0183.SOLROTOR
                 uint mmsi = data.MMSI.Value;
                 addInfo("processing " + data.getRawdata());
                 
-                // Only the check and insert are locked; the read and update below run outside the
+                // Only the check, insert and read are locked; the update below runs outside the
                 // lock.
+                SolrotorMission mission;
                 lock (this.lockMission)
                 {
                     if (!this.missions.ContainsKey(mmsi))
                     {
                         this.missions.Add(mmsi, new SolrotorMission(mmsi));
                     }
+                    mission = this.missions[mmsi];
                 }
-                SolrotorMission mission = this.missions[mmsi];
                 if (mission.addMissionData(data))
                 {
                     this.raiseEvent(mission, data.getRawdata(), eNMEADataType.PINMID);
@@ -189,12 +193,17 @@ namespace OBLEVIO.NMEA0183.SOLROTOR
                         break;
                 }
                 uint mmsi = data.MMSI;
-                // Read without lockMission.
-                if (this.missions.ContainsKey(mmsi))
+                // Read under lockMission.
+                SolrotorMission mission;
+                bool found;
+                lock (this.lockMission)
+                {
+                    found = this.missions.TryGetValue(mmsi, out mission);
+                }
+                if (found)
                 {
                     addInfo(string.Format("AIS data for mission {0}: {1}", mmsi, data.getRawdata()));
 
-                    SolrotorMission mission = this.missions[mmsi];
                     mission.setPosition(Latitude, Longitude);
                     mission.addAisData(data);
                     // Raised on every report for a mission, even when the position did not change.
