@@ -43,7 +43,7 @@ namespace OBLEVIO.NMEA0183.SOLROTOR
         /// </summary>
         public static string Create(string mmsi, char state)
         {
-            return addCRC(string.Format("$PINMIS,{0},{1}",mmsi, state));
+            return addCRC(string.Format("$PINMIS,{0},{1}",mmsi, state)) + "\r\n";
         }
     }
 }
