@@ -30,8 +30,8 @@ namespace OBLEVIO.NMEA0183
             }
             this.WindCourseRelativ = WindDir;
 
-            // Starts at the third pair, so the speed fields from index 5 on are read.
-            for (int i = 2; i < fields.Length/2; i++)
+            // Starts at the second pair, so the speed fields from index 3 on are read.
+            for (int i = 1; i < fields.Length/2; i++)
             {
                 double? squ;
                 string unit = getParam(fields, i * 2 + 2);
