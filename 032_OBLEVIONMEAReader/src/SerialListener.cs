@@ -83,6 +83,8 @@ namespace OBLEVIO.NMEAReader
 					{
 						// start listener to provide timeouts
 						if (this._Timeout <= 0) break;
+						ms = 0;
+						interval = 50;
 						timer = new Timer(new TimerCallback(HandleTimerElapsed), null, 0, interval);
 						break;
 					}
@@ -103,6 +105,9 @@ namespace OBLEVIO.NMEAReader
 		private void DataReceived(object sender, System.IO.Ports.SerialDataReceivedEventArgs e)
 		{
 			if (disposing) return;
+			// Data arrival resets the timeout counter and re-arms it after a timeout.
+			interval = 50;
+			ms = 0;
 			// ReadExisting decodes the bytes with Encoding (code page 1252 by default).
 			// Re-encoding as ASCII turns any character above 127 into '?', so subscribers only get
 			// 7-bit bytes.
