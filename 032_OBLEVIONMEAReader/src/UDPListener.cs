@@ -135,7 +135,31 @@ namespace OBLEVIO.NMEAReader
 					sock.BeginReceive(buff, 0, 1024, SocketFlags.None, OnReceive, sock);
                 }
 			}
-			catch (Exception) { ; }
+			catch (Exception e)
+			{
+				_lasterror = e.Message; // push error for calling class
+				Socket sock = ar.AsyncState as Socket;
+				if (!disposing && sock != null && sock == Sock)
+				{
+					try
+					{
+						buff = new byte[1024];
+						if (!string.IsNullOrEmpty(this._RemoteIPaddress))
+						{
+							EndPoint IP = new IPEndPoint(IPAddress.Any, this._port);
+							sock.BeginReceiveFrom(buff, 0, 1024, SocketFlags.None, ref IP, OnReceive, sock);
+						}
+						else
+						{
+							sock.BeginReceive(buff, 0, 1024, SocketFlags.None, OnReceive, sock);
+						}
+					}
+					catch (Exception ex)
+					{
+						_lasterror = ex.Message; // push error for calling class
+					}
+				}
+			}
 		}
 		#region timer event
 		[System.Diagnostics.DebuggerStepThrough]
