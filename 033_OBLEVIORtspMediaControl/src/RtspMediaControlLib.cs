@@ -226,6 +226,9 @@ namespace OBLEVIO.RtspMediaControl
                 catch (ObjectDisposedException)
                 {
                 }
+                catch (Exception)
+                {
+                }
                 if (worker.CancellationPending)
                 {
                     e.Cancel = true;
@@ -368,10 +371,10 @@ namespace OBLEVIO.RtspMediaControl
         {
             if (m_Graph.m_DatasteadRTSPConfigHelper != null && !this.recording)
             {
-                this.recording = true;
                 // A GUID name means concurrent or repeated clips never overwrite each other.
                 String fileName = getTempFilename() + ".mp4";
                 DsError.ThrowExceptionForHR(m_Graph.m_DatasteadRTSPConfigHelper.Action(RTSPConfigParam.RTSP_Action_RecordToNewFileNow, fileName));
+                this.recording = true;
                 startRecordTimer();
             }
         }
