@@ -73,15 +73,18 @@ namespace OBLEVIO.VideoCaptureLib
 			try
 			{
 				SetupGraph(dev, hControl);
+				_DeviceName = dev.Name;
 				IntPtr pDevice;
 				DsError.ThrowExceptionForHR(m_mediaEvent.GetEventHandle(out pDevice));
 
 				// Create the event the wait thread blocks on
 				m_mre = new ManualResetEvent(false);
+				m_mre.SafeWaitHandle = new Microsoft.Win32.SafeHandles.SafeWaitHandle(pDevice, false);
 
 				// Run the event wait thread
 				Thread t = new Thread(new ThreadStart(EventWait));
 				t.Name = "Media Event Thread";
+				t.IsBackground = true;
 				t.Start();
 
 				// Start the video running
@@ -103,7 +106,12 @@ namespace OBLEVIO.VideoCaptureLib
 			while (true)
 			{
 				// Wait for a signal from the thread
-				m_mre.WaitOne(-1, true);
+				ManualResetEvent mre = m_mre;
+				if (mre == null)
+				{
+					break;
+				}
+				mre.WaitOne(-1, true);
 
 				lock (this)
 				{
