@@ -268,9 +268,12 @@ namespace FuelReport
                     {
                         // Fuel added since the previous full fill, including this one, divided by
                         // the engine hours since then. Example: 20 + 40 over 1010 − 1000 hours
-                        // gives "6.0". A zero hour difference throws DivideByZeroException.
+                        // gives "6.0". A zero hour difference gives no average.
                         decimal hours = (T.HoursOfMotoring) - HoursOfMotoringPrevious;
-                        value = string.Format("{0:0.0} {1}/{2}", (QuantityAvgSum / hours), units, unitl);
+                        if (hours != 0)
+                        {
+                            value = string.Format("{0:0.0} {1}/{2}", (QuantityAvgSum / hours), units, unitl);
+                        }
                     }
 
                     //reset des Durchschnitts
