@@ -586,9 +586,9 @@ namespace TripconConsole
             this.LogentryImages.Clear();
             this.AddedLogentryImages.Clear();
             this.LogentryImageIndex = -1;
-            // A non-null item with no data is set here, so the play button stays enabled after a
+            // No item is set here, so the play button is disabled after a
             // clear.
-            this.MultimediaItem = new TMultimediaItem(null, null);
+            this.MultimediaItem = null;
 
             LastLogWriter = NoValue;
             this.lbl_LastEntryTripDZ.Text = NoValue;
