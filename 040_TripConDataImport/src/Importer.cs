@@ -176,10 +176,13 @@ namespace TripConDataImport {
         }
 
         private bool createTablesAndInsertValues(List<TTable> tables) {
-            bool b = false;
+            bool b = tables.Count > 0;
             foreach (TTable t in tables) {
                 if (createTable(t)) {
-                    b = insertTableContent(t);
+                    b = insertTableContent(t) && b;
+                }
+                else {
+                    b = false;
                 }
             }
             q.Commit();
@@ -256,8 +259,10 @@ namespace TripConDataImport {
             public string strColumnsForInsertValues {
                 get {
                     String s = String.Empty;
+                    int i = 0;
                     foreach (TTablecolumn c in Columns) {
-                        s += ", @" + c.Columnname;
+                        s += ", @p" + i;
+                        i++;
                     }
                     if (!String.IsNullOrEmpty(s)) {
                         s = s.Substring(2);
@@ -301,9 +306,11 @@ namespace TripConDataImport {
                 List<List<DatabaseQuery.TParamDetails>> l = new List<List<DatabaseQuery.TParamDetails>>();
                 foreach (TTableRow r in _Rows) {
                     List<DatabaseQuery.TParamDetails> l2 = new List<DatabaseQuery.TParamDetails>();
+                    int i = 0;
                     foreach (TTablecolumn c in _Columns) {
-                        DatabaseQuery.TParamDetails p = new DatabaseQuery.TParamDetails("@" + c.Columnname, r.getValue(c.Columnname));
+                        DatabaseQuery.TParamDetails p = new DatabaseQuery.TParamDetails("@p" + i, r.getValue(c.Columnname));
                         l2.Add(p);
+                        i++;
                     }
                     l.Add(l2);
                 }
