@@ -104,7 +104,7 @@ namespace OBLEVIO
 			{
 				text = text + "|" + item;
 			}
-			return SetConfig(Sektion, Parameter, text.Substring(1));
+			return SetConfig(Sektion, Parameter, (text.Length > 0) ? text.Substring(1) : text);
 		}
 
 		internal void GetConfig(string Sektion, string Parameter, ref string Value)
