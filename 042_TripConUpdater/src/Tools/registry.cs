@@ -489,7 +489,7 @@ internal class registry
         // Copy values
         foreach (string valueName in sourceKey.GetValueNames())
         {
-            object value = sourceKey.GetValue(valueName);
+            object value = sourceKey.GetValue(valueName, null, Microsoft.Win32.RegistryValueOptions.DoNotExpandEnvironmentNames);
             // The kind is read separately and passed to SetValue so that DWORD, QWORD, binary and
             // multi-string values keep their stored kind instead of one inferred from the CLR
             // type.
