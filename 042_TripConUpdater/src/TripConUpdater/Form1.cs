@@ -175,6 +175,7 @@ namespace TripConUpdater
 						{
 							GetOnlineVersion((AktVersion.Major + 1).ToString());
 						}
+						return;
 					}
 					lbl_Info.Text = TT.GetText(TT.eLabelID.Updater_0009);
 					SetStyle(eProgress.Finish);
@@ -417,6 +418,18 @@ namespace TripConUpdater
 				wc.DownloadDataCompleted -= Handle_DownloadDataCompleted;
 				wc.Dispose();
 				TestOfRunningTripCon();
+			}
+			else
+			{
+				if (e.Error != null && !e.Cancelled)
+				{
+					MessageBox.Show(e.Error.Message);
+				}
+				wc.DownloadProgressChanged -= Handle_DownloadProgressChanged;
+				wc.DownloadDataCompleted -= Handle_DownloadDataCompleted;
+				wc.Dispose();
+				lbl_Info.Text = TT.GetText(TT.eLabelID.Updater_0012);
+				SetStyle(eProgress.Finish);
 			}
 		}
 
