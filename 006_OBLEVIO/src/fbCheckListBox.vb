@@ -98,8 +98,9 @@ Public Class fbCheckListBox
     ''' border and not the items.
     ''' </summary>
     Private Sub Repaint()
-        Dim g As Graphics = Graphics.FromHwnd(Handle)
-        MaleBild(g)
+        Using g As Graphics = Graphics.FromHwnd(Handle)
+            MaleBild(g)
+        End Using
     End Sub
     Private Sub MaleFocusBorder(ByVal g As Graphics, ByVal PenColor As System.Drawing.Color)
         'Alle Komponenten besitzen die Eigenschaft ClientRectangle.
