@@ -183,5 +183,19 @@ namespace OBLEVIO.Tests
                 Assert.Null(view.SelectedLogentry);
             }
         }
+
+        [Fact]
+        public void ClearTakesTheMultimediaItemAndDisablesPlay()
+        {
+            Form form;
+            var view = Show(uc_Console.eConsoleStyle.View, out form);
+            using (form)
+            {
+                view.MultimediaItem = new uc_Console.TMultimediaItem("wav", new MemoryStream(new byte[] { 1, 2, 3 }));
+                Assert.True(view.btn_ViewPlayMultimedia.Enabled);
+                view.Clear();
+                Assert.False(view.btn_ViewPlayMultimedia.Enabled);
+            }
+        }
     }
 }
