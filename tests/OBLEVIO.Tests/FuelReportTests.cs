@@ -82,6 +82,36 @@ namespace OBLEVIO.Tests
             Directory.Delete(temp, true);
         }
 
+        [Fact]
+        public void FuelReportRunsWithTwoFullFillsAtTheSameEngineHours()
+        {
+            string temp = Path.Combine(Path.GetTempPath(), "fuelreport-" + Path.GetRandomFileName());
+            Directory.CreateDirectory(temp);
+            string file = Path.Combine(temp, "TripCon.tcdb");
+            DatabaseConnectorBase db = new DatabaseConnectorBase(file);
+            Assert.True(db.CreateEmptyDatabase(file) && db.createTables() && db.insertDefaults() && db.insertTranslations());
+            db.ExecuteUpdateScripts();
+            db.setLanguage(eAKInstallerLanguage.German);
+            db.Commit();
+            DC_Ship ship = new DC_Ship() { ShipName = "Albatros", Number = "G 1", TypeOfDrive = eAntriebsArt.Segel, Active = eActive.active };
+            Assert.True(db.Ships.Insert(ref ship, true) > 0);
+            // Refuelled twice at 1010 hours without running the engine in between.
+            foreach (var r in new[] { Tuple.Create(40m, true, 1000m, 0), Tuple.Create(60m, true, 1010m, 1), Tuple.Create(5m, true, 1010m, 2) })
+            {
+                DC_Refueling f = new DC_Refueling() { ShipID = ship.ID, TimeOfRefuel = new DateTime(2024, 5, 1, 10, 0, 0, DateTimeKind.Utc).AddDays(r.Item4),
+                                                      Quantity = r.Item1, FullUp = r.Item2, HoursOfMotoring = r.Item3 };
+                Assert.True(db.Refueling.Insert(ref f) > 0);
+            }
+            string units = converter.GetText((eLabelID)10501), unith = converter.GetText((eLabelID)10500);
+            db.CloseConnection();
+
+            string pdf = RunReport("FuelReport.exe", "-VonDZ 20240501000000 -Sender 0 -ShipID " + ship.ID + " -db \"" + file + "\"", temp, "CrewReport_*.pdf");
+            string text = Encoding.GetEncoding("ISO-8859-1").GetString(File.ReadAllBytes(pdf));
+            Assert.Contains(string.Format("{0:0.0} {1}/{2}", 6m, units, unith), text);
+            Assert.Equal(1, CountOf(text, string.Format(" {0}/{1}", units, unith)));
+            Directory.Delete(temp, true);
+        }
+
         private static int CountOf(string text, string part)
         {
             int n = 0;
