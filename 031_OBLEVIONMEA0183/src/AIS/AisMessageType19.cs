@@ -71,7 +71,7 @@ namespace OBLEVIO.NMEA0183.AIS
             this.dimStern = uni.extractUintValue(9);
             this.dimPort = uni.extractUintValue(6);
             this.dimStarboard = uni.extractUintValue(6);
-            this.positionFixType = (eEPFDFixType)uni.extractIntValue(4);
+            this.positionFixType = (eEPFDFixType)uni.extractUintValue(4);
             this.raim = uni.getBoolValue();
             this.dte = uni.getBoolValue();
             this.assigned = uni.extractUintValue(1);

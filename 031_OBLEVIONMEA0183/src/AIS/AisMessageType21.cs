@@ -60,7 +60,7 @@ namespace OBLEVIO.NMEA0183.AIS
             this.dimStern = uni.extractUintValue(9);
             this.dimPort = uni.extractUintValue(6);
             this.dimStarboard = uni.extractUintValue(6);
-            this.positionFixType = (eEPFDFixType)uni.extractIntValue(4);
+            this.positionFixType = (eEPFDFixType)uni.extractUintValue(4);
 
             this.second = uni.extractUintValue(6);
             this.offPosInd = uni.extractUintValue(1);

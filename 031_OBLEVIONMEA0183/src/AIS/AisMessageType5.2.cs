@@ -64,7 +64,7 @@ namespace OBLEVIO.NMEA0183.AIS
             this.dimensionToPort = uni.extractUintValue(6);
             this.dimensionToStarboard = uni.extractUintValue(6);
 
-            this.positionFixType = (eEPFDFixType)uni.extractIntValue(4);
+            this.positionFixType = (eEPFDFixType)uni.extractUintValue(4);
             this.eta_month = uni.extractUintValue(4);
             this.eta_day = uni.extractUintValue(5);
             this.eta_hour = uni.extractUintValue(5);
