@@ -258,6 +258,8 @@ public class NMEA0183Tests : IClassFixture<NmeaThreadFixture>
 		yield return Row(new[] { "!AIVDM,1,1,,A,339>Jhh01sPh4;0O;nH3Q2lt0000,0*04" }, 211000003, d => F(d.GetType().Name, ((AisMessageType1)d).Longitude), "AisMessageType3 630");
 		yield return Row(new[] { "!AIVDM,1,1,,A,402<HHAvQPdN0Ph4;0O;nH100000,0*54" }, 2300001, d => { var m = (AisMessageType4)d; return F(m.Year, m.Month, m.Day, m.Hour, m.Minute, m.Latitude); }, "2024 6 1 12 30 3270");
 		yield return Row(new[] { "!AIVDM,2,1,3,A,539>Ji@29E44@77;?@0dtLLF380000000000,0*53", "!AIVDM,2,2,3,A,000T1@5225Q8?6@@DR5Dp<@000000000000,2*09" }, 211000005, d => { var m = (AisMessageType5)d; return F(m.IMO, m.CallSign, m.VesselName, m.Shiptype, m.ETA_Month, m.ETA_Day, m.Draught, m.Destination); }, "9000001 DA1234 KOGGE 2 Sailing 6 2 2.5 AARHUS 1");
+		// Part 1 of an earlier message with the same id was lost; its part 2 must not join the next message.
+		yield return Row(new[] { "!AIVDM,2,2,8,A,000T1@5225Q8?6BjAC00000000000000000,2*73", "!AIVDM,2,1,8,A,539>JiP29E44@77;?@0dtLLF380000000000,0*48", "!AIVDM,2,2,8,A,000T1@5225Q8?6@@DR5Dp<@000000000000,2*02" }, 211000006, d => { var m = (AisMessageType5)d; return F(m.VesselName, m.Destination); }, "KOGGE 2 AARHUS 1");
 		yield return Row(new[] { "!AIVDM,1,1,,A,91anqjA;1T0h4;0O;nH722P00000,0*47" }, 111000009, d => { var m = (AisMessageType9)d; return F(m.Altitude, m.Speed, m.Course, m.Latitude); }, "300 100 180 3270");
 		yield return Row(new[] { "!AIVDM,1,1,,A,B39>JlP0=h<12h7juV2`kwb00000,0*76" }, 211000018, d => { var m = (AisMessageType18)d; return F(m.Speed, m.Course, m.Longitude); }, "5.5 270 630");
 		yield return Row(new[] { "!AIVDM,1,1,,A,C39>Jlh0:0<12h7juV0L8FRP6H2VW040000000000000BPD2PPRP,0*13" }, 211000019, d => { var m = (AisMessageType19)d; return F(m.Speed, m.Course, m.VesselName, m.Shiptype); }, "4 45 CLASS B Pleasure_craft");
@@ -389,6 +391,17 @@ public class NMEA0183Tests : IClassFixture<NmeaThreadFixture>
 		var rmc = new TRMC(Geolocation.createRMC(geo));
 		Assert.Equal(eNMEADataType.RMC, NMEAListenerThread.getNMEADataType(rmc.getRawdata()));
 		Assert.Equal("True 3270 -615 5", F(rmc.isValid(), rmc.Position.Value.getLatitude(), rmc.Position.Value.getLongitude(), rmc.SoG));
+	}
+
+	[Fact]
+	public void DecodedAisReportsEncodeBack()
+	{
+		string payload3 = "339>Jhh01sPh4;0O;nH3Q2lt0000";
+		Assert.Equal(payload3, new AIVDM(AIVDM.Create(payload3)).getAisMessage().ToString());
+
+		var m5 = (AisMessageType5)new AIVDM(AIVDM.Create("539>Jih29E44@77;?@0dtLLF380000000000000T1@5225Q8?5h@DR5Dp<@000000000000")).getAisMessage();
+		var again = (AisMessageType5)new AIVDM(AIVDM.Create(m5.ToString())).getAisMessage();
+		Assert.Equal("2.3 2.3", F(m5.Draught, again.Draught));
 	}
 
 	[Fact]
