@@ -49,5 +49,38 @@ namespace OBLEVIO.Tests
                 Assert.Null(rtsp.getImageRescaled(null));
             }
         }
+
+        /// <summary>
+        /// A log subscriber that fails once on the watchdog's thread: the watchdog goes on asking for frames, and
+        /// disconnect returns.
+        /// </summary>
+        [Fact]
+        public void WatchdogOutlivesAFailingLogSubscriberAndDisconnects()
+        {
+            using (var form = new Form())
+            {
+                var rtsp = new RtspMediaControlLib();
+                form.Controls.Add(rtsp);
+                form.Show();
+                bool failed = false;
+                int snapshots = 0;
+                rtsp.OnSnapshotCreated += (s, e) => snapshots++;
+                rtsp.OnError += (s, e) =>
+                {
+                    if (!failed && rtsp.InvokeRequired)
+                    {
+                        failed = true;
+                        throw new System.IO.IOException("log file is full");
+                    }
+                };
+
+                rtsp.connect(form.Handle, "rtsp://127.0.0.1:554/screenmirror/", "MFD");
+                PumpUntil(() => failed);
+                int seen = snapshots;
+                PumpUntil(() => snapshots > seen + 2);
+
+                rtsp.disconnect();
+            }
+        }
     }
 }
