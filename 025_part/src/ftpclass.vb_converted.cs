@@ -186,6 +186,10 @@ public class FTP
 		{
 			throw new FtpException("Fehler beim upload der Datei " + FtpWebRequest.RequestUri.OriginalString, ex);
 		}
+		finally
+		{
+			Fileread.Close();
+		}
 		return Length;
 	}
 
