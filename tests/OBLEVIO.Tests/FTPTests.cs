@@ -92,5 +92,20 @@ namespace OBLEVIO.Tests
             Assert.Throws<FileNotFoundException>(() => FTP.Delete(url + "/logs/c.tcx", "tripcon", "secret", false));
             Assert.Equal(new[] { "b.tcx" }, Directory.GetFiles(Path.Combine(dir, "root", "logs")).Select(Path.GetFileName));
         }
+
+        [Fact]
+        public void FailedTransfersLeaveTheLocalFileFree()
+        {
+            string local = Path.Combine(dir, "log.tcx"), back = Path.Combine(dir, "back.tcx");
+            File.WriteAllText(local, "log");
+
+            // The remote file is missing: the target is written anew at once.
+            Assert.Throws<FTP.FtpException>(() => FTP.Download(url + "/missing.tcx", back, "tripcon", "secret", false));
+            File.WriteAllText(back, "kept");
+            // The server rejects the login: the source is written at once.
+            Assert.Throws<FTP.FtpException>(() => FTP.Upload(local, url + "/a.tcx", "tripcon", "wrong", false));
+            File.AppendAllText(local, " more");
+            Assert.Equal("log more", File.ReadAllText(local));
+        }
     }
 }
