@@ -521,6 +521,27 @@ namespace OBLEVIO.Tests
         }
 
         [Fact]
+        public void ReportWindTextAveragesDirectionsOnTheCircle()
+        {
+            DatabaseConnectorReportBase report = new DatabaseConnectorReportBase(fx.File);
+            try
+            {
+                string speed = string.Format("{0:#,##0.#} {1} ", 12.0, converter.GetText(eLabelID.Unit_WindSpeed_kn));
+                Func<int[], string> wind = directions => report.getFormattedWind(directions.Select(d => new DC_VWind() { Direction = d, Speed = 12 }).ToList(), eLabelID.Unit_WindSpeed_kn);
+
+                // Just west and just east of north average to north.
+                Assert.Equal(speed + converter.GetText(eLabelID.Direction_N), wind(new[] { 350, 10 }));
+                // One degree apart is no range.
+                Assert.Equal(speed + converter.GetText(eLabelID.Direction_N), wind(new[] { 10, 11 }));
+                Assert.Equal(speed + converter.GetText(eLabelID.Direction_NNE), wind(new[] { 12 }));
+            }
+            finally
+            {
+                report.CloseConnection();
+            }
+        }
+
+        [Fact]
         public void CleanupRemovesDeletedTripsWithTheirEntries()
         {
             DateTime from = new DateTime(2024, 5, 1, 8, 0, 0, DateTimeKind.Utc);
