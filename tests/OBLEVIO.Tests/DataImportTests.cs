@@ -54,5 +54,68 @@ namespace OBLEVIO.Tests
                 Directory.Delete(folder, true);
             }
         }
+
+        private static TripConTable table(string name, params TripConTableColumn[][] rows)
+        {
+            TripConTable t = new TripConTable(name) { Rowcount = rows.Length };
+            foreach (TripConTableColumn[] columns in rows)
+            {
+                TripConTableRow row = new TripConTableRow();
+                foreach (TripConTableColumn c in columns)
+                {
+                    row.addColumn(c);
+                }
+                t.addRow(row);
+            }
+            return t;
+        }
+
+        private static bool import(Importer importer, params TripConTable[] tables)
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "tcimport-" + Path.GetRandomFileName());
+            Directory.CreateDirectory(folder);
+            try
+            {
+                TripConDataExport export = new TripConDataExport();
+                foreach (TripConTable t in tables)
+                {
+                    export.addTable(t);
+                }
+                TripConDataSerializer.SerializeTripConDatabase(export, out byte[] xml, out byte[] gz);
+                File.WriteAllBytes(Path.Combine(folder, "TripConData.xml.gz"), gz);
+                return importer.import(folder);
+            }
+            finally
+            {
+                Directory.Delete(folder, true);
+            }
+        }
+
+        [Fact]
+        public void ColumnNamesAreNoParameterNamesAndEveryTableCounts()
+        {
+            // A column name with a space is filled like any other.
+            Importer importer = new Importer();
+            Assert.True(import(importer, table("Notes", new[] { column("ID", "INTEGER", "1"), column("Home Port", "TEXT", Convert.ToBase64String(Encoding.UTF8.GetBytes("Kiel"))) })));
+            DBAccess.SQLite.DatabaseQuery q = new DBAccess.SQLite.DatabaseQuery("Data Source=" + importer.getDatabaseFilename() + ";Version=3");
+            try
+            {
+                DBAccess.SQLite.OBLEVIODatabaseReader r = q.getReader("SELECT [Home Port] FROM Notes");
+                Assert.True(r.getNext());
+                Assert.Equal("Kiel", r.Field("Home Port").AsString);
+            }
+            finally
+            {
+                q.CloseConnection();
+                File.Delete(importer.getDatabaseFilename());
+            }
+
+            // Two wind rows of one log entry break the unique index of VTrueWind; the table after it is filled.
+            importer = new Importer();
+            Assert.False(import(importer,
+                table("VTrueWind", new[] { column("ID", "INTEGER", "1"), column("LogID", "INTEGER", "5") }, new[] { column("ID", "INTEGER", "2"), column("LogID", "INTEGER", "5") }),
+                table("S012_Camera", new[] { column("ID", "INTEGER", "1"), column("Name", "TEXT", Convert.ToBase64String(Encoding.UTF8.GetBytes("Bug"))) })));
+            File.Delete(importer.getDatabaseFilename());
+        }
     }
 }
