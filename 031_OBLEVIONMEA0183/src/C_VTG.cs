@@ -10,9 +10,11 @@ namespace OBLEVIO.NMEA0183
         public List<TTimeValue<int>> _GroundCourse = new List<TTimeValue<int>>();
         private List<TTimeValue<int>> _MagneticCourse = new List<TTimeValue<int>>();
         private List<TTimeValue<double>> _GroundSpeed = new List<TTimeValue<double>>();
+        private object lockObj = new object();
 
         public void add(TVTG VTG)
         {
+            lock (lockObj)
             if (VTG != null)
             {
                 // Both courses are stored only when the sentence also has a speed, so they stay in
@@ -72,6 +74,7 @@ namespace OBLEVIO.NMEA0183
         /// </summary>
         public void ClearGroundCourse()
         {
+            lock (lockObj)
             if (_GroundCourse.Count > 0)
             {
                 TTimeValue<int> lst = _GroundCourse[_GroundCourse.Count - 1];
