@@ -200,10 +200,11 @@ public class NMEA0183Tests : IClassFixture<NmeaThreadFixture>
 		yield return Row("IIMWV,045,R,10.0,M,A", eNMEADataType.MWV, d => F(((TMWV)d).WindCourseRelativ, ((TMWV)d).WindSpeedRelativ, ((TMWV)d).WindSpeedTrue), "45 19.438 ");
 		yield return Row("IIMWV,270,T,15.0,N,V", eNMEADataType.MWV, d => F(((TMWV)d).WindCourseTrue, ((TMWV)d).WindSpeedTrue), " ");
 		yield return Row("IIVWR,030,L,10.0,N,5.1,M,18.5,K", eNMEADataType.VWR, d => F(((TVWR)d).WindCourseRelativ, ((TVWR)d).WindSpeedRelativ), "330 9.989");
+		yield return Row("IIVWR,030,R,10.0,N,,M,,K", eNMEADataType.VWR, d => F(((TVWR)d).WindCourseRelativ, ((TVWR)d).WindSpeedRelativ), "30 10");
 		yield return Row("IIMTA,21.5,C", eNMEADataType.MTA, d => F(((TMTA)d).Lufttemperatur), "21.5");
 		yield return Row("IIMMB,29.9,I,1.0130,B", eNMEADataType.MMB, d => F(((TMMB)d).Luftdruck), "1013");
-		yield return Row("SDDBK,12.3,f,3.7,M,2.0,F", eNMEADataType.DBK, d => F(((TDBK)d).DepthKeel), "3");
-		yield return Row("SDDBS,12.3,f,,M,2.0,F", eNMEADataType.DBS, d => F(((TDBS)d).DepthSurface), "3.658");
+		yield return Row("SDDBK,12.3,f,3.7,M,2.0,F", eNMEADataType.DBK, d => F(((TDBK)d).DepthKeel), "3.7");
+		yield return Row("SDDBS,12.3,f,,M,2.0,F", eNMEADataType.DBS, d => F(((TDBS)d).DepthSurface), "3.749");
 		yield return Row("SDDBT,12.3,f,3.75,M,2.0,F", eNMEADataType.DBT, d => F(((TDBT)d).DepthTransducer), "3.75");
 		yield return Row("SDDPT,3.6,0.5", eNMEADataType.DPT, d => F(((TDPT)d).DepthTransducerMeter, ((TDPT)d).OffsetMeter), "3.6 0.5");
 		yield return Row("IIMDA,29.9,I,1.013,B,18.5,C,14.2,C", eNMEADataType.MDA, d => F(((TMDA)d).Luftdruck, ((TMDA)d).Lufttemperatur, ((TMDA)d).Wassertemperatur), "1013 18.5 14.2");
@@ -373,7 +374,7 @@ public class NMEA0183Tests : IClassFixture<NmeaThreadFixture>
 	{
 		Assert.Equal(Nmea("PINCON,S"), TPINCON.CreateStartConnection());
 		Assert.Equal(Nmea("PINCON,E"), TPINCON.CreateEndConnection());
-		Assert.Equal(Nmea("PINMIS,211000001,F").TrimEnd(), TPINMIS.Create("211000001", 'F'));
+		Assert.Equal(Nmea("PINMIS,211000001,F"), TPINMIS.Create("211000001", 'F'));
 		Assert.Equal(Nmea("PINMID,211000001,M1,aGk=").Trim(), TPINMID.Create("211000001", "M1", "hi").Trim());
 
 		string payload5 = new AisMessageType5(211000055, "DFGH", "NORDWIND", "HELGOLAND").ToString();
