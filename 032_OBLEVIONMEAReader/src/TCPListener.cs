@@ -96,7 +96,23 @@ namespace OBLEVIO.NMEAReader
 				buff = new byte[256];
 				sock.BeginReceive(buff, 0, 256, SocketFlags.None, OnReceive, sock);
 			}
-			catch (Exception) { ; }
+			catch (Exception e)
+			{
+				_lasterror = e.Message; // push error for calling class
+				Socket sock = ar.AsyncState as Socket;
+				if (!disposing && sock != null && sock == Sock)
+				{
+					try
+					{
+						buff = new byte[256];
+						sock.BeginReceive(buff, 0, 256, SocketFlags.None, OnReceive, sock);
+					}
+					catch (Exception ex)
+					{
+						_lasterror = ex.Message; // push error for calling class
+					}
+				}
+			}
 		}
 
 		private void HandleTimerElapsed(object obj)
