@@ -40,6 +40,37 @@ namespace OBLEVIO.Tests
         }
 
         [Fact]
+        public void ListenersGoOnListeningAfterASubscriberFails()
+        {
+            byte[] b = Encoding.ASCII.GetBytes(Rmc);
+            int port = 42000 + new Random().Next(1000);
+            var server = new TcpListener(IPAddress.Loopback, 0);
+            server.Start();
+            using (var udp = new UDPListener(port, "NMEA UDP"))
+            using (var tcp = new TCPListener(IPAddress.Loopback, ((IPEndPoint)server.LocalEndpoint).Port, "NMEA TCP"))
+            using (var udpPeer = new UdpClient())
+            {
+                Assert.True(udp.Open());
+                Assert.True(tcp.Open());
+                using (TcpClient tcpPeer = server.AcceptTcpClient())
+                {
+                    var cases = new (INMEAReader reader, Action send)[] { (udp, () => udpPeer.Send(b, b.Length, "127.0.0.1", port)), (tcp, () => tcpPeer.GetStream().Write(b, 0, b.Length)) };
+                    foreach (var c in cases)
+                    {
+                        // the first data makes the subscriber throw; what comes next still arrives
+                        var got = new BlockingCollection<byte[]>();
+                        bool failed = false;
+                        c.reader.OnDataArrival += (s, d) => { if (!failed) { failed = true; throw new InvalidOperationException("subscriber failed"); } got.Add(d); };
+                        c.send();
+                        Assert.True(SpinWait.SpinUntil(() => failed, 5000));
+                        Assert.Equal(Rmc, Collect(c.reader, c.send, got));
+                    }
+                }
+            }
+            server.Stop();
+        }
+
+        [Fact]
         public void TcpListenerReceivesSentencesAndStopsWhenThePeerCloses()
         {
             var server = new TcpListener(IPAddress.Loopback, 0);
