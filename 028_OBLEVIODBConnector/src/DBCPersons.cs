@@ -48,6 +48,9 @@ namespace OBLEVIO.DBConnector
             StringBuilder sSQLCommand = new StringBuilder();
             try
             {
+                // A failure undoes the writes from this savepoint on, and keeps what the caller
+                // left pending before.
+                q.ExecuteUsingTransaction("SAVEPOINT PersonInsert");
                 string s_birthday = "";
                 // Birthdays in 1900 or earlier, including the default DateTime value, are stored
                 // as an empty string rather than a date.
@@ -87,6 +90,7 @@ namespace OBLEVIO.DBConnector
                         UpdateFoto(obj.ID, obj.Foto, false);
                     }
                 }
+                q.ExecuteUsingTransaction("RELEASE PersonInsert");
                 // When commit is false, the person row, children and photo are all left for the
                 // caller to commit together.
                 if (commit)
@@ -97,6 +101,11 @@ namespace OBLEVIO.DBConnector
             }
             catch (Exception ex)
             {
+                // A failed commit has already undone the whole transaction.
+                if (q.DbCommand != null)
+                {
+                    try { q.ExecuteUsingTransaction("ROLLBACK TO PersonInsert; RELEASE PersonInsert"); } catch (Exception) { }
+                }
                 Console.WriteLine("Insert");
                 Console.WriteLine(ex.Message);
                 Console.WriteLine(sSQLCommand.ToString());
@@ -115,6 +124,7 @@ namespace OBLEVIO.DBConnector
             StringBuilder sSQLCommand = new StringBuilder();
             try
             {
+                q.ExecuteUsingTransaction("SAVEPOINT PersonUpdate");
                 string s_birthday = "";
                 if (obj.Birthday.Year > 1900)
                 {
@@ -150,6 +160,7 @@ namespace OBLEVIO.DBConnector
                         UpdateFoto(obj.ID, obj.Foto, false);
                     }
                 }
+                q.ExecuteUsingTransaction("RELEASE PersonUpdate");
                 if (commit)
                 {
                     q.Commit();
@@ -158,6 +169,10 @@ namespace OBLEVIO.DBConnector
             }
             catch (Exception ex)
             {
+                if (q.DbCommand != null)
+                {
+                    try { q.ExecuteUsingTransaction("ROLLBACK TO PersonUpdate; RELEASE PersonUpdate"); } catch (Exception) { }
+                }
                 Console.WriteLine("Update");
                 Console.WriteLine(ex.Message);
                 Console.WriteLine(sSQLCommand.ToString());
