@@ -2504,7 +2504,7 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
             OR Active = 0
         );
 
-    UPDATE B100_Log SET Parent = NULL WHERE Parent IS NOT NULL;
+    UPDATE B100_Log SET Parent = NULL WHERE Parent IN (SELECT ID FROM B100_Log WHERE Trip IN (SELECT ID FROM B105_Trips WHERE Active = 0) OR Active = 0);
 
     DELETE FROM B104_BinDat
     WHERE LogID IN 
@@ -2570,9 +2570,8 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
     
     DELETE FROM B109_Weather
     WHERE ((strftime('%s', (SELECT MIN(FromDZ) FROM B105_Trips)) - strftime('%s', ReportDZ))) / 3600 > 12;";
-            // The Parent reset in the batch clears every log parent link, not only those of
-            // deleted rows. This lets log entries be removed without being blocked by references
-            // between them.
+            // The Parent reset in the batch clears only the links to log entries that are
+            // deleted, so no kept entry points to a removed one.
             try
             {
                 onBeforeSqlExec(sql);
