@@ -38,5 +38,42 @@ namespace OBLEVIO.Tests
             }
             File.Delete(file);
         }
+
+        [Fact]
+        public void FailedCommitIsPassedOnAndTheNextTransactionStartsAfresh()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "dbaccess-" + Path.GetRandomFileName() + ".tcdb");
+            Assert.True(SQLite.CreateDatabase(file));
+            string conn = string.Format("Data Source='{0}';", file);
+            string err = string.Empty;
+            using (DatabaseQuery q = new SQLite(conn, ref err).DBQuery())
+            {
+                q.ExecuteAndCommit("CREATE TABLE T (ID INTEGER PRIMARY KEY AUTOINCREMENT, Name TEXT)");
+                q.ExecuteAndCommit("INSERT INTO T (Name) VALUES ('Anna'); INSERT INTO T (Name) VALUES ('Bert')");
+                q.ExecuteUsingTransaction("INSERT INTO T (Name) VALUES ('Carl')");
+                // Another program is reading the database, so the commit finds it locked.
+                using (System.Data.SQLite.SQLiteConnection other = new System.Data.SQLite.SQLiteConnection(conn))
+                {
+                    other.Open();
+                    using (System.Data.SQLite.SQLiteCommand read = new System.Data.SQLite.SQLiteCommand("SELECT Name FROM T", other))
+                    using (System.Data.SQLite.SQLiteDataReader reader = read.ExecuteReader())
+                    {
+                        Assert.True(reader.Read());
+                        Assert.Throws<System.Data.SQLite.SQLiteException>(() => q.Commit());
+                    }
+                }
+                q.ExecuteUsingTransaction("INSERT INTO T (Name) VALUES ('Dora')");
+                q.Commit();
+
+                OBLEVIODatabaseReader r = q.getReader("SELECT Name FROM T ORDER BY ID");
+                List<string> names = new List<string>();
+                while (r.getNext())
+                {
+                    names.Add(r.Field("Name").AsString);
+                }
+                Assert.Equal(new[] { "Anna", "Bert", "Dora" }, names);
+            }
+            File.Delete(file);
+        }
     }
 }
