@@ -153,6 +153,32 @@ namespace OBLEVIO.Tests
         }
     
         [Fact]
+        public void FailedTripInsertLeavesNoTripAndKeepsTheWritesPendingBefore()
+        {
+            DateTime from = new DateTime(2024, 4, 1, 8, 0, 0, DateTimeKind.Utc);
+            DC_Ship ship = NewShip("F-1");
+            DV_Trip ended = NewTrip(ship, from);
+            // The end volume of the trip just concluded is still pending when the next trip starts.
+            int tank = db.Reservoir.GetListeReservoirByShip(ship.ID)[0].ID;
+            db.Reservoir.UpdateVolEnd(tank, ended.ID, 150);
+            int lastSkipper = db.Config.GetConfig(TConfig.LastSkipper).I;
+
+            // An engine-hours reading without its engine: the trip row is written, then a follow-up write throws.
+            DC_Person skipper = new DC_Person() { LastName = "Lund", FirstName = "Ole" };
+            db.Persons.Insert(ref skipper, false, false);
+            DV_Trip trip = new DV_Trip() { FromLocation = "Kiel", FromDZ = from.AddDays(1), ToLocation = "Kiel", ToDZ = from.AddDays(1), Ship = ship, Skipper = skipper,
+                Territory = Value(TParameter.Seerevier), Status = eStatus.Manuell };
+            trip.HoursOfMotoring.Add(new DC_HoursOfMotoring() { HoursOfMotoring = 120, CreateDZ = trip.FromDZ });
+            Assert.Equal(-1, db.Trips.Insert(ref trip, false));
+            db.Commit();
+
+            Assert.Equal(0, db.Trips.GetTrip(trip.ID).ID);
+            Assert.Equal(lastSkipper, db.Config.GetConfig(TConfig.LastSkipper).I);
+            Assert.Equal(150, db.Reservoir.GetVolEnd(tank, ended.ID));
+            Assert.Equal("Lund", db.Persons.GetPerson(skipper.ID).LastName);
+        }
+
+        [Fact]
         public void LogEntryIsWrittenReadListedEditedAndDeleted()
         {
             DateTime from = new DateTime(2024, 7, 1, 8, 0, 0, DateTimeKind.Utc);
@@ -340,6 +366,39 @@ namespace OBLEVIO.Tests
             db.Weather.Delete(text.ID);
             db.Commit();
             Assert.DoesNotContain(db.Weather.GetListeWeather(), w => w.ID == text.ID);
+        }
+
+        [Fact]
+        public void WeatherFileIsStoredOnceWhenItsReportTimeIsNotItsCreationTime()
+        {
+            DateTime created = new DateTime(2024, 10, 2, 9, 30, 0, DateTimeKind.Utc);
+            DC_Weather report = new DC_Weather() { ValueType = eWeatherValueType.txt, ValueTxt = "NW 6", Filename = "seewetter.txt", ReportDZ = created.AddHours(-3), CreateDZ = created };
+            Assert.True(db.Weather.Insert(ref report, true) > 0);
+            Assert.Equal(-2, db.Weather.Insert(ref report, true));
+        }
+
+        [Fact]
+        public void EmptyDatabaseIsMadeInTheFileItIsCreatedFor()
+        {
+            string other = Path.Combine(Path.GetTempPath(), "tripcon-" + Path.GetRandomFileName() + ".tcdb");
+            string file = Path.Combine(Path.GetTempPath(), "tripcon-" + Path.GetRandomFileName() + ".tcdb");
+            DatabaseConnectorBase connector = new DatabaseConnectorBase(other);
+            try
+            {
+                Assert.True(connector.CreateEmptyDatabase(file) && connector.createTables());
+                connector.Commit();
+                connector.CloseConnection();
+                string err = string.Empty;
+                using (DBAccess.SQLite.DatabaseQuery q = new DBAccess.SQLite(string.Format("Data Source='{0}';", file), ref err).DBQuery())
+                {
+                    Assert.True(q.getReader("SELECT ID FROM AisNavStatus").hasRows());
+                }
+            }
+            finally
+            {
+                File.Delete(other);
+                File.Delete(file);
+            }
         }
 
         [Fact]
