@@ -95,7 +95,7 @@ class MakeResources
             foreach (Match m in Regex.Matches(text, @"resources\.GetString\(""([^""]+)""\)"))
                 res[m.Groups[1].Value] = string.Empty;
         }
-        // The ActiveX state frmMain.4 loads for its MxPEG control.
+        // The ActiveX state frmMain.InitFormAndMenus loads for its MxPEG control.
         perClass["frmMain"]["ax_MxPEG.OcxState"] = new AxHost.State(new MemoryStream(new byte[0]), 1, false, null);
 
         foreach (var kv in perClass)
