@@ -74,12 +74,12 @@ namespace OBLEVIO.VideoCaptureLib
 			{
 				SetupGraph(dev, hControl);
 				_DeviceName = dev.Name;
-				IntPtr pDevice;
-				DsError.ThrowExceptionForHR(m_mediaEvent.GetEventHandle(out pDevice));
+				IntPtr hMediaEvent;
+				DsError.ThrowExceptionForHR(m_mediaEvent.GetEventHandle(out hMediaEvent));
 
 				// Create the event the wait thread blocks on
 				m_mre = new ManualResetEvent(false);
-				m_mre.SafeWaitHandle = new Microsoft.Win32.SafeHandles.SafeWaitHandle(pDevice, false);
+				m_mre.SafeWaitHandle = new Microsoft.Win32.SafeHandles.SafeWaitHandle(hMediaEvent, false);
 
 				// Run the event wait thread
 				Thread t = new Thread(new ThreadStart(EventWait));
