@@ -21,7 +21,7 @@ namespace OBLEVIO.Tests
                     new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Anna"), new DatabaseQuery.TParamDetails("@f", 1.5) });
                 int id2 = q.ExecuteIdentityUsingTransaction("INSERT INTO T (Name, F) VALUES (@n, @f)",
                     new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@n", "Bert"), new DatabaseQuery.TParamDetails("@f", 2.5) });
-                // One transaction's command keeps every parameter added so far: a new set binds its own values.
+                // Each statement of one transaction binds its own set of parameters.
                 q.ExecuteUsingTransaction("UPDATE T SET F = @x WHERE Name = @who",
                     new List<DatabaseQuery.TParamDetails> { new DatabaseQuery.TParamDetails("@x", 3.5), new DatabaseQuery.TParamDetails("@who", "Anna") });
                 q.Commit();
