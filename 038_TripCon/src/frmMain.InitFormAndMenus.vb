@@ -694,7 +694,7 @@ Partial Public Class frmMain
             ' value the arithmetic keeps Nothing, and the choice still applies and is saved.
             Dim Tiefe As System.Nullable(Of Double) = clive.ILWassertiefe.Value
             ' Draught and transducer depth are metres; the console shows the chosen unit.
-            Dim df As Double = If(m_Tools.UnitWaterDepth = eLabelID.fathom, m_Tools.MToFaden, If(m_Tools.UnitWaterDepth = eLabelID.feet, m_Tools.MToFt, 1.0))
+            Dim df As Double = m_Tools.MToUnitWaterDepth()
                 Select Case LabelID
                     Case eLabelID.Depth_Keel
                         If it_WTSurface.Checked Then

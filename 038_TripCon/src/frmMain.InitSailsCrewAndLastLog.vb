@@ -628,7 +628,7 @@ Partial Public Class frmMain
                 Dim dbs As DC_VWaterDepth = oLogEntry.DepthBelowSurface
                 If dbs IsNot Nothing Then
                     ' Stored depths are metres; the console shows the chosen unit.
-                    Dim df As Double = If(m_Tools.UnitWaterDepth = eLabelID.fathom, m_Tools.MToFaden, If(m_Tools.UnitWaterDepth = eLabelID.feet, m_Tools.MToFt, 1.0))
+                    Dim df As Double = m_Tools.MToUnitWaterDepth()
                     If it_WTKeel.CheckState = CheckState.Checked Then
                         ' Depth below keel is the surface depth minus Draft_Max, so 12.5 m with a
                         ' 1.8 m draft shows 10.7. The transducer case subtracts TransInstDepth in

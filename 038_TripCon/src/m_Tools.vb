@@ -973,6 +973,13 @@ Partial Public Module m_Tools
             db.DK_Config.setUnitWassertiefe(value)
         End Set
     End Property
+    ''' <summary>
+    ''' The factor from metres to the chosen water depth unit: fathoms, feet, or 1 for metres.
+    ''' </summary>
+    Friend Function MToUnitWaterDepth() As Double
+        Dim unit As eLabelID = UnitWaterDepth
+        Return If(unit = eLabelID.fathom, MToFaden, If(unit = eLabelID.feet, MToFt, 1.0))
+    End Function
     Friend Property UnitWindspeed As eLabelID
         Get
             Return db.DK_Config.getUnitWindspeed
