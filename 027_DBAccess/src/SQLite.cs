@@ -352,6 +352,18 @@ namespace DBAccess
             }
 
             /// <summary>
+            /// Undoes the writes since SAVEPOINT name and ends the savepoint; the writes before it
+            /// stay pending. After a failed commit no transaction is left, so nothing is undone.
+            /// </summary>
+            public void RollbackTo(string name)
+            {
+                if (_Command != null)
+                {
+                    try { ExecuteUsingTransaction("ROLLBACK TO " + name + "; RELEASE " + name); } catch (Exception) { }
+                }
+            }
+
+            /// <summary>
             /// Destroy current connection.
             /// </summary>
             public void CloseConnection()

@@ -101,11 +101,7 @@ namespace OBLEVIO.DBConnector
             }
             catch (Exception ex)
             {
-                // A failed commit has already undone the whole transaction.
-                if (q.DbCommand != null)
-                {
-                    try { q.ExecuteUsingTransaction("ROLLBACK TO PersonInsert; RELEASE PersonInsert"); } catch (Exception) { }
-                }
+                q.RollbackTo("PersonInsert");
                 Console.WriteLine("Insert");
                 Console.WriteLine(ex.Message);
                 Console.WriteLine(sSQLCommand.ToString());
@@ -169,10 +165,7 @@ namespace OBLEVIO.DBConnector
             }
             catch (Exception ex)
             {
-                if (q.DbCommand != null)
-                {
-                    try { q.ExecuteUsingTransaction("ROLLBACK TO PersonUpdate; RELEASE PersonUpdate"); } catch (Exception) { }
-                }
+                q.RollbackTo("PersonUpdate");
                 Console.WriteLine("Update");
                 Console.WriteLine(ex.Message);
                 Console.WriteLine(sSQLCommand.ToString());

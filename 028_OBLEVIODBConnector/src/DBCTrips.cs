@@ -97,11 +97,7 @@ namespace OBLEVIO.DBConnector
       }
       catch (Exception ex)
       {
-        // A failed commit has already undone the whole transaction.
-        if (Qry.DbCommand != null)
-        {
-          try { Qry.ExecuteUsingTransaction("ROLLBACK TO TripInsert; RELEASE TripInsert"); } catch (Exception) { }
-        }
+        Qry.RollbackTo("TripInsert");
         Console.WriteLine("Insert");
         Console.WriteLine(ex.Message);
         Console.WriteLine(sl.ToString());
