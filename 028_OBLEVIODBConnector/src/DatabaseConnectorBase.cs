@@ -567,9 +567,10 @@ DELETE FROM S004_Parameters WHERE PName = 'Kielart';
             // object made; for the same path the query, shared by the table connectors, is kept.
             filename = fn_Database;
             CloseConnection();
-            if (connectionString != String.Format("Data Source='{0}';", fn_Database))
+            string newConnectionString = String.Format("Data Source='{0}';", fn_Database);
+            if (connectionString != newConnectionString)
             {
-                connectionString = String.Format("Data Source='{0}';", fn_Database);
+                connectionString = newConnectionString;
                 _query = null;
             }
             return DBAccess.SQLite.CreateDatabase(fn_Database);
