@@ -86,11 +86,13 @@ Partial Public Class ButtonDropDown
         'Get the mouse co-ordinates
         If DDRect.Contains(e.X, e.Y) And ContextMenuStrip IsNot Nothing Then
             DListActive = True
+            NormalActive = False
             Highlighted = True
             Invalidate(DDRect)
 
         Else
             NormalActive = True
+            DListActive = False
             Highlighted = True
             Invalidate(BtnRect)
         End If
@@ -123,13 +125,29 @@ Partial Public Class ButtonDropDown
 
     Friend Sub DoShowPopUp()
         If ContextMenuStrip IsNot Nothing Then
+            StopListener()
             ' The listener starts before the menu is shown, so the first outside click already
             ' closes it.
             MListener = New PopUpListener(Me)
             MListener.StartFilter()
+            RemoveHandler ContextMenuStrip.Closed, AddressOf DropDownClosed
+            AddHandler ContextMenuStrip.Closed, AddressOf DropDownClosed
             ' The menu opens at the bottom-left corner of the control.
             ContextMenuStrip.Show(Me, New Point(0, Height))
         End If
+    End Sub
+
+    Private Sub StopListener()
+        If MListener IsNot Nothing Then
+            Application.RemoveMessageFilter(MListener)
+            WinApi.ShowCaret(IntPtr.Zero)
+            MListener = Nothing
+        End If
+    End Sub
+
+    Private Sub DropDownClosed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
+        RemoveHandler DirectCast(sender, ToolStripDropDown).Closed, AddressOf DropDownClosed
+        StopListener()
     End Sub
 
 
@@ -169,7 +187,7 @@ Public Class PopUpListener
 
         'Mouse down somehere
         If m.Msg = WinApi.WM_LBUTTONDOWN OrElse m.Msg = WinApi.WM_RBUTTONDOWN Then
-            If Not Item.Bounds.Contains(Cursor.Position) Then
+            If Not Item.RectangleToScreen(Item.ClientRectangle).Contains(Cursor.Position) AndAlso Not TypeOf Control.FromHandle(m.HWnd) Is ToolStripDropDown Then
                 Cancel()
                 Return True
             End If
