@@ -85,7 +85,7 @@ Public Class InputLabel
     Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
         ' Funktion wegelassen, um unschönes Füllen im Color Dialon OBLEVIO zu verhindern
         If Me.CanEdit Then
-            MyBase.OnEnter(e)
+            MyBase.OnGotFocus(e)
             _Focused = True
             KeyInput = True
         Else
@@ -132,6 +132,8 @@ Public Class InputLabel
     End Sub
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
+        _Increased = False
+        _Decreased = False
         Select Case e.KeyCode
             Case Keys.PageUp
                 _Increased = True
@@ -170,8 +172,8 @@ Public Class InputLabel
                 _Decreased = False
                 Value = _MaxValue
             Case Keys.Home
-                _Increased = True
-                _Decreased = False
+                _Increased = False
+                _Decreased = True
                 Value = _MinValue
             Case Keys.Enter
                 AcceptNewValue()
@@ -554,6 +556,8 @@ Public Class InputLabel
                                 ' the last one.
                                 TempValue = Mid(TempValue, 1, 6) & CStr(e.KeyChar)
                             End If
+                        Else
+                            TempValue += e.KeyChar
                         End If
                     Case TTempValueArt.Longitude
                         If Not IsNothing(TempValue) Then
@@ -566,6 +570,8 @@ Public Class InputLabel
                             Else
                                 TempValue = Mid(TempValue, 1, 7) & CStr(e.KeyChar)
                             End If
+                        Else
+                            TempValue += e.KeyChar
                         End If
                     Case Else
                         If Not IsNothing(TempValue) Then
@@ -655,9 +661,9 @@ Public Class InputLabel
             pos = InStr(dStep.ToString, s1)
             If pos > 0 Then dStep = Math.Round(dStep, Mid(dStep.ToString, pos).Length)
         End If
-        ' Counts the characters after the first comma in the step's string form. dStep is ByRef,
-        ' so the rounding above changes the caller's variable.
-        Return Mid(Convert.ToDouble(dStep).ToString, InStr(dStep.ToString, ",") + 1).Length
+        ' Counts the characters after the first decimal separator in the step's string form. dStep
+        ' is ByRef, so the rounding above changes the caller's variable.
+        Return Mid(Convert.ToDouble(dStep).ToString, InStr(dStep.ToString, CStr(DecSep)) + 1).Length
 
     End Function
 
@@ -841,7 +847,7 @@ Public Class InputLabel
             End If
         End If
 
-        If _Unit = "" Or s = "---" Then Return s
+        If _Unit = "" Or s = NoValue Then Return s
         Return s + " " + _Unit
 
     End Function
