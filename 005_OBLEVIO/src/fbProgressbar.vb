@@ -51,14 +51,26 @@ Public Class fbProgressBar
         Dim BM As Bitmap
 
         'Resources importieren (Embedded files)                                 (siehe eProgressLayout)
-        BM = New Bitmap(thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".lava01.jpg")) 'eProgressLayout.Lava
-        pBrush(eProgressLayout.Lava) = New TextureBrush(BM)
-        BM = New Bitmap(thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".orn01.bmp")) 'eProgressLayout.Ornament
-        pBrush(eProgressLayout.Ornament) = New TextureBrush(BM)
-        BM = New Bitmap(thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water01.jpg")) 'eProgressLayout.Water1
-        pBrush(eProgressLayout.Water1) = New TextureBrush(BM)
-        BM = New Bitmap(thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water02.jpg")) 'eProgressLayout.Water2
-        pBrush(eProgressLayout.Water2) = New TextureBrush(BM)
+        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".lava01.jpg")
+            BM = New Bitmap(s) 'eProgressLayout.Lava
+            pBrush(eProgressLayout.Lava) = New TextureBrush(BM)
+            BM.Dispose()
+        End Using
+        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".orn01.bmp")
+            BM = New Bitmap(s) 'eProgressLayout.Ornament
+            pBrush(eProgressLayout.Ornament) = New TextureBrush(BM)
+            BM.Dispose()
+        End Using
+        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water01.jpg")
+            BM = New Bitmap(s) 'eProgressLayout.Water1
+            pBrush(eProgressLayout.Water1) = New TextureBrush(BM)
+            BM.Dispose()
+        End Using
+        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water02.jpg")
+            BM = New Bitmap(s) 'eProgressLayout.Water2
+            pBrush(eProgressLayout.Water2) = New TextureBrush(BM)
+            BM.Dispose()
+        End Using
 
         ' Lets the control take focus, so it can receive the keyboard input handled below.
         SetStyle(ControlStyles.Selectable, True) '"Can focus"
@@ -94,6 +106,7 @@ Public Class fbProgressBar
         Dim myPen As New Pen(Farbe, FocusWidth)
         g.SmoothingMode = SmoothingMode.None
         g.DrawRectangle(myPen, myRect)
+        myPen.Dispose()
     End Sub
 
     Private Sub MaleProgress(ByVal g As System.Drawing.Graphics)
@@ -107,7 +120,7 @@ Public Class fbProgressBar
         ' This guard also keeps the divisor below away from zero or a negative value, because
         ' Maximum may equal Minimum.
         If pProgress < pMinimum Or pProgress > pMaximum Or pMaximum <= pMinimum Then
-            Percent = pMinimum
+            Percent = 0
         Else
             ' The result is a Double that is rounded into Integer Percent. For example, with a
             ' range of 0..3 and progress 1, 100 / 3 * 1 = 33.33, which becomes 33.
@@ -136,7 +149,9 @@ Public Class fbProgressBar
 
             ' The text backing uses FontBackTransparency as its alpha over BackColor, so text
             ' stays readable on top of the texture.
-            g.FillRectangle(New SolidBrush(Color.FromArgb(pFontBackTransparency, BackColor)), New Rectangle(xText, yText, CInt(TextSize.Width), CInt(TextSize.Height - 3)))
+            Dim backBrush As New SolidBrush(Color.FromArgb(pFontBackTransparency, BackColor))
+            g.FillRectangle(backBrush, New Rectangle(xText, yText, CInt(TextSize.Width), CInt(TextSize.Height - 3)))
+            backBrush.Dispose()
 
             'TextOut zeichnen:
             Dim fontBrush As New SolidBrush(pFontColor)
@@ -368,6 +383,7 @@ Public Class fbProgressBar
             ' switch ProgressLayout to _UserDefined.
             If Not IsNothing(Value) Then
                 pBitmap = Value
+                If Not IsNothing(pBrush(eProgressLayout._UserDefined)) Then pBrush(eProgressLayout._UserDefined).Dispose()
                 pBrush(eProgressLayout._UserDefined) = New System.Drawing.TextureBrush(pBitmap)
                 Me.Refresh()
             End If
