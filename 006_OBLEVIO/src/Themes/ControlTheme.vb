@@ -67,6 +67,15 @@ Namespace Themes
         ) As Int32
         End Function
         <DllImport("uxtheme.dll")>
+        Public Shared Function GetThemeColor(
+            ByVal hTheme As IntPtr,
+            ByVal Part As Int32,
+            ByVal State As Int32,
+            ByVal iColorID As Int32,
+            ByRef ColorRef As Int32
+        ) As Int32
+        End Function
+        <DllImport("uxtheme.dll")>
         Public Shared Function DrawThemeBackground(ByVal hTheme As IntPtr,
                 ByVal hDC As IntPtr, ByVal partId As Integer,
                 ByVal stateId As Integer, ByRef rect As RECT,
@@ -103,7 +112,7 @@ Namespace Themes
             End If
 
             Try
-                result = CallApi.GetThemeColor(hTheme.ToInt32(), Part, State, iColorID, colorRef)
+                result = CallApi.GetThemeColor(hTheme, Part, State, iColorID, colorRef)
             Finally
                 CallApi.CloseThemeData(hTheme)
                 hTheme = IntPtr.Zero
