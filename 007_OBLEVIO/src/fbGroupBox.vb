@@ -396,8 +396,8 @@ Public Class fbGroupBox
 
     ''' <summary>
     ''' Returns the control itself, or the first direct child that is a selectable tab stop. Failing
-    ''' that, only the first child that has children of its own is searched, and its result is
-    ''' returned even when it is Nothing.
+    ''' that, children that have children of their own are searched in order, and the first result
+    ''' that is not Nothing is returned.
     ''' </summary>
     Private Function SelectableControl(ByVal ctrl As Control) As Control
         If ctrl.TabStop And ctrl.CanSelect Then Return ctrl
@@ -405,7 +405,8 @@ Public Class fbGroupBox
             If c.TabStop And c.CanSelect Then
                 Return c
             ElseIf c.Controls.Count > 0 Then
-                Return SelectableControl(c)
+                Dim s As Control = SelectableControl(c)
+                If s IsNot Nothing Then Return s
             End If
         Next
         Return Nothing
@@ -501,9 +502,7 @@ Public Class fbGroupBox
         MyBase.OnMouseDown(e)
         ' A header click needs both the press and the release inside the header zone.
         Dim fd As Single = (FontHeight * Font.FontFamily.GetCellDescent(Font.Style)) / Font.FontFamily.GetLineSpacing(Font.Style)
-        If e.Y < CInt(Math.Ceiling(FontHeight + fd)) Then
-            DListHeader = True
-        End If
+        DListHeader = e.Y < CInt(Math.Ceiling(FontHeight + fd))
     End Sub
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseUp(e)
@@ -641,8 +640,6 @@ Public Class fbGroupBox
         Set(ByVal Value As Integer)
             If Value > 0 Then
                 pTimer.Interval = Value
-            Else
-                pTimer.Interval = Value
             End If
         End Set
     End Property
@@ -748,7 +745,7 @@ Public Class fbGroupBox
     Public Shadows ReadOnly Property ClientRectangle() As Rectangle
         Get
             Dim p As Padding = Me.Padding
-            Return New Rectangle(p.Left, p.Top, p.Horizontal, p.Vertical)
+            Return New Rectangle(p.Left, p.Top, Width - p.Horizontal, Height - p.Vertical)
 
         End Get
     End Property
@@ -816,6 +813,7 @@ Public Class fbGroupBox
     End Property
 
     Protected Overrides Sub OnForeColorChanged(ByVal e As System.EventArgs)
+        MyBase.OnForeColorChanged(e)
         Repaint()
     End Sub
 
