@@ -605,10 +605,13 @@ Public Class frm_Main
             Else
                 sets.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, path)
             End If
-            Dim dn As String = String.Format("Törnübersicht_{0}_{1:yyyyMMdd_hhmmss}.{2}", NormalizeString(_Toern), Now, extensionReport)
+            Dim dn As String = String.Format("Törnübersicht_{0}_{1:yyyyMMdd_HHmmss}.{2}", NormalizeString(_Toern), Now, extensionReport)
+            For Each ch As Char In IO.Path.GetInvalidFileNameChars()
+                dn = dn.Replace(ch, "_"c)
+            Next
             dn = IO.Path.Combine(path, dn)
             Dim fn As New IO.FileInfo(dn)
-            Dim wr As IO.FileStream = fn.OpenWrite
+            Dim wr As IO.FileStream = fn.Create
             wr.Write(bytes, 0, bytes.Length)
             wr.Close()
             wr.Dispose()
@@ -846,9 +849,6 @@ Public Class frm_Main
                 ' distSegel.
                 GetMotorMiles(tripID, distMotor, distSegel)
 
-                GesMotor_NM += distMotor
-                GesSegel_NM += distSegel
-
                 Dim ds As New Microsoft.Reporting.WinForms.ReportDataSource
                 ds.Name = "ds_Segelkilometer_LC_GetSegelkilometer"
                 ds.Value = getDatasetDistance(distSegel, distMotor).Tables(0)
@@ -878,8 +878,7 @@ Public Class frm_Main
                 ds.Value = getDatasetCrewInfo(tripID).Tables(0)
                 e.DataSources.Add(ds)
 
-            ' Uses the running totals as they stand when this subreport is processed, so its
-            ' figures depend on which Segelkilometer instances the renderer has handled before it.
+            ' Uses the totals added up for every trip when the trip details were first built.
             Case "GesamtKilometer"
                 Dim ds As New Microsoft.Reporting.WinForms.ReportDataSource
                 ds.Name = "ds_Segelkilometer_LC_GetSegelkilometer"
