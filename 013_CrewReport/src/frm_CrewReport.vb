@@ -143,10 +143,10 @@ Public Class frm_CrewReport
         config.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, exportPath)
       End If
 
-      pdfFile = String.Format("CrewReport_{0:yyyyMMdd_hhmmss}.{1}", Now, extension)
+      pdfFile = String.Format("CrewReport_{0:yyyyMMdd_HHmmss}.{1}", Now, extension)
       pdfFile = Path.Combine(exportPath, pdfFile)
       Dim fi As New System.IO.FileInfo(pdfFile)
-      Dim fs As System.IO.FileStream = fi.OpenWrite
+      Dim fs As System.IO.FileStream = fi.Create
 
       fs.Write(bytes, 0, bytes.Length)
       fs.Close()
