@@ -824,7 +824,7 @@ Public Class frm_Main
         Dim LastLogValue As Double = 0
         Dim firstLogValue As Double = Double.PositiveInfinity
         For Each triplogInfo As TTriplogInfo In triplog
-            If triplogInfo.triplog.HasValue Then
+            If triplogInfo.triplog.HasValue AndAlso triplogInfo.triplog.Value > 0 Then
                 firstLogValue = Math.Min(firstLogValue, triplogInfo.triplog.Value)
             End If
             If Double.IsPositiveInfinity(firstLogValue) Then
