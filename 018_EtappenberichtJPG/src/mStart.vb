@@ -560,7 +560,7 @@ Module mStart
                 Try
                     .SetParameters(params)
                 Catch ex As Exception
-                    MsgBox(ex.InnerException.Message)
+                    MsgBox(If(ex.InnerException, ex).Message)
                 End Try
             End With
             GenerateReport(rv, _Etappenfoto)
@@ -588,7 +588,7 @@ Module mStart
                 Try
                     .SetParameters(params)
                 Catch ex As Exception
-                    MsgBox(ex.InnerException.Message)
+                    MsgBox(If(ex.InnerException, ex).Message)
                 End Try
             End With
             GenerateReport(rv, _LogDetails)
@@ -898,8 +898,11 @@ Module mStart
 
         Dim details = db.Trips.GetTrip(_TripID)
         ' Folder name is the current time followed by start and destination, for example
-        ' 20240101_120000_Kiel-Laboe. The location names are used unchanged.
+        ' 20240101_120000_Kiel-Laboe. Characters not allowed in a folder name become "_".
         Dim newpath As String = String.Format("{0:yyyyMMdd_HHmmss}_{1}-{2}", Now, details.FromLocation, details.ToLocation)
+        For Each c As Char In Path.GetInvalidFileNameChars()
+            newpath = newpath.Replace(c, "_"c)
+        Next
         newpath = Path.Combine(_TargetPath, newpath)
         If Not Directory.Exists(newpath) Then
             System.IO.Directory.CreateDirectory(newpath)
