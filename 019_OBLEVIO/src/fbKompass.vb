@@ -477,7 +477,8 @@ Public Class fbKompass
         Dim Asm As Assembly = Assembly.GetExecutingAssembly()
         Dim s As String = Me.[GetType]().Namespace() & "." & bild
 
-        Dim bmp As Bitmap = New Bitmap(Asm.GetManifestResourceStream(s))
+        Dim st As System.IO.Stream = Asm.GetManifestResourceStream(s)
+        Dim bmp As Bitmap = New Bitmap(st)
         Dim TB As TextureBrush = New TextureBrush(bmp)
         Dim LB3 As LinearGradientBrush = New LinearGradientBrush(rect, Color.White, Color.Gray, 45F)
         Dim gp As GraphicsPath = New GraphicsPath()
@@ -495,6 +496,8 @@ Public Class fbKompass
 
         LB3.Dispose()
         TB.Dispose()
+        bmp.Dispose()
+        st.Dispose()
         gp.Dispose()
 
         If ShowNails Then
@@ -730,8 +733,7 @@ Public Class fbKompass
                     'Zeiger Daumen
                     Dim Mybrush2 As New SolidBrush(NeedleCenterColor)
                     ' RotatePoint must match the hub drawn here because OnPaint uses it to place
-                    ' the hub on the center. It is 20 px along for the polygon and 80 px along for
-                    ' the line needle.
+                    ' the hub on the center. It is 20 px along for both needles.
                     RotatePoint = New Point(w * 20 \ 100, h \ 2)
                     g.FillEllipse(Mybrush2, New RectangleF(RotatePoint.X - 2, RotatePoint.Y - 2, 5, 5))
                     Mybrush2.Dispose()
@@ -748,8 +750,8 @@ Public Class fbKompass
                     Dim g As Graphics = Graphics.FromImage(bmp_Needle)
                     g.SmoothingMode = SmoothingMode.AntiAlias
 
-                    Dim Start As Point = New Point(w * 80 \ 100, h \ 2)
-                    Dim Ende As Point = New Point(w * 20 \ 100, h \ 2)
+                    Dim Start As Point = New Point(w * 20 \ 100, h \ 2)
+                    Dim Ende As Point = New Point(w * 80 \ 100, h \ 2)
 
                     ' The line needle fades from the back color at the hub end to NeedleColor at
                     ' the far end.
@@ -762,7 +764,7 @@ Public Class fbKompass
                     End With
 
                     Dim Mybrush2 As New SolidBrush(NeedleCenterColor)
-                    RotatePoint = New Point(w * 80 \ 100, h \ 2)
+                    RotatePoint = New Point(w * 20 \ 100, h \ 2)
                     g.FillEllipse(Mybrush2, New RectangleF(RotatePoint.X - 5, RotatePoint.Y - 5, 10, 10))
                     Mybrush2.Dispose()
 
@@ -886,6 +888,7 @@ Public Class fbKompass
                     Me.Angle = CInt(Math.Round(Angle / 22.5, 0) * 22.5)
                 End If
         End Select
+        MyBase.OnMouseDown(e)
     End Sub
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
@@ -915,6 +918,7 @@ Public Class fbKompass
     Private Sub EnterPressed()
         If pKeyInput Then
             Try
+                pKeyInput = False
                 If Not IsNothing(pChangeValue) AndAlso pChangeValue.Length < 7 Then
                     pKeyInput = False
                     Angle = CInt(pChangeValue)
@@ -976,8 +980,8 @@ Public Class fbKompass
                 If pKeyInput Then
                     EnterPressed()
                 Else
-                    Repaint()
                     pKeyInput = True
+                    Repaint()
                 End If
             Case Keys.Escape
                 pChangeValue = ""
