@@ -1109,6 +1109,9 @@ Public Class frm_Main
                 ' yyyyMMdd_HHmmss, then the renderer's extension; the file goes into the user's
                 ' temp folder.
                 Dim FilePath As String = String.Format("Törn_{0}_{1:yyyyMMdd_HHmmss}.{2}", NormalizeString(_Toern), Now, extension)
+                For Each c As Char In IO.Path.GetInvalidFileNameChars()
+                    FilePath = FilePath.Replace(c, "_"c)
+                Next
 
                 FilePath = IO.Path.Combine(FileDir, FilePath)
 
@@ -1215,7 +1218,11 @@ Public Class frm_Main
             doc As New XmlDocument, strMember As String, node As XmlNode, LabelID As Integer,
             nsmgr As New Xml.XmlNamespaceManager(doc.NameTable), Revisionsstr As String = String.Empty
 
-        doc.Load(stream)
+        Try
+            doc.Load(stream)
+        Finally
+            stream.Dispose()
+        End Try
 
 
         ' All XPath queries use this prefix. A definition saved under another RDL schema namespace
