@@ -528,7 +528,7 @@ Friend Module Tools
 
 				For Each valueName In valueNames
 					' With three arguments, only the private String overload below matches.
-					Dim value As String = GetRegistryValue(eRootKey.HKEY_LOCAL_MACHINE, "HARDWARE\\DEVICEMAP\\SERIALCOMM", valueName)
+					Dim value As String = GetRegistryValue(eRootKey.HKEY_LOCAL_MACHINE, "HARDWARE\DEVICEMAP\SERIALCOMM", valueName)
 					SerialPortNames(index) = value
 					index += 1
 				Next
@@ -556,7 +556,7 @@ Friend Module Tools
 
         Dim hWnd As Int32
         Dim Type As Int32
-        Dim Size As Int32 = 5
+        Dim Size As Int32 = 0
         Dim Result As Int32
         Dim blank As Byte()
         Dim OutPut As String = String.Empty
