@@ -754,10 +754,9 @@ Public Class fbTacho
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         ' Focus is taken first so that later key entry reaches this control.
         Focus()
-        ' Measures from (Radius, Radius). That is the centre only while Center equals (Radius,
-        ' Radius), as with the defaults (75, 75) and 75.
-        Dim x As Double = e.X - Radius
-        Dim y As Double = e.Y - Radius
+        ' Measures from Center, the point the gauge is drawn around.
+        Dim x As Double = e.X - Center.X
+        Dim y As Double = e.Y - Center.Y
         Dim ang As Integer
         ' Atan2 takes (x, y) here, so the result is measured from the downward axis. Negating it
         ' and adding 90 gives the GDI+ convention of 0 to the right, growing clockwise. Examples:
@@ -1076,7 +1075,9 @@ Public Class fbTacho
             Dim pt2 As Point
             pt1 = New Point(LPoint(0).X, LPoint(0).Y)
             pt2 = New Point(LPoint(1).X, LPoint(1).Y)
-            g.DrawLine(New Pen(pColor, CType(SkalMainWidth, Single)), pt1, pt2)
+            Using mainPen As Pen = New Pen(pColor, CType(SkalMainWidth, Single))
+                g.DrawLine(mainPen, pt1, pt2)
+            End Using
             ' The label centre lies inward from the outer tick end by 3 times the tick's x offset
             ' and 1.75 times its y offset. For a horizontal 10 px tick that is 30 px.
             Dim rcF As Point = New Point(CType(pt1.X + ((pt2.X - pt1.X) * 3.0), Integer), CType(pt1.Y + ((pt2.Y - pt1.Y) * 1.75), Integer))
@@ -1404,7 +1405,7 @@ Public Class fbTacho
         iDiff = StartAngle + SweepAngle - nAngle
         If iDiff < a Then
             If iDiff = skBr + a Then
-                g.DrawArc(Pen, rect, nAngle, iDiff + a)
+                g.DrawArc(Pen, rect, nAngle, iDiff - a)
                 pSweepRest = 0
             Else
                 'Restlich Sweep-Winkel erreicht, letzten Bogen malen
@@ -1439,9 +1440,12 @@ Public Class fbTacho
     ''' </summary>
     Protected Sub Repaint()
         Dim img As Bitmap = New Bitmap(Width, Height)
-        Dim g As Graphics = Graphics.FromImage(img)
-        MaleBild(g)
+        Using g As Graphics = Graphics.FromImage(img)
+            MaleBild(g)
+        End Using
+        Dim oldImg As Image = Me.BackgroundImage
         Me.BackgroundImage = img
+        If Not IsNothing(oldImg) Then oldImg.Dispose()
     End Sub
     ''' <summary>
     ''' Without this, Windows Forms uses the arrow keys to move focus and OnKeyDown never sees them.
@@ -1836,10 +1840,10 @@ Public Class fbTacho
                     pValue = pMinValue + (pAngle - pAngleStart) * (Bereich / pAngleSweep)
                 ElseIf pAngleLast < Value Then
                     pAngle = pAngleStart + pAngleSweep
-                    pValue = pMinValue
+                    pValue = pMaxValue
                 Else
                     pAngle = pAngleStart
-                    pValue = pMaxValue
+                    pValue = pMinValue
                 End If
             End If
             ' pAngleLast changes only here, so it holds the previous angle for the next snap
