@@ -22,6 +22,10 @@ Partial Module m_Tools
         Public Shared Function GetSystemPowerStatusCE(ByVal PowerStatus As SystemPowerStatus) As Integer
         End Function
 
+        <DllImport("coredll.dll", EntryPoint:="GetSystemPowerStatusEx", SetLastError:=True)>
+        Private Shared Function GetSystemPowerStatusCEUpdate(ByVal PowerStatus As SystemPowerStatus, ByVal fUpdate As Boolean) As Integer
+        End Function
+
         <DllImport("coredll.dll", EntryPoint:="GetLastError")>
         Public Shared Function GetLastError() As Integer
         End Function
@@ -35,11 +39,11 @@ Partial Module m_Tools
             Dim powerStatus As New SystemPowerStatus
             Dim ret As Integer
             If Environment.OSVersion.Platform = PlatformID.WinCE Then
-                ret = GetSystemPowerStatusCE(powerStatus)
+                ret = GetSystemPowerStatusCEUpdate(powerStatus, True)
             Else
                 ret = GetSystemPowerStatus(powerStatus)
             End If
-            If ret = 0 Then
+            If ret = 0 OrElse powerStatus.BatteryLifePercent = 255 Then
                 Return 100
             Else
                 Return powerStatus.BatteryLifePercent
