@@ -38,7 +38,7 @@ Public Class CrewPanel
             _CanEditJobs = value
             ' Enabled states depend on this flag, so every row is refreshed.
             For Each it As TItem In pItem
-                SetEnabledState(it, FontStyle.Regular)
+                SetEnabledState(it, it.Name.Font.Style)
             Next
         End Set
     End Property
@@ -52,7 +52,7 @@ Public Class CrewPanel
             _CanEditMember = value
             btn_AddPerson.Enabled = _CanEditMember
             For Each it As TItem In pItem
-                SetEnabledState(it, FontStyle.Regular)
+                SetEnabledState(it, it.Name.Font.Style)
             Next
         End Set
     End Property
@@ -278,8 +278,10 @@ Public Class CrewPanel
     End Sub
 
     Private Sub SetEnabledState(it As TItem, Style As FontStyle)
+        Dim old As Font = it.Name.Font
         Dim f As New Font(TmpFont, Style)
         it.Name.Font = f
+        If old IsNot Nothing AndAlso old IsNot TmpFont AndAlso old IsNot Me.Font Then old.Dispose()
         ' A helmsman's job is fixed, because GetSelectedItems substitutes JobHelmsman for the
         ' combo value.
         it.Job.Enabled = CanEditJobs And Not it.Helmsman.Checked And Not f.Strikeout
@@ -291,6 +293,7 @@ Public Class CrewPanel
         ' matches the rows until the next recount.
         If it.Helmsman.Checked And f.Strikeout Then
             it.Helmsman.Checked = False
+            it.Job.Enabled = False
             _Helmsman = False
         End If
     End Sub
@@ -448,7 +451,7 @@ Public Class CrewPanel
                 ' or Clear.
                 _Changed = _Changed Or .InitState.IsHelmsman <> p.IsHelmsman
                 _Changed = _Changed Or .InitState.IsSkipper <> p.IsSkipper
-                _Changed = _Changed Or .InitState.JobID <> p.Job.ID
+                _Changed = _Changed Or (p.Job IsNot Nothing AndAlso .InitState.JobID <> p.Job.ID)
             End With
         Next
         Return lst
@@ -472,7 +475,7 @@ Public Class CrewPanel
                 _Members += (.Name.Font.Strikeout = False)
                 Dim JobID As Integer = JobHelmsman.ID
                 If Not .Helmsman.Checked Then
-                    JobID = CType(.Job.SelectedItem, DV_ParamValue).ID
+                    JobID = If(.Job.SelectedItem Is Nothing, .InitState.JobID, CType(.Job.SelectedItem, DV_ParamValue).ID)
                 End If
                 _Skipper = _Skipper Or .Skipper.Checked
                 _Helmsman = _Helmsman Or .Helmsman.Checked
@@ -701,7 +704,7 @@ Public Class CrewPanel
         Dispose(True)
     End Sub
 
-    Protected Overloads Sub Dispose(disposing As Boolean)
+    Protected Overrides Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
                 ' Disposing a child removes it from Controls, so the loop ends.
