@@ -92,9 +92,9 @@ Public Class DialogBox
 
         Dim iHeight As Integer = AddSideImages(LeftImage, RightImage, lbl)
 
-        ' Client height is margin + content + margin + button row + margin. This must run before
+        ' Client height is the given height, else margin + content + margin + button row + margin. This must run before
         ' DrawBackImage and InsertButtons, because both depend on the final client size.
-        ClientSize = New Size(Me.Width, Rand + iHeight + Rand + btn_h + Rand)
+        ClientSize = New Size(Me.Width, If(Heigth > 0, Heigth, Rand + iHeight + Rand + btn_h + Rand))
         DrawBackImage()
         InsertButtons(min_height, ButtonPos)
 
@@ -118,7 +118,7 @@ Public Class DialogBox
         Textfeld.Location = New Point((ClientSize.Width - Textfeld.Width) \ 2, lbl.Bottom + 4 * Rand)
         Controls.Add(Textfeld)
 
-        Dim iHeight As Integer = AddSideImages(LeftImage, RightImage, lbl) + Textfeld.Height + Rand
+        Dim iHeight As Integer = AddSideImages(LeftImage, RightImage, lbl) + Textfeld.Height + 4 * Rand
 
         ClientSize = New Size(Me.Width, Rand + iHeight + Rand + btn_h + Rand)
         DrawBackImage()
@@ -146,7 +146,7 @@ Public Class DialogBox
         pnl.Location = New Point((ClientSize.Width - pnl.Width) \ 2, lbl.Bottom + 4 * Rand)
         Controls.Add(pnl)
 
-        Dim iHeight As Integer = AddSideImages(LeftImage, RightImage, lbl) + pnl.Height + Rand
+        Dim iHeight As Integer = AddSideImages(LeftImage, RightImage, lbl) + pnl.Height + 4 * Rand
 
         ClientSize = New Size(Me.Width, Rand + iHeight + Rand + btn_h + Rand)
         DrawBackImage()
@@ -170,7 +170,10 @@ Public Class DialogBox
         For intI = 0 To Buttons.Length - 1
             Dim btn As New Button
             AddHandler btn.Click, AddressOf btn_Click
-            Dim m As SizeF = btn.CreateGraphics().MeasureString(Buttons(intI), btn.Font)
+            Dim m As SizeF
+            Using g As Graphics = btn.CreateGraphics()
+                m = g.MeasureString(Buttons(intI), btn.Font)
+            End Using
             ' Every button is at least 140 by 35 pixels. It is only resized when its measured text
             ' is wider than 140.
             btn.MinimumSize = New Size(btn_h * 4, btn_h)
@@ -207,6 +210,7 @@ Public Class DialogBox
     End Sub
 
     Private Sub Init(Title As String)
+        Result = 0
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.Text = Title
         Me.ControlBox = False
