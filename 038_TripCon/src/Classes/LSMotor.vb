@@ -59,12 +59,12 @@ Namespace Classes
 
 		''' <summary>
 		''' Converts a value range into degrees of a half dial starting at 180. With maxvalue 10,
-		''' from 1 to 2 gives StartAngle 198 and SweepAngle 36. maxvalue must be above 0, as 0 gives
+		''' from 1 to 2 gives StartAngle 198 and SweepAngle 18. maxvalue must be above 0, as 0 gives
 		''' an infinite angle and the Integer conversion throws.
 		''' </summary>
 		Private Function GetArcColor(color As Color, fromvalue As Double, tovalue As Double, maxvalue As Double) As fbTacho.TArcColor
 			Dim StartAngle As Integer = 180 + (180 / maxvalue * fromvalue)
-			Dim SweepAngle As Integer = (180 / maxvalue * tovalue)
+			Dim SweepAngle As Integer = (180 / maxvalue * (tovalue - fromvalue))
 			Dim MyArcColor As New fbTacho.TArcColor With {.Color = color, .StartAngle = StartAngle, .SweepAngle = SweepAngle}
 			Return MyArcColor
 		End Function
