@@ -89,7 +89,7 @@ Namespace Classes
 		End Sub
 
 		Private Sub Anzahl_ValueChanged(sender As Object, e As EventArgs)
-			' Tag holds the row position given in AddItem and indexes pItem.
+			' Tag holds the row position, set in AddItem and RePosition, and indexes pItem.
 			Dim Tag As Integer = DirectCast(sender, NumericUpDown).Tag
 			Dim Item As TItem = pItem(Tag)
 			RaiseEvent ValueChanged(Me, New LSStromEventArgs(Item.Strom, Item.Anzahl.Value))
@@ -172,6 +172,8 @@ Namespace Classes
 				Dim Item As TItem = pItem(i)
 				Item.Name.Location = New Point(10, Y)
 				Item.Anzahl.Location = New Point(w1 + 10, Y)
+				Item.Name.Tag = i
+				Item.Anzahl.Tag = i
 			Next
 		End Sub
 
