@@ -201,7 +201,7 @@ Namespace Classes
             If IsNothing(lbl) Then Return {}
             Dim t As New TextBox
             With t
-                .Font = New Font("Arial", 10, FontStyle.Regular)
+                .Font = lbl.Font
                 .Multiline = True
                 ' The box is as wide as the label so it wraps at the same width.
                 .Width = lbl.Width
