@@ -16,7 +16,7 @@ Namespace Classes
 
 			' Rows with empty date text sort after the others. This check comes before any
 			' parsing.
-			If itemX.SubItems(0).Text = String.Empty Then Return 1
+			If itemX.SubItems(0).Text = String.Empty Then Return If(itemY.SubItems(0).Text = String.Empty, 0, 1)
 			If itemY.SubItems(0).Text = String.Empty Then Return -1
 
 			Dim WFC1 As DV_WFC_Content_Details = itemX.Tag
