@@ -49,10 +49,10 @@ Public Class GD
 
         Public ReadOnly Property Modulname() As String
             Get
-                ' The getter strips a leading "TC" in any case and stores the result, so each read
-                ' can strip again: "TCTCLog" reads as "TCLog", then "Log".
+                ' The getter strips a leading "TC" in any case without storing the result, so every
+                ' read gives the same name: "TCTCLog" always reads as "TCLog".
                 If Me._Modulname.StartsWith("TC", StringComparison.InvariantCultureIgnoreCase) Then
-                    Me._Modulname = Me._Modulname.Substring(2)
+                    Return Me._Modulname.Substring(2)
                 End If
                 Return Me._Modulname
             End Get
