@@ -436,8 +436,8 @@ Public Class GoogleEarth
 
 		'Latitude, Longitude
 		f = New TFontDetails With {.FontSize = 1.2D, .FontWeight = TFontDetails.eFontWeight.fw700, .TextAlign = TFontDetails.eTextAlign.center}
-		Dim Latitude As String = m_Tools.FormatLatitude(log.Latitude.Value, String.Empty)
-		Dim Longitude As String = m_Tools.FormatLongitude(log.Longitude.Value, String.Empty)
+		Dim Latitude As String = m_Tools.FormatLatitude(log.Latitude.Value * 60, String.Empty)
+		Dim Longitude As String = m_Tools.FormatLongitude(log.Longitude.Value * 60, String.Empty)
 		Dim SoG As String = $"{TT.GetText(def.eLabelID.GLT_SOG)}: {log.SoG}"
 		Dim CoG As String = $"{TT.GetText(def.eLabelID.GLT_COG)}: {log.CoG}"
 		Dim LatLon As String = $"{Latitude}, {Longitude}<br/>{SoG}, {CoG}"
@@ -698,6 +698,7 @@ Public Class GoogleEarth
 				' width of 1024 gives 1024 \ 10 * 3 = 306.
 				Imgs(0) = GetImageData($"Log{Log.LogID}.{TT.GetText(def.eLabelID.Bildername_erweiterung)}", pic.Width \ 10 * 3, pic.Height \ 10 * 3)
 				Imgs(1) = GetImageData($"Log{Log.LogID}.{TT.GetText(def.eLabelID.Bildername_erweiterung)}", pic.Width, pic.Height)
+				pic.Dispose()
 
 			End If
 
@@ -724,14 +725,14 @@ Public Class GoogleEarth
 	Friend ReadOnly Property DecSep As Char
 		Get
 			' Only the first character of the separator string is used.
-			Return Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator(0)
+			Return Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator(0)
 		End Get
 	End Property
 
 	Friend Function DblToStr(ByVal Value As Double, Optional ByVal DecimalSeparator As String = ".") As String
 
 		Try
-			' Value.ToString follows the current culture. The first character of its currency
+			' Value.ToString follows the current culture. The first character of its number
 			' decimal separator is replaced so that KML receives DecimalSeparator, a point by
 			' default. On any exception the text "0.0" is returned instead.
 			Return Value.ToString.Replace(DecSep, DecimalSeparator)
