@@ -445,6 +445,7 @@ Friend Class LiveReportStuff
     ''' </summary>
     Private Shared Function GetPictureFiles(ByVal LogID As Integer, TripDZ As Date, ImageFilter As eLiveReportImageFilter, ByVal uploadTarget As th_AutoUpload.eUploadTarget) As List(Of String)
         Dim ret As New List(Of String)
+        If ImageFilter = eLiveReportImageFilter.NoPicture Then Return ret
         Dim uploadFiles As List(Of DC_Database.DV_BinDat) = db.DK_BinDat.GetListePictures(LogID)
 
         For Each BinDat As DC_Database.DV_BinDat In uploadFiles
@@ -464,28 +465,35 @@ Friend Class LiveReportStuff
         Next
         Dim newList As New List(Of String)
         Dim cnt As Integer = 0
+        Dim picDir As String = Path.Combine(Path.GetTempPath, Guid.NewGuid().ToString("N"))
         For Each pic As String In ret
             cnt += 1
-            ' Names depend only on TripDZ and the counter. A later call for an entry with the same
-            ' TripDZ therefore replaces an earlier file of the same name. The counter starts at 1,
-            ' so the default picture becomes "<TripDZ>-1.jpg".
-            Dim newFilename As String = Path.Combine(Path.GetTempPath, String.Format("{0:yyyyMMddHHmmss}-{1}.jpg", TripDZ, cnt))
+            ' Names depend only on TripDZ and the counter. Each call uses its own folder, so a
+            ' later call for an entry with the same TripDZ does not replace an earlier file. The
+            ' counter starts at 1, so the default picture becomes "<TripDZ>-1.jpg".
+            Dim newFilename As String = Path.Combine(picDir, String.Format("{0:yyyyMMddHHmmss}-{1}.jpg", TripDZ, cnt))
             Try
                 ' File.Move throws if the target already exists, so a file left over with the same
                 ' name is deleted first. If the delete or the move fails, the empty Catch drops
                 ' that picture from the result and the loop goes on.
+                Directory.CreateDirectory(picDir)
                 If File.Exists(newFilename) Then File.Delete(newFilename)
                 File.Move(pic, newFilename)
-                ' With NoPicture, every picture is still shrunk, written and renamed, but none of
-                ' them is returned.
+                ' With NoPicture, the function has already returned an empty list above.
                 If ImageFilter <> eLiveReportImageFilter.NoPicture Then newList.Add(newFilename)
                 ' The default picture was inserted at the front, so leaving the loop here after
                 ' the first renamed file keeps only that picture. This happens whenever the
-                ' filter's numeric value is 0.
-                If ImageFilter = 0 Then Exit For
+                ' filter is DefaultPicture.
+                If ImageFilter = eLiveReportImageFilter.DefaultPicture Then Exit For
             Catch
             End Try
 
+        Next
+        For Each pic As String In ret
+            Try
+                If File.Exists(pic) Then File.Delete(pic)
+            Catch
+            End Try
         Next
         Return newList
     End Function
@@ -572,7 +580,7 @@ Friend Class LiveReportStuff
             ' database call.
             If Not UploadedEntries.ContainsKey(Key) Then
                 For Each entry As DC_Database.DC_GoogleLog In db.DK_Log.GetListeGoogleLog(_logentry.TripID, True)
-                    UploadedEntries.Add(String.Format("{0}|{1}", entry.TripID, entry.LogID), entry)
+                    UploadedEntries(String.Format("{0}|{1}", entry.TripID, entry.LogID)) = entry
                 Next
             End If
             ' A failure for one entry, such as a key that is still missing, skips only that entry.
