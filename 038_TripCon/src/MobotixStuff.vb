@@ -27,6 +27,8 @@ Public Class MobotixStuff
         wi += 1
         Try
             resp = req.GetResponse()
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
         Catch
         End Try
         ' If GetResponse failed, resp is Nothing and the next line throws. That exception is
