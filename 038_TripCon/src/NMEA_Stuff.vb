@@ -91,11 +91,12 @@ Public Class NMEA_Stuff
             Dim lTcpPorts As List(Of ITCPConnection) = db.getTCPConnections()
             For Each Conn As ITCPConnection In lTcpPorts
                 If Conn.ID > 0 Then
-                    ' IPAddress.Parse throws FormatException on an invalid stored address. The
-                    ' exception propagates, so the remaining TCP listeners and all UDP listeners
-                    ' are not started.
-                    Dim addr As IPAddress = IPAddress.Parse(Conn.IPAddress)
-                    getInstance().addTcpListener(Conn.ID, addr, Conn.Port, Conn.Description)
+                    ' A row whose stored address does not parse is skipped, so the remaining TCP
+                    ' listeners and all UDP listeners are still started.
+                    Dim addr As IPAddress = Nothing
+                    If IPAddress.TryParse(Conn.IPAddress, addr) Then
+                        getInstance().addTcpListener(Conn.ID, addr, Conn.Port, Conn.Description)
+                    End If
                 End If
             Next
         End Sub
