@@ -48,19 +48,26 @@ Public Class NetworkHelper
                     If i < 5 Then MAC &= ":"
                 Next
                 Adapter.PhysicalAddress = MAC
-                Key = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces").OpenSubKey(Adapter.Adaptername)
+                Dim ParentKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces")
+                Key = ParentKey.OpenSubKey(Adapter.Adaptername)
+                ParentKey.Close()
                 If Key IsNot Nothing Then
                     Dim DhcpValue As Object = Key.GetValue("DhcpIPAddress")
-                    Dim DhcpIP As String = String.Empty
+                    Dim DhcpIP As String = Nothing
                     If DhcpValue IsNot Nothing Then DhcpIP = DhcpValue.ToString()
                     If DhcpIP IsNot Nothing Then
                         If Not String.IsNullOrEmpty(DhcpIP) Then Adapter.IPAddresses.Add(DhcpIP & " (DHCP)")
                     Else
                         Dim IPValue As Object = Key.GetValue("IPAddress")
                         Dim IP As String = String.Empty
-                        Key.GetValue("IPAddress", IP)
+                        If TypeOf IPValue Is String() Then
+                            Adapter.IPAddresses.AddRange(Array.FindAll(DirectCast(IPValue, String()), Function(S As String) Not String.IsNullOrEmpty(S)))
+                        ElseIf IPValue IsNot Nothing Then
+                            IP = IPValue.ToString()
+                        End If
                         If Not String.IsNullOrEmpty(IP) Then Adapter.IPAddresses.Add(IP)
                     End If
+                    Key.Close()
                 End If
                 ' Adapters still at the all-zero MAC are dropped here.
                 If Adapter.PhysicalAddress <> "00:00:00:00:00:00" Then RV.Add(Adapter)
@@ -86,6 +93,7 @@ Public Class NetworkHelper
                 Dim PnpID As String = Value.ToString()
                 If Not String.IsNullOrEmpty(PnpID) Then RV = PnpID.StartsWith("PCI", True, CultureInfo.InvariantCulture)
             End If
+            Key.Close()
         End If
         Return RV
     End Function
