@@ -139,6 +139,8 @@ Namespace SeaCon
             If gofree IsNot Nothing Then
                 RemoveHandler gofree.AddInfo, AddressOf Handle_AddInfoReceived
                 RemoveHandler gofree.EventSearchCompleted, AddressOf Handle_GoFreeSearchCompleted
+                RemoveHandler gofree.EventDeviceAdded, AddressOf Handle_GoFreeDeviceAdded
+                RemoveHandler gofree.MirrorConnectionStatusChanged, AddressOf gofree_MirrorConnectionStatusChanged
 
                 gofree.DisconnectAllDevices()
                 ' The ID 0 listeners are gathered first so the collection from getListeners is not
