@@ -143,10 +143,8 @@ Friend Class Settings
                      Row = Table.Rows(0)
                      If Not IsNothing(Row) And Not IsNothing(Col) Then
                         Value = Row(Col)
-                        ' A joined list value is cut at the first separator, so this overload
-                        ' returns only the text before it.
-                        Dim Parts() As String = Split(Value, Chr(_Trenner))
-                        Value = Parts(0)
+                        ' A joined list value is returned whole, separators included, so the
+                        ' list overload can split it into its items.
                      End If
                   End If
                End If
