@@ -134,17 +134,21 @@ Public Class WIBListenerThread
             ' running is overwritten.
             _ThreadFlag = TThreadFlag.taNone
             Do
-                Dim xdrData = getXDRData()
-                ' Without an XDR target the reading is still fetched and the two-second slot is
-                ' used up, but nothing is injected or buffered.
-                If Not IsNothing(_NMEA.XDR) Then
-                    For Each resultLine As String In xdrData
-                        Dim xdrBytes As Byte()
-                        OBLEVIO.NMEA0183.NMEAThreadHandler.getInstance.inject(resultLine)
-                        xdrBytes = System.Text.Encoding.ASCII.GetBytes(resultLine)
-                        AddLastFromWIB(xdrBytes)
-                    Next
-                End If
+                Try
+                    Dim xdrData = getXDRData()
+                    ' Without an XDR target the reading is still fetched and the two-second slot is
+                    ' used up, but nothing is injected or buffered.
+                    If Not IsNothing(_NMEA.XDR) Then
+                        For Each resultLine As String In xdrData
+                            Dim xdrBytes As Byte()
+                            OBLEVIO.NMEA0183.NMEAThreadHandler.getInstance.inject(resultLine)
+                            xdrBytes = System.Text.Encoding.ASCII.GetBytes(resultLine)
+                            AddLastFromWIB(xdrBytes)
+                        Next
+                    End If
+                Catch ex As Exception
+                    LogInfo("[WIBListenerThread.DoWork]: " & ex.ToString, eLogInfoType.error)
+                End Try
                 Threading.Thread.Sleep(100)
                 ' The loop ends once no child window is found under the main handle. That is the
                 ' case after the main window has been destroyed.
@@ -157,9 +161,9 @@ Public Class WIBListenerThread
                 End Select
             Loop Until ThreadFlag = TThreadFlag.taQuit
         Catch ex As Exception
-
+            LogInfo("[WIBListenerThread.DoWork]: " & ex.ToString, eLogInfoType.error)
         Finally
-            ' This also runs when the loop ends through an exception, which is swallowed above, so
+            ' This also runs when the loop ends through an exception, which is logged above, so
             ' ThreadFinished always turns True once the thread leaves.
             _ThreadFinished = True
         End Try
