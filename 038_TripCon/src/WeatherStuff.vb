@@ -53,8 +53,8 @@ Public Class WeatherStuff
             ' Nothing compares as the enum's zero value, which is taken as "no device". The buffer
             ' then stays empty.
             If Not device = Nothing Then
-                WIBReaderDll.WIB.ReadAllDataFromDevice()
                 Try
+                    WIBReaderDll.WIB.ReadAllDataFromDevice()
                     ' Old and storage devices get no pressure chart, only their message texts.
                     If Not device = WIBReaderDll.WIB.eDevice.WIBold And _
                        Not device = WIBReaderDll.WIB.eDevice.WIBstore Then
@@ -69,6 +69,7 @@ Public Class WeatherStuff
 
                 Catch ex As Exception
                     LogInfo("GetDataFromWeatherInfobox:" & ex.Message, eLogInfoType.error)
+                    errMsg = ex.Message
                 End Try
                 ' The device is closed even when reading messages threw, because the catch above
                 ' swallows the exception.
@@ -143,6 +144,12 @@ Public Class WeatherStuff
             'Breitengrad in dez. Grad konvertieren
             Dim latitude As Double = lat.Value / 60.0
             Dim longitude As Double = lon.Value / 60.0
+            If MainForm.it_PosLat_S.Checked Then
+                latitude = -latitude
+            End If
+            If MainForm.it_PosLon_W.Checked Then
+                longitude = -longitude
+            End If
             Dim language As String = String.Empty
             Select Case GetInstalledLanguage()
                 Case eAKInstallerLanguage.GB
@@ -235,16 +242,22 @@ Public Class WeatherStuff
                     language = "de"
             End Select
 
-            ' Spaces in the ship name are replaced by %20 so the label stays in one query
+            ' The ship name is escaped so the label stays in one query
             ' parameter.
-            Dim uri As String = String.Format("http://weather.openportguide.com/cgi-bin/weather.pl/weather.png?var=meteogram&t=1&nx={0}&ny={1}&lat={2}&lon={3}&unit=metric&lang={4}&label={5}&digits=3&position=DM", nx, ny, DblToStr(latitude), DblToStr(longitude), language, text).Replace(" ", "%20")
+            Dim uri As String = String.Format("http://weather.openportguide.com/cgi-bin/weather.pl/weather.png?var=meteogram&t=1&nx={0}&ny={1}&lat={2}&lon={3}&unit=metric&lang={4}&label={5}&digits=3&position=DM", nx, ny, DblToStr(latitude), DblToStr(longitude), language, System.Uri.EscapeDataString(text)).Replace(" ", "%20")
             LogInfo(uri, eLogInfoType.info)
             Dim webReq As Net.WebRequest = Net.WebRequest.Create(uri)
             ' WebRequest.Timeout is in milliseconds.
             webReq.Timeout = timeout
             Try
                 ' Returns Nothing on any failure. Web errors are logged only as info.
-                bmp = Image.FromStream(webReq.GetResponse().GetResponseStream())
+                Using resp As Net.WebResponse = webReq.GetResponse()
+                    Using rs As IO.Stream = resp.GetResponseStream()
+                        Using img As Image = Image.FromStream(rs)
+                            bmp = New Bitmap(img)
+                        End Using
+                    End Using
+                End Using
             Catch ex As Net.WebException
                 LogInfo(String.Format("openportguide.org WebException:{0}{1}", vbNewLine, ex.Message), eLogInfoType.info)
                 'eine Webexception brauchen wir nicht anzeigen im InfoService
@@ -393,7 +406,7 @@ Public Class WeatherStuff
         Dim maxdz As Date = Date.Now
         Dim ch As New ChartControl.Chart
         ' The loop reads at most up to index 2880.
-        For i As Integer = 0 To Math.Min(l, 2880)
+        For i As Integer = 0 To Math.Min(l - 1, 2880)
             Dim btde = WIBReaderDll.WIB.WIBGetBaroDataElement(i)
             Dim hh = GetBarometerHeightNN
             If hh.I > 0 Then
