@@ -36,20 +36,23 @@ Public Class XMLImporter
         ' Create an XmlReader with default settings
         Dim reader As XmlReader = XmlReader.Create(xml1)
         Dim sCurrentTag As String = String.Empty
+        Dim advanced As Boolean = False
 
         Dim rec = New TXMLEntry
         ' Elements match by name at any depth; a repeated element overwrites the earlier value,
         ' and an absent one leaves its field Nothing.
-        While reader.Read()
+        While advanced OrElse reader.Read()
+            advanced = False
             If reader.NodeType = XmlNodeType.Element Then
                 If reader.Name = "logevent" Then
                     rec.Logevent = reader.ReadElementString
-                End If
-                If reader.Name = "comment" Then
+                    advanced = True
+                ElseIf reader.Name = "comment" Then
                     rec.Comment = reader.ReadElementString
-                End If
-                If reader.Name = "imagefile" Then
+                    advanced = True
+                ElseIf reader.Name = "imagefile" Then
                     Dim filename = reader.ReadElementString
+                    advanced = True
                     If Not String.IsNullOrEmpty(filename) Then
                         ' A rooted name or ".." segments can point outside the import folder, so
                         ' the path must stay inside it and exist before ImageFile is set.
