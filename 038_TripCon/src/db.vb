@@ -40,7 +40,7 @@ Module db
             sError = String.Format("Sender: {0}{1}Fehler-Code: {2:X8}{1}Fehler-Nummer: {3:X8}{1}{4}{1}{5}{1}", sender, vbNewLine, ex.ErrorCode, ex.Number, ex.Message, sSQL)
         End If
         If sError.Length > 512 Then
-            sError = Mid(sError, 1, 600) & " ..." & vbNewLine
+            sError = Mid(sError, 1, 512) & " ..." & vbNewLine
         End If
         Return sError
     End Function
