@@ -545,7 +545,7 @@ Partial Public Class frmMain
                 End Select
 
                 If _WriteAutoLogEntry = False AndAlso chk_ALWassertiefe.CheckState = CheckState.Checked AndAlso chk_AutoLog.CheckState = CheckState.Checked Then
-                    lWtDepth = CalcWaterDepth.GetWassertiefe(lWtDepth)
+                    lWtDepth = CalcWaterDepth.GetWassertiefe(newWtDepth.Value)
                     Dim waterdepth As Double = edt_ALWassertiefe.Value
                     ' Hysteresis: an entry is armed when the depth is at or below the threshold
                     ' and the greatest depth since the last entry exceeded the threshold by 0.25.
@@ -611,7 +611,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub KameraBlink()
         If _SnapshotSeconds > 0 Then
-            Dim anzahlSekunden As Integer = _SnapshotInTime.Subtract(Now).Seconds
+            Dim anzahlSekunden As Integer = CInt(_SnapshotInTime.Subtract(Now).TotalSeconds)
             clive.gbx_Picture.Progress = CInt((anzahlSekunden * 100) / _SnapshotSeconds)
         Else
             ' When every entry needs a picture and no camera is selected, the frame blinks.
@@ -686,11 +686,10 @@ Partial Public Class frmMain
             If chk_AutoLog.Checked And Not Math.Floor(_ALIntervalMinute) = Math.Floor(oLogEntry.TripDZ.TimeOfDay.TotalMinutes) Then
                 _ALIntervalMinute = oLogEntry.TripDZ.TimeOfDay.TotalMinutes
                 WriteAutoLog(OBLEVIO.DBConnector.def.eLogEvent.AutoLog_Interval, Nothing)
+                ' An interval entry written in this tick replaces any trigger armed earlier in
+                ' this tick.
+                _WriteAutoLogEntry = False
             End If
-            ' This runs whenever the minute matches, even without a write. Any trigger armed
-            ' earlier in this tick is then dropped. Its state (baseline, low or high mark) has
-            ' already moved on, so that event is not raised again on the next tick.
-            _WriteAutoLogEntry = False
         End If
 
         If _WriteAutoLogEntry Then
@@ -723,7 +722,7 @@ Partial Public Class frmMain
                 ' as its name.
                 Dim httpReq As Net.WebRequest = Net.WebRequest.Create(String.Format("http://{0}/control/rcontrol?action=sound&soundfile={1}", CameraName, Soundfile))
                 Try
-                    httpReq.GetResponse()
+                    httpReq.GetResponse().Close()
                 Catch ex As Net.WebException
                 Catch ex As Exception
                     m_Tools.LogInfo(ex.Message, m_Tools.eLogInfoType.error, 0)
@@ -743,7 +742,7 @@ Partial Public Class frmMain
                 If m_Tools.Ping(CameraName) Then
                     Dim httpReq As Net.WebRequest = Net.WebRequest.Create(String.Format("http://{0}/control/rcontrol?action=userclick", CameraName))
                     Try
-                        httpReq.GetResponse()
+                        httpReq.GetResponse().Close()
                     Catch ex As Net.WebException
                     Catch ex As Exception
                         m_Tools.LogInfo(ex.Message, m_Tools.eLogInfoType.error, 0)
