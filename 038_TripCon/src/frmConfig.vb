@@ -135,7 +135,7 @@ Public Class frmConfig
 				Case WIBReaderDll.WIB.eDevice.WIB, WIBReaderDll.WIB.eDevice.WIBMinus, WIBReaderDll.WIB.eDevice.WIBPlus1, WIBReaderDll.WIB.eDevice.WIBPlus2
 					pnl_BarometerHeightNN.Visible = True
 				Case Else
-					pnl_BarometerHeightNN.Visible = True
+					pnl_BarometerHeightNN.Visible = False
 
 			End Select
 			' The device is only opened to probe its type and is closed again straight away.
