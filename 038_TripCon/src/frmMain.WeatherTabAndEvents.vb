@@ -118,7 +118,7 @@ Partial Public Class frmMain
                 ' passes silently.
                 If result > 0 Then
                     If chk_WEDeleteSource.Checked Then
-                        Dim WeatherPath As String = m_Tools.DirImportWeather
+                        Dim WeatherPath As String = weather.Filepath
                         Try
                             If weather.Filepath <> String.Empty Then
                                 ' The list item is removed only after the delete succeeds. If
@@ -659,6 +659,7 @@ Partial Public Class frmMain
         ' Auto logging is switched off before the form prepares to close, so no entries are
         ' written during the restore.
         chk_AutoLog.CheckState = CheckState.Unchecked
+        Dim formRenewed As Boolean = False
         Try
             PrepareToClose()
             SetSingleProgress(-1, TT.GetText(eLabelID.msg_bgwThread_ImportData))
@@ -677,6 +678,7 @@ Partial Public Class frmMain
                     DBImportFromXML.CopyTcr()
                     OpenLogFiles(True)
                     InitForm("PrepareDatabaseImport", True)
+                    formRenewed = True
                     MemorizeLastManualBackup()
                 End If
                 Dim lic = DBImportFromXML.GetLicinf()
@@ -689,8 +691,13 @@ Partial Public Class frmMain
         Catch ex As Exception
 
             m_Tools.LogInfo(ex.Message, m_Tools.eLogInfoType.[Error], 0)
+            DialogBox.Show(ex.Message, DlgStyle_Error, 0, 0)
 
         Finally
+            If Not formRenewed Then
+                OpenLogFiles(True)
+                InitForm("PrepareDatabaseImport", True)
+            End If
             SetFullSize(True)
 
         End Try
