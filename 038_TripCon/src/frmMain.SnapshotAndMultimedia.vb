@@ -88,6 +88,8 @@ Partial Public Class frmMain
                             If ShowImage Then
                                 DisposeObject(clive.pic_Image.Image)
                                 clive.pic_Image.Image = bmp
+                            Else
+                                DisposeObject(bmp)
                             End If
                         End If
                     End If
@@ -191,9 +193,9 @@ Partial Public Class frmMain
             With pic_WithMultimedia
                 .Size = New Size(16, 16)
                 Select Case MediaType
-                    ' Only PWEBM and MXG get the video icon. Every other type, including WAV,
+                    ' Only PWEBM, MXG and MP4 get the video icon. Every other type, including WAV,
                     ' shows the sound icon.
-                    Case eBinType.PWEBM, eBinType.MXG
+                    Case eBinType.PWEBM, eBinType.MXG, eBinType.MP4
                         .Image = ButtonPics.Images("video")
                     Case Else
                         .Image = ButtonPics.Images("sound")
@@ -222,6 +224,9 @@ Partial Public Class frmMain
         If API.mciSendStringA("open new type waveaudio alias capture", _ReturnString, 128, _CallBack) = 0 Then
             If API.mciSendStringA("record capture", _ReturnString, 128, _CallBack) = 0 Then
                 SetMediaRecording()
+            Else
+                API.mciSendStringA("close capture", _ReturnString, 128, _CallBack)
+                DialogBox.Show(TT.GetText(eLabelID.Konntekeinentonaufgezeichnetwerden), DlgStyle_Close, 0, 0)
             End If
         Else
             DialogBox.Show(TT.GetText(eLabelID.Konntekeinentonaufgezeichnetwerden), DlgStyle_Close, 0, 0)
@@ -529,7 +534,9 @@ Partial Public Class frmMain
             WavToWma(MediaFilename, Options)
         Catch ex As Exception
             DialogBox.Show(ex.Message, DlgStyle_Error, 0, 0)
+            SetMediaRecordingStopped()
             btn_ScrapMultimedia_Click(Me, New System.EventArgs)
+            Return
         End Try
         SetMediaRecordingStopped()
         SetWithMultimedia()
@@ -552,7 +559,7 @@ Partial Public Class frmMain
         End If
         WM_Description = New WMFSdk.WM_Attr("Description", WMFSdk.WMT_ATTR_DATATYPE.WMT_TYPE_STRING, TT.GetText(eLabelID.WMFAufzeichnungsdatum) & vbCrLf & FormatDateTime(Now(), DateFormat.GeneralDate))
         WM_Title = New WMFSdk.WM_Attr("Title", WMFSdk.WMT_ATTR_DATATYPE.WMT_TYPE_STRING, clive.TripInfo)
-        Return New WMFSdk.WM_Attr() {WM_Copyright, WM_CopyrightURL}
+        Return New WMFSdk.WM_Attr() {WM_Copyright, WM_CopyrightURL, WM_Author, WM_Description, WM_Title}
     End Function
 
     Private Sub PlayMultimedia(ByVal AudioData As IO.MemoryStream, ByVal MultimediaType As eBinType)
