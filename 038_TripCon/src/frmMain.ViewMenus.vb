@@ -17,7 +17,7 @@ Partial Public Class frmMain
     Private Sub CreateViewContextMenus(ByVal sender As Object)
         '-- 12.02.18 --> sender added for bug finding reasons
         Dim mySub = String.Format("{0}.CreateViewContextMenus", Me.Name)
-        Dim SubFunctionText As String = String.Format("{0} --> {1}.CreateViewContextMenus", IIf(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name)
+        Dim SubFunctionText As String = String.Format("{0} --> {1}.CreateViewContextMenus", If(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name)
         ' The same SubFunctionText is passed to StopDauerSubFunction, so both calls refer to one
         ' timing entry.
         Call StartSubFunction(SubFunctionText)
