@@ -82,6 +82,7 @@ Partial Public Class frmMain
 
         frm.init(aisBasicInfos, _ViewLogentry)
         frm.ShowDialog(Me)
+        m_main1.DisposeObject(frm)
     End Sub
 
     Private Sub btn_EditLogEntry_Click(sender As Object, e As EventArgs)
