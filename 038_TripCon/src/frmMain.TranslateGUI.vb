@@ -157,7 +157,7 @@ Partial Public Class frmMain
         ViewConsole.LabelHeaderSeegang = m_Translation.TT.GetText(76186)
         ViewConsole.fbKompassCourse.MainText = m_Translation.TT.GetText(76188)
         ViewConsole.LabelEtappe = m_Translation.TT.GetText(76193)
-        ViewConsole.LabelTripButton = m_Translation.TT.GetText(76182)
+        ViewConsole.LabelTripButton = m_Translation.TT.GetText(76194)
         ViewConsole.LabelHeaderComment = m_Translation.TT.GetText(76195)
         ViewConsole.LabelHeaderWassertemperatur = m_Translation.TT.GetText(76196)
         ViewConsole.LabelHeaderWassertiefe = m_Translation.TT.GetText(76197)
