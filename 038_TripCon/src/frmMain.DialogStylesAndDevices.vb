@@ -369,6 +369,7 @@ Partial Public Class frmMain
             _SelectedCamera = value
             ' value must not be Nothing, because it is dereferenced here before any type check.
             clive.gbx_Picture.Text = value.Comment
+            Dim pConnectFailed As Boolean = False
 
             Select Case value.Type
 
@@ -419,13 +420,15 @@ Partial Public Class frmMain
                     Try
                         ' The GoPro is only connected when it reports itself available. Otherwise
                         ' the user gets a message, and the picture style chosen above remains.
-                        ' Exceptions from connecting are swallowed.
+                        ' Exceptions from connecting are reported.
                         If GoProHero5.isAvailable Then
                             ax_RTSP.connect(Me.Handle, GoProHero5.getStreamUrl(), value.Name)
                         Else
                             MessageBox.Show(m_Translation.TT.GetText(eLabelID.GoProHero5_NotAvailable))
                         End If
                     Catch ex As Exception
+                        pConnectFailed = True
+                        DialogBox.Show(ex.Message, Me.DlgStyle_Close, 0, 0)
                     End Try
 
                 Case eCameraType.CAM_GOFREE
@@ -439,7 +442,9 @@ Partial Public Class frmMain
                     End If
                     Try
                         ax_GoFree.connect(Me.Handle, value.Name, value.Comment)
-                    Catch
+                    Catch ex As Exception
+                        pConnectFailed = True
+                        DialogBox.Show(ex.Message, Me.DlgStyle_Close, 0, 0)
                     End Try
 
                 Case eCameraType.CAM_MANUEL
@@ -468,6 +473,7 @@ Partial Public Class frmMain
                                 clive.gbx_Picture.ContextMenuStrip = Nothing
                                 clive.gbx_Picture.Text = f.Name
                                 dataImage.Save(Me._ManuellSnapshot, Drawing.Imaging.ImageFormat.Bmp)
+                                dataImage.Dispose()
                                 clive.pic_Image.Image = GetImageFromStream(Me._ManuellSnapshot)
                                 Me.pWithManSnapshot = True
 
@@ -499,7 +505,7 @@ Partial Public Class frmMain
             Select Case Me.getSelectedCameraType
                 Case eCameraType.CAM_WEBCAM, eCameraType.CAM_MXPEG, eCameraType.CAM_GOFREE, eCameraType.CAM_GOPROHERO5
                     'oktober2010
-                    clive.btn_CapturePicture.Enabled = True
+                    clive.btn_CapturePicture.Enabled = Not pConnectFailed
 
                 Case Else
                     clive.btn_CapturePicture.Enabled = False
@@ -516,7 +522,7 @@ Partial Public Class frmMain
             _ShowSnapShot = value
 
             ' True always disables the live view. False picks the view from the camera type; any
-            ' type not listed here, including GoPro and no camera, gets Manual.
+            ' type not listed here, including no camera, gets Manual.
             If value Then
                 clive.PictureStyle = uc_Console.ePictureStyle.Disable
             Else
@@ -526,6 +532,8 @@ Partial Public Class frmMain
                     clive.PictureStyle = uc_Console.ePictureStyle.MxPEG
                 ElseIf Me.getSelectedCameraType = eCameraType.CAM_GOFREE Then
                     clive.PictureStyle = uc_Console.ePictureStyle.GoFree
+                ElseIf Me.getSelectedCameraType = eCameraType.CAM_GOPROHERO5 Then
+                    clive.PictureStyle = uc_Console.ePictureStyle.GoPro
                 Else
                     clive.PictureStyle = uc_Console.ePictureStyle.Manual
                 End If
