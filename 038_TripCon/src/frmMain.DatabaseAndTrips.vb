@@ -244,13 +244,15 @@ Partial Public Class frmMain
   End Sub
 
   ''' <summary>
-  ''' Autolog is switched off and the form is torn down before the database file is replaced. Log
-  ''' files, the form and the backup date are renewed only when RestoreDatabase returns True.
+  ''' Autolog is switched off and the form is torn down before the database file is replaced. The
+  ''' backup date is renewed only when RestoreDatabase returns True; log files and the form are
+  ''' renewed in every case.
   ''' Exceptions are logged rather than rethrown, and SetFullSize runs in every case.
   ''' </summary>
   Friend Sub PrepareDatabaseRestore(filename As String)
     SetSmallSize()
     chk_AutoLog.CheckState = CheckState.Unchecked
+    Dim formRenewed As Boolean = False
 
     Try
       'FormTabs Hide() und Dispose(), alle Variablen freigeben
@@ -259,6 +261,7 @@ Partial Public Class frmMain
       If db.RestoreDatabase(filename) Then
         OpenLogFiles(True)
         InitForm("DBRestore", True)
+        formRenewed = True
         ' A freshly restored database counts as backed up, which resets the reminder.
         MemorizeLastManualBackup()
       End If
@@ -266,6 +269,10 @@ Partial Public Class frmMain
     Catch ex As Exception
       LogInfo(ex.Message, eLogInfoType.error, 0)
     Finally
+      If Not formRenewed Then
+        OpenLogFiles(True)
+        InitForm("DBRestore", True)
+      End If
       SetFullSize(True)
     End Try
   End Sub
@@ -503,6 +510,7 @@ Partial Public Class frmMain
 
       Dim frmConfig = New frm_DataSource
       frmConfig.ShowDialog(CType(Me, IWin32Window))
+      m_main1.DisposeObject(frmConfig)
     End If
     If sender.Equals(btn_ConfigUnits) Then
       'Einheiten können sich ändern
@@ -766,7 +774,7 @@ Partial Public Class frmMain
     If oLogEntry.GroundSpeed IsNot Nothing Then
       Dim SGM As Double = oLogEntry.GroundSpeed.Value
       If it_WindSchein.Checked And oLogEntry.TrueWind Is Nothing Then
-        If oLogEntry.ApparentWind IsNot Nothing Then
+        If oLogEntry.ApparentWind IsNot Nothing AndAlso oLogEntry.GroundCourse IsNot Nothing Then
           With oLogEntry.ApparentWind
             Dim RichtungApparent As Double = .Direction
             Dim SpeedApparent As Double = .Speed
