@@ -34,6 +34,15 @@ Public Class frmPersons
 
             ' entferne aus aktueller Übersicht
             Me.UcPersonListe1.removePerson(person)
+            For i As Integer = 0 To lst_Skipper.Items.Count - 1
+                If CType(lst_Skipper.Items(i), DC_Person).ID = person.ID Then
+                    lst_Skipper.Items.RemoveAt(i)
+                    Exit For
+                End If
+            Next
+            If lst_Skipper.SelectedItem Is Nothing AndAlso lst_Skipper.Items.Count > 0 Then
+                lst_Skipper.SelectedIndex = 0
+            End If
         End If
 
     End Sub
