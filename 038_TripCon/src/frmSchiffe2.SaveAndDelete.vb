@@ -173,7 +173,14 @@ Partial Public Class frmSchiffe2
                 Call SaveShipImage(MyName, Ship)
 
                 'ShipSails bzw. Antrieb und die ShipEngine abspeichern
-                Call UpdateAntriebAndEquipment(MyName, Ship)
+                Try
+                    Call UpdateAntriebAndEquipment(MyName, Ship)
+                Catch ex As Exception
+                    DialogBox.Show(m_Translation.TT.GetText(74211), DlgStyle_Error, 0, 0)
+                    _ErrorOnSave = True
+                    StopDauerSubFunction(SubName)
+                    Return
+                End Try
 
                 _ErrorOnSave = False
                 ' _Changed is cleared only on a successful save. Both failure paths set
@@ -231,8 +238,8 @@ Partial Public Class frmSchiffe2
     ''' <summary>
     ''' Writes the three list sections to the database by comparing them with the stored rows. Items
     ''' not yet stored are inserted, items already stored are left alone, and stored rows no longer
-    ''' in a list are deleted. Each section has its own empty Catch, so a failure ends only that
-    ''' section and the next one still runs.
+    ''' in a list are deleted. A failure in the propulsion or equipment section is passed on to the
+    ''' caller. The reservoir section has its own empty Catch.
     ''' </summary>
     Private Sub UpdateAntriebAndEquipment(ByVal sender As Object, ByVal Ship As DC_Ship)
         StartSubFunction(String.Format("{0} --> {1}.UpdateAntriebAndEquipment", IIf(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name))
@@ -315,6 +322,7 @@ Partial Public Class frmSchiffe2
                 db.DK_ShipEngine.Delete(EngineTest)
             Next
         Catch ex As Exception
+            Throw
         End Try
         '-- Ende Antrieb ---------------------------------------------------------------------------------------------------------
 
@@ -353,6 +361,7 @@ Partial Public Class frmSchiffe2
                 db.DK_ShipConfig.Delete(ConfigTest)
             Next
         Catch ex As Exception
+            Throw
         End Try
         '-- Ende ShipConfig (Equipment) ---------------------------------------------------------------------------------------------------------
 
@@ -439,6 +448,7 @@ Partial Public Class frmSchiffe2
     Private Sub btn_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Delete.Click
         Dim MyName As String = String.Format("{0}.btn_Delete_Click", Me.Name)
         Dim SubName As String = String.Format("{0} --> {1}.btn_Delete_Click", IIf(Not IsNothing(sender), sender.ToString, "[Sender is Nothing]"), Me.Name)
+        StartSubFunction(SubName)
         Dim Ship As DC_Ship
         Dim ret As Integer
 
