@@ -14,81 +14,83 @@ Partial Public Class frmSchiffe2
 
         lst_AddAntrieb.BeginUpdate()
         Try
-            ' A selected entry in lst_AntriebType is needed here. The Finally block still closes
+            ' With no entry selected in lst_AntriebType the catalogue stays empty. The Finally block still closes
             ' the update block if building the list throws.
             Dim x As DV_ParamValue = CType(lst_AntriebType.SelectedItem, DV_ParamValue)
-            Select Case x.LabelID
-                ' Wing and genna sails load only the sails of the chosen sail type, while engines
-                ' load the full engine list without a filter.
-                Case def.eLabelID.SailType_Wing, def.eLabelID.SailType_Genna
-                    '---------------------------------------------------------------
-                    ' Boot hat nur Segel
-                    '---------------------------------------------------------------
-                    TTip.SetToolTip(lst_Antrieb, """R ""- Rollreff" & vbCrLf & """B"" - Bindereff" & vbCrLf & """-"" - kein Reff")
-                    TTip.SetToolTip(lst_AddAntrieb, """R ""- Rollreff" & vbCrLf & """B"" - Bindereff" & vbCrLf & """-"" - kein Reff")
+            If x IsNot Nothing Then
+                Select Case x.LabelID
+                    ' Wing and genna sails load only the sails of the chosen sail type, while engines
+                    ' load the full engine list without a filter.
+                    Case def.eLabelID.SailType_Wing, def.eLabelID.SailType_Genna
+                        '---------------------------------------------------------------
+                        ' Boot hat nur Segel
+                        '---------------------------------------------------------------
+                        TTip.SetToolTip(lst_Antrieb, """R ""- Rollreff" & vbCrLf & """B"" - Bindereff" & vbCrLf & """-"" - kein Reff")
+                        TTip.SetToolTip(lst_AddAntrieb, """R ""- Rollreff" & vbCrLf & """B"" - Bindereff" & vbCrLf & """-"" - kein Reff")
 
-                    Dim l_listeSegel As List(Of DC_SailReduced) = db.DK_Sails.GetListeSegel(CInt(x.LabelID))
-                    For i As Integer = 0 To l_listeSegel.Count - 1
-                        Dim y As New fbListBox.TImageItem
-                        y.Item = l_listeSegel.Item(i)
-                        y.Enabled = True
+                        Dim l_listeSegel As List(Of DC_SailReduced) = db.DK_Sails.GetListeSegel(CInt(x.LabelID))
+                        For i As Integer = 0 To l_listeSegel.Count - 1
+                            Dim y As New fbListBox.TImageItem
+                            y.Item = l_listeSegel.Item(i)
+                            y.Enabled = True
 
-                        ' Catalogue entries already assigned to the boat are greyed out by
-                        ' comparing SailID. GetType Is matches the exact type only, so engine
-                        ' entries in the same list are passed over.
-                        For j As Integer = 0 To lst_Antrieb.Items.Count - 1
-                            Dim z As fbListBox.TImageItem = CType(lst_Antrieb.Items.Item(j), fbListBox.TImageItem)
-                            If CType(z.Item, Object).GetType Is GetType(DV_ShipSail) Then
-                                If CType(CType(z.Item, Object), DV_ShipSail).SailNameReduced.SailID = l_listeSegel.Item(i).SailID Then
-                                    y.Enabled = False
+                            ' Catalogue entries already assigned to the boat are greyed out by
+                            ' comparing SailID. GetType Is matches the exact type only, so engine
+                            ' entries in the same list are passed over.
+                            For j As Integer = 0 To lst_Antrieb.Items.Count - 1
+                                Dim z As fbListBox.TImageItem = CType(lst_Antrieb.Items.Item(j), fbListBox.TImageItem)
+                                If CType(z.Item, Object).GetType Is GetType(DV_ShipSail) Then
+                                    If CType(CType(z.Item, Object), DV_ShipSail).SailNameReduced.SailID = l_listeSegel.Item(i).SailID Then
+                                        y.Enabled = False
+                                    End If
                                 End If
-                            End If
+                            Next
+
+                            ' Reff-Button
+                            Select Case l_listeSegel.Item(i).ReefTypeLabelID
+                                Case def.eLabelID.Reff_NoRoller
+                                    y.Image = CType(ButtonPics.Images(7), Bitmap)
+                                Case def.eLabelID.Reff_SailLuff
+                                    y.Image = CType(ButtonPics.Images(8), Bitmap)
+                                Case def.eLabelID.Reff_InnerForstay
+                                    y.Image = CType(ButtonPics.Images(9), Bitmap)
+                            End Select
+
+                            lst_AddAntrieb.Items.Add(y)
                         Next
 
-                        ' Reff-Button
-                        Select Case l_listeSegel.Item(i).ReefTypeLabelID
-                            Case def.eLabelID.Reff_NoRoller
-                                y.Image = CType(ButtonPics.Images(7), Bitmap)
-                            Case def.eLabelID.Reff_SailLuff
-                                y.Image = CType(ButtonPics.Images(8), Bitmap)
-                            Case def.eLabelID.Reff_InnerForstay
-                                y.Image = CType(ButtonPics.Images(9), Bitmap)
-                        End Select
 
-                        lst_AddAntrieb.Items.Add(y)
-                    Next
+                    Case def.eLabelID.SailType_Motor
+                        '---------------------------------------------------------------
+                        ' Boot hat nur Motoren
+                        '---------------------------------------------------------------
+                        TTip.SetToolTip(lst_Antrieb, "")
+                        TTip.SetToolTip(lst_AddAntrieb, "")
 
+                        Dim l_listeMotor As List(Of DC_Engine) = db.DK_Engine.GetListeEngine
+                        For i As Integer = 0 To l_listeMotor.Count - 1
+                            Dim y As New fbListBox.TImageItem
+                            y.Item = l_listeMotor.Item(i)
+                            y.Enabled = True
 
-                Case def.eLabelID.SailType_Motor
-                    '---------------------------------------------------------------
-                    ' Boot hat nur Motoren
-                    '---------------------------------------------------------------
-                    TTip.SetToolTip(lst_Antrieb, "")
-                    TTip.SetToolTip(lst_AddAntrieb, "")
-
-                    Dim l_listeMotor As List(Of DC_Engine) = db.DK_Engine.GetListeEngine
-                    For i As Integer = 0 To l_listeMotor.Count - 1
-                        Dim y As New fbListBox.TImageItem
-                        y.Item = l_listeMotor.Item(i)
-                        y.Enabled = True
-
-                        ' Same greying rule for engines, compared by Engine.ID. Sail entries in
-                        ' lst_Antrieb are passed over by the exact type check.
-                        For j As Integer = 0 To lst_Antrieb.Items.Count - 1
-                            Dim z As fbListBox.TImageItem = CType(lst_Antrieb.Items.Item(j), fbListBox.TImageItem)
-                            If CType(z.Item, Object).GetType Is GetType(DV_ShipEngine) Then
-                                If CType(CType(z.Item, Object), DV_ShipEngine).Engine.ID = l_listeMotor.Item(i).ID Then
-                                    y.Enabled = False
+                            ' Same greying rule for engines, compared by Engine.ID. Sail entries in
+                            ' lst_Antrieb are passed over by the exact type check.
+                            For j As Integer = 0 To lst_Antrieb.Items.Count - 1
+                                Dim z As fbListBox.TImageItem = CType(lst_Antrieb.Items.Item(j), fbListBox.TImageItem)
+                                If CType(z.Item, Object).GetType Is GetType(DV_ShipEngine) Then
+                                    If CType(CType(z.Item, Object), DV_ShipEngine).Engine.ID = l_listeMotor.Item(i).ID Then
+                                        y.Enabled = False
+                                    End If
                                 End If
-                            End If
+                            Next
+
+                            ' Every engine gets the same image.
+                            y.Image = CType(ButtonPics.Images(16), Bitmap)
+
+                            lst_AddAntrieb.Items.Add(y)
                         Next
-
-                        ' Every engine gets the same image.
-                        y.Image = CType(ButtonPics.Images(16), Bitmap)
-
-                        lst_AddAntrieb.Items.Add(y)
-                    Next
-            End Select
+                End Select
+            End If
         Finally
             ' EndUpdate sits in Finally so the list always ends the update block, even after an
             ' error while loading.
