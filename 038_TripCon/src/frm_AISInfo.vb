@@ -207,7 +207,6 @@ Public Class frm_AISInfo
       For Each pair In aisData.dict
 
         updateList(pair.Value)
-        osm.addAisEntry(pair.Value)
       Next
 
     Else
