@@ -106,13 +106,14 @@ Public Class frm_AddCamera
         SaveAndClose()
     End Sub
     Private Sub SaveAndClose()
-        ' GetCamera returns Nothing for an empty name or an invalid IP, and then nothing is
-        ' inserted.
+        ' GetCamera returns Nothing for an empty name, and then nothing is inserted. An invalid IP
+        ' shows an error and keeps the dialog open.
         Dim c As DBConnector.def.DC_Camera = GetCamera()
         If (Not c Is Nothing) Then
             If ((c.Type = DBConnector.def.eCameraType.MobotixIP) And Not IsValidIPAddress(c.Name)) Then
                 Dim obj As TripCon.Classes.DialogStyle = MainForm.Get_DlgStyle_Close(Me)
                 TripCon.Classes.DialogBox.Show(TT.GetText(DBConnector.def.eLabelID.ERR_INVALID_IP), obj, 0, 0)
+                Return
             Else
                 db.DK_Camera.Insert(c)
             End If
@@ -135,7 +136,7 @@ Public Class frm_AddCamera
             End If
         ElseIf (rbtn_Mobotix.Checked) Then
             txt = Trim(edt_IPAddress.Text)
-            If IsValidIPAddress(txt) Then
+            If (Not String.IsNullOrEmpty(txt)) Then
                 c = New DBConnector.def.DC_Camera
                 c.Name = txt
                 c.Type = DBConnector.def.eCameraType.MobotixIP
