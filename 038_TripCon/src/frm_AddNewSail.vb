@@ -60,11 +60,11 @@ Public Class frm_AddNewSail
         End If
     End Sub
     Private Sub btn_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Save.Click
-        If myTrim(edt_SailBezeichnung.Text) <> "" Then
+        If myTrim(edt_SailBezeichnung.Text) <> "" AndAlso lst_ReefType.SelectedItem IsNot Nothing Then
             Dim tmp As New DV_SailAdd
             tmp.Name = edt_SailBezeichnung.Text
-            ' A reef type must be selected and _SailType must be set, since both are used without
-            ' a check.
+            ' A reef type must be selected (checked above) and _SailType must be set, since it is
+            ' used without a check.
             tmp.ReefType = CType(CType(lst_ReefType.SelectedItem, fbComboBox.TImgItem).Item, DV_ParamValue).ID
             tmp.SailType = _SailType.ID
             db.DK_Sails.Insert(tmp, True)
@@ -107,6 +107,7 @@ Public Class frm_AddNewSail
                 End If
 
             End If
+            grfx.Dispose() : fnt.Dispose()
 
         End If
     End Sub
@@ -122,6 +123,9 @@ Public Class frm_AddNewSail
             CType(sender, TextBox).SelectAll()
             FocusedObject = sender
         End If
+    End Sub
+    Private Sub Handle_TextLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles edt_SailBezeichnung.Leave
+        FocusedObject = Nothing
     End Sub
 
 #End Region
