@@ -8,6 +8,7 @@ Public Class frm_AddPicture
 
     Public Sub New(ByVal Titeltext As String)
         InitializeComponent()
+        Me.KeyPreview = True
         ' Set after InitializeComponent, which would otherwise overwrite it with the designer
         ' title; TranslateGUI leaves the title alone.
         Me.Text = Titeltext
