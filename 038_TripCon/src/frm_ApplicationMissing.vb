@@ -12,6 +12,7 @@ Public Class frm_ApplicationMissing
 
     Public Sub New()
         InitializeComponent()
+        Me.KeyPreview = True
     End Sub
 
 #Region "Handles"
