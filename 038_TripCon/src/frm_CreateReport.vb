@@ -5,6 +5,7 @@ Public Class frm_CreateReport
     Private _TitelLabelID As OBLEVIO.DBConnector.def.eLabelID
     Private _WaitInfoLabelID As OBLEVIO.DBConnector.def.eLabelID
     Private sw As New Stopwatch
+    Private _FixedTitel As Boolean = False
     Private ReportProcess As Process
     Private WithEvents tmr_ProcessExited As New Timer With {.Interval = 500}
 
@@ -29,11 +30,12 @@ Public Class frm_CreateReport
     End Sub
 
     ''' <summary>
-    ''' Load still runs TranslateGUI, which replaces this title.
+    ''' Load skips TranslateGUI, so this title stays.
     ''' </summary>
     Public Sub New(ByVal Titel As String)
         InitializeComponent()
         Text = Titel
+        _FixedTitel = True
     End Sub
 
 #Region "Form"
@@ -46,7 +48,7 @@ Public Class frm_CreateReport
     End Sub
 
     Private Sub frm_CreateReport_Load(sender As Object, e As EventArgs) Handles Me.Load
-        TranslateGUI()
+        If Not _FixedTitel Then TranslateGUI()
     End Sub
 
     Private Sub TranslateGUI()
