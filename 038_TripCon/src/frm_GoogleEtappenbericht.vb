@@ -50,9 +50,7 @@ Public Class frm_GoogleEtappenbericht
         Dim ViewAutolog As Boolean = chk_ViewAutolog.Checked
         Dim LabelingLogevent As Boolean = chk_LabelingLogevent.Checked
         Dim LabelingStartAndDestination As Boolean = chk_LabelingStartAndDestination.Checked
-        For i As Integer = 0 To _TripID.Count - 1
-            GenerateKML(ViewAutolog, LabelingLogevent, LabelingStartAndDestination)
-        Next i
+        GenerateKML(ViewAutolog, LabelingLogevent, LabelingStartAndDestination)
         Me.Enabled = True ' under Mono, Close leaves a disabled modal form open
         Me.Close()
     End Sub
@@ -112,10 +110,12 @@ Public Class frm_GoogleEtappenbericht
                 Dim LastTripID As Integer = _TripID(_TripID.Count - 1)
                 Dim ForceNewPlacemark As Boolean = False
 
-                ' Only _TripID(0) is loaded here. It gets the Start style only when it equals
+                ' Each ID is loaded in turn. A trip gets the Start style only when it equals
                 ' FirstTripID and the Ziel style only when it equals LastTripID, so a single ID
                 ' gets both.
-                Dim Trip As DC_GoogleTrip = db.DK_Log.GetGoogleTrip(_TripID(0))
+                Dim Trip As DC_GoogleTrip = Nothing
+                For Each CurTripID As Integer In _TripID
+                Trip = db.DK_Log.GetGoogleTrip(CurTripID)
                 _TrackInfo = db.DK_TrackInfo.GetGoogleLinePoints(Trip.TripID)
                 ' Seeds the last position with the first track point, so the first line that
                 ' prepends the last position does not start at NaN.
@@ -189,6 +189,7 @@ Public Class frm_GoogleEtappenbericht
                     Next 'Log
                     ForceNewPlacemark = False
                 End If 'GPS>0
+                Next 'Trip
 
                 kml.close()
                 Dim fi As New System.IO.FileInfo(KMLFileName)
@@ -206,9 +207,9 @@ Public Class frm_GoogleEtappenbericht
                         End If
 
                     Else
-                        ' StartOrt and ZielOrt go into the folder name unchanged, after a
-                        ' yyyyMMdd_HHmmss timestamp.
-                        Dim DstFileName As String = String.Format("{0:yyyyMMdd_HHmmss}_{1}-{2}", Now, Trip.StartOrt, Trip.ZielOrt)
+                        ' StartOrt and ZielOrt go into the folder name with characters invalid in
+                        ' file names replaced, after a yyyyMMdd_HHmmss timestamp.
+                        Dim DstFileName As String = String.Format("{0:yyyyMMdd_HHmmss}_{1}-{2}", Now, CleanFileName(Trip.StartOrt), CleanFileName(Trip.ZielOrt))
                         Dim DstPath As String = _ExportPath & DstFileName
                         ' The whole temp folder, with the KML and the exported images, becomes the
                         ' saved report. The temp folder is gone after this.
@@ -327,9 +328,8 @@ Public Class frm_GoogleEtappenbericht
                 ' distinct.
                 pm.ID = "pm_st" & Trip.TripID
                 kml.AddPlacemark(pm, Trip.StartStyleUrl, PlacemarkName, Latitude, Longitude, Nothing)
-            End If
 
-            If Trip.IsLast Then
+            ElseIf Trip.IsLast Then
                 If LabelingStartAndDestination Then PlacemarkName = Trip.ZielOrt
                 UTC = m_Translation.TT.convertDateTime(Trip.BisDZ)
                 Dim TimeUtc As String = Format(UTC, "dd.MM.yyyy HH:mm")
@@ -363,6 +363,14 @@ Public Class frm_GoogleEtappenbericht
             End If
         End If
         Return imgData
+    End Function
+
+    Private Function CleanFileName(ByVal Name As String) As String
+        If IsNothing(Name) Then Return String.Empty
+        For Each c As Char In Path.GetInvalidFileNameChars()
+            Name = Name.Replace(c, "_"c)
+        Next
+        Return Name
     End Function
 
     Private Function GetImageData(ByVal Filename As String, ByVal w As Integer, ByVal h As Integer) As String
