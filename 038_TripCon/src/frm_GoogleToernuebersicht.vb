@@ -161,13 +161,14 @@ Public Class frm_GoogleToernuebersicht
         ' With no trips in the period nothing is written, and the form still closes afterwards.
         If trips.Count > 0 Then
             Cursor = Cursors.WaitCursor
+            Dim kml As GoogleEarth.GoogleEarth = Nothing
             Try
                 ' The images are written into the same temp folder as the file, so they are moved
                 ' with it.
                 m_Tools.ExportGoogleImages(ExportPathTemp)
 
                 Dim sFile As String = System.IO.Path.Combine(ExportPathTemp, m_Tools.KMLFileName)
-                Dim kml As GoogleEarth.GoogleEarth = New GoogleEarth.GoogleEarth(sFile)
+                kml = New GoogleEarth.GoogleEarth(sFile)
                 Call InitStyles(kml)
                 ' The first and last trips are taken in list order. With a single trip both IDs
                 ' are equal, so that trip gets the start style and also a destination mark.
@@ -204,6 +205,7 @@ Public Class frm_GoogleToernuebersicht
                 Next
 
                 kml.close()
+                kml = Nothing
 
                 Dim fInfo As FileInfo = New FileInfo(sFile)
                 ' An empty file is neither opened nor moved.
@@ -246,6 +248,9 @@ Public Class frm_GoogleToernuebersicht
                     End If
                 End If
             Finally
+                If kml IsNot Nothing Then
+                    kml.close()
+                End If
                 Cursor = Cursors.Default
             End Try
         End If
