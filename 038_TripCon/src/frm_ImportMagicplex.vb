@@ -48,12 +48,12 @@ Public Class frm_ImportMagicplex
                 Dim dlgStyle As DialogStyle = MainForm.Get_DlgStyle_Close(Me)
                 DialogBox.Show(TT.GetText(def.eLabelID.LFF_IPAddress_Not_Avalible), dlgStyle, 0, 0)
             End If
-            Me.edt_IPAddress.Enabled = True
-            btn_OK.Enabled = True
-            btn_Cancel.Enabled = True
         Finally
             ' In Finally so the wait cursor is reset even if a check throws.
             Me.Cursor = Cursors.Default
+            Me.edt_IPAddress.Enabled = True
+            btn_OK.Enabled = True
+            btn_Cancel.Enabled = True
         End Try
         Return connOK
     End Function
