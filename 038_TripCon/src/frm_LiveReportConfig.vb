@@ -301,8 +301,8 @@ Public Class frm_LiveReportConfig
                     chk.Checked = True
                     Me.pnl_FTP.Enabled = True
                 Else
-                    LiveReportStuff.SendToCustomFTP = True
-                    chk.Checked = True
+                    LiveReportStuff.SendToCustomFTP = False
+                    chk.Checked = False
                     Me.pnl_FTP.Enabled = Me.chk_FTPSendToTripCon.Checked
                     MessageBox.Show(m_Translation.TT.GetText(def.eLabelID.LiveReportConfig_SendToTripConError), "", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
