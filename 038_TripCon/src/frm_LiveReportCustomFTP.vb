@@ -10,6 +10,7 @@ Public Class frm_LiveReportCustomFTP
     End Sub
 
     Private Sub frm_QuestWebReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         TranslateGUI()
         SetFTPConnectionInfo()
     End Sub
