@@ -69,6 +69,7 @@ Public Class frm_LiveReportTwitter
                     ' Failed verification writes empty strings for both values, replacing any
                     ' token stored before.
                     SaveAccessTokenAndVerifier("", "")
+                    DialogResult = Windows.Forms.DialogResult.Cancel
                 End If
             End If
         End If
