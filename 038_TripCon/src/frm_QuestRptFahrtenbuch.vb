@@ -60,6 +60,16 @@ Public Class frm_QuestRptFahrtenbuch
         End If
     End Sub
 
+    ''' <summary>
+    ''' Enter in the text boxes is passed on to KeyDown, which moves the focus, instead of clicking the default button.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+        If (keyData = Keys.Enter) AndAlso (edt_Inhaber.Focused OrElse edt_Verein.Focused) Then
+            Return False
+        End If
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
     Private Sub btn_Close_Click(sender As Object, e As EventArgs) Handles _
         btn_Close.Click
         Me.Close()
