@@ -159,6 +159,10 @@ Public Class frm_QuestRptToernbericht
 
     End Sub
 
+    Private Sub Handle_TextLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles edt_Toern.Leave
+        FocusedObject = Nothing
+    End Sub
+
     Private Sub TranslateGUI()
 
         Me.btn_CreateBericht.Text = TT.GetText(eLabelID.Value_10006)
