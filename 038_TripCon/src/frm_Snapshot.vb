@@ -9,6 +9,8 @@ Public Class frm_Snapshot
 
     Private ReinitWebcamOnClose As Boolean
 
+    Private TmpImageFiles As New System.Collections.Generic.List(Of String)
+
 
     ''' <summary>
     ''' Holds the captured picture after OK; Nothing after Cancel or Discard.
@@ -49,14 +51,14 @@ Public Class frm_Snapshot
 
 
     Private Sub frm_Snapshot_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        DlgStyle_Close = MainForm.Get_DlgStyle_Close(Me)
-
         TranslateGUI()
 
         If MainForm Is Nothing Then
             SetWithoutCamera()
             Exit Sub
         End If
+
+        DlgStyle_Close = MainForm.Get_DlgStyle_Close(Me)
 
         Select Case MainForm.getSelectedCameraType
           Case eCameraType.none
@@ -77,8 +79,7 @@ Public Class frm_Snapshot
             pnl_MxPEG.Visible = True
 
             pnl_MxPEG.IP = MainForm.SelectedCamera.Name
-          Case eCameraType.mobotixV2
-          Case eCameraType.networkCam
+          Case eCameraType.mobotixV2, eCameraType.networkCam
             pnl_LifePic.Visible = True
             pnl_MxPEG.Visible = False
 
@@ -169,8 +170,11 @@ Public Class frm_Snapshot
 
     Private Sub pic_Snapshot_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pic_Snapshot.Click
         If Not IsNothing(pic_Snapshot.Image) Then
-            Dim TmpFile As String = ChangeFileExt(My.Computer.FileSystem.GetTempFileName, "." & TT.GetText(49900))
+            Dim TmpBase As String = My.Computer.FileSystem.GetTempFileName
+            Dim TmpFile As String = ChangeFileExt(TmpBase, "." & TT.GetText(49900))
+            File.Delete(TmpBase)
             pic_Snapshot.Image.Save(TmpFile)
+            TmpImageFiles.Add(TmpFile)
 
             Dim Process1 As Process = Process.Start(TmpFile)
             ' Process.Start can return Nothing when the file is handed to an already running
@@ -179,6 +183,16 @@ Public Class frm_Snapshot
                 Process1.WaitForInputIdle()
             End If
         End If
+    End Sub
+
+    Private Sub frm_Snapshot_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        For Each f As String In TmpImageFiles
+            Try
+                File.Delete(f)
+            Catch ex As IOException
+            Catch ex As UnauthorizedAccessException
+            End Try
+        Next
     End Sub
 
     Private Sub btn_OK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_OK.Click
