@@ -95,6 +95,7 @@ Public Class frm_TripConclude
                 pLSTankVol.AddMotorHeader()
                 Dim motorStundenEnde As Decimal?
                 For Each EngineStart As DC_HoursOfMotoring In AktTrip.MotorHoursOnStart
+                    motorStundenEnde = Nothing
                     If Motorstunden.ContainsKey(EngineStart.Engine.ID) Then
                         ' The end value is the hours calculated for this trip plus the engine's
                         ' counter at start, e.g. 1250.5 + 3.5 = 1254.0.
