@@ -146,7 +146,9 @@ Public Class frm_TripStart
 
         If _LastTrip.ID > 0 Then
             SelectLastShip(_LastTrip.Ship.ID)
-            SelectLastSkipper(_LastTrip.Skipper.ID)
+            If Not _LastTrip.Skipper Is Nothing Then
+                SelectLastSkipper(_LastTrip.Skipper.ID)
+            End If
 
             edt_Startort.Text = _LastTrip.ToLocation
             edt_Zielort.Text = ""
@@ -335,6 +337,7 @@ Public Class frm_TripStart
             End Try
         Catch ex As Exception
             Me.btn_StartTrip.Enabled = True
+            DialogBox.Show(ex.Message, MainForm.Get_DlgStyle_Close(Me), 0, 0)
         Finally
             MainForm.tmr_GetNMEA.Start()
             StopDauerSubFunction(info)
