@@ -251,8 +251,8 @@ Public Class frm_TripViewAddEdit
       lst_Revier.Enabled = True
       dtp_StartDate.Enabled = False
       dtp_StartTime.Enabled = False
-      dtp_ZielDate.Enabled = True
-      dtp_ZielTime.Enabled = True
+      dtp_ZielDate.Enabled = Not EditingActiveTrip
+      dtp_ZielTime.Enabled = Not EditingActiveTrip
       btn_EtappenFoto.Enabled = True
 
       ' The stored picture is loaded into pImage here. Without it, ChangeTrip would treat the
