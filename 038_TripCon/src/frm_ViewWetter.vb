@@ -29,13 +29,16 @@ Public Class frm_ViewWetter
         If pic_WEPreview.Image IsNot Nothing Then
             ' The image goes to a temp path whose extension comes from the translation text, so
             ' the shell picks the viewer by that extension.
-            Dim FilePath As String = ChangeFileExt(My.Computer.FileSystem.GetTempFileName(), "." & TT.GetText(eLabelID.Preview_Images))
+            Dim TmpName As String = My.Computer.FileSystem.GetTempFileName()
+            Dim FilePath As String = ChangeFileExt(TmpName, "." & TT.GetText(eLabelID.Preview_Images))
+            IO.File.Delete(TmpName)
             pic_WEPreview.Image.Save(FilePath)
-            Dim prc As Process = Process.Start(FilePath)
-            ' Process.Start can return Nothing when no new process is started.
-            If prc IsNot Nothing Then
-                prc.WaitForInputIdle()
-            End If
+            Using prc As Process = Process.Start(FilePath)
+                ' Process.Start can return Nothing when no new process is started.
+                If prc IsNot Nothing Then
+                    prc.WaitForInputIdle()
+                End If
+            End Using
         End If
     End Sub
 
