@@ -515,7 +515,7 @@ Partial Public Module m_Tools
           & "</profile>"
 
     Friend ProfileDataWMA As String = "" _
-        & "<profile version=""589824""storageformat=""1""name=""media""description="""">" _
+        & "<profile version=""589824"" storageformat=""1"" name=""media"" description="""">" _
         & "<streamconfig majortype=""{73647561-0000-0010-8000-00AA00389B71}"" streamnumber=""1"" streamname=""Audio Stream"" inputname=""Audio407"" bitrate=""20000"" bufferwindow=""-1"" reliabletransport=""0"" decodercomplexity="""" rfc1766langid=""de"">" _
         & " <wmmediatype subtype=""{0000000A-0000-0010-8000-00AA00389B71}""  bfixedsizesamples=""1"" btemporalcompression=""0"" lsamplesize=""1088"">" _
         & " <waveformatex wFormatTag=""10"" nChannels=""1"" nSamplesPerSec=""22050"" nAvgBytesPerSec=""2500"" nBlockAlign=""1088"" wBitsPerSample=""16"" codecdata=""10000400000000000000000000001000000005FA9A0005C92D48805A600000000000000000000000000000000000""/>" _
@@ -597,10 +597,10 @@ Partial Public Module m_Tools
     End Function
     Private Function GetStackFrameInfo(sf As StackFrame) As String
         Dim sParamLine As String
-        Dim mb As MethodInfo
+        Dim mb As MethodBase
         Dim r As Type
         Dim result As String = String.Empty
-        mb = CType(sf.GetMethod(), MethodInfo)
+        mb = sf.GetMethod()
 
         If mb.IsPrivate Then
             result &= "private "
@@ -627,7 +627,7 @@ Partial Public Module m_Tools
         If sParamLine.Length > 2 Then
             result &= sParamLine.Substring(2)
         End If
-        r = mb.ReturnType
+        r = If(TypeOf mb Is MethodInfo, DirectCast(mb, MethodInfo).ReturnType, GetType(System.Void))
         result &= ") " & If(r.ToString().Equals("System.Void"), "", "as " & r.ToString())
 
         Return result
@@ -645,7 +645,7 @@ Partial Public Module m_Tools
     Friend ReadOnly Property NMEAIsConnected As Boolean
         Get
             Dim connection As Boolean
-            NMEA_Stuff.nmea.isListening()
+            connection = NMEA_Stuff.nmea.isListening()
             Return connection
         End Get
     End Property
@@ -676,8 +676,9 @@ Partial Public Module m_Tools
     Friend Function GetParameter(PName As String) As DV_Parameter
         Dim par As New DV_Parameter
         For Each Key1 In db.ht_Parameter.Keys
-            par = CType(db.ht_Parameter.Item(Key1), DV_Parameter)
-            If par.PName = PName Then
+            Dim tmp As DV_Parameter = CType(db.ht_Parameter.Item(Key1), DV_Parameter)
+            If tmp.PName = PName Then
+                par = tmp
                 Exit For
             End If
         Next
@@ -1732,11 +1733,10 @@ Partial Public Module m_Tools
     End Function
 
     Friend Sub Wait(ms As Integer)
-        Dim StartTicks As Double = GetTickCount()
-        Dim AktTicks As Double = GetTickCount()
-        While StartTicks * 1000 + ms > AktTicks * 1000
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        While sw.ElapsedMilliseconds < ms
             Application.DoEvents()
-            AktTicks = GetTickCount()
+            Threading.Thread.Sleep(1)
         End While
     End Sub
 
@@ -1988,13 +1988,13 @@ Partial Public Module m_Tools
         Try
             Select Case RootKey
                 Case eRootKey.HKEY_CURRENT_USER
-                    oReg = Registry.CurrentUser.OpenSubKey(RegPath)
+                    oReg = Registry.CurrentUser.OpenSubKey(RegPath, True)
                 Case eRootKey.HKEY_LOCAL_MACHINE
-                    oReg = Registry.LocalMachine.OpenSubKey(RegPath)
+                    oReg = Registry.LocalMachine.OpenSubKey(RegPath, True)
                 Case eRootKey.HKEY_CLASSES_ROOT
-                    oReg = Registry.ClassesRoot.OpenSubKey(RegPath)
+                    oReg = Registry.ClassesRoot.OpenSubKey(RegPath, True)
                 Case eRootKey.HKEY_USERS
-                    oReg = Registry.Users.OpenSubKey(RegPath)
+                    oReg = Registry.Users.OpenSubKey(RegPath, True)
             End Select
             If Not IsNothing(oReg) Then
                 oReg.DeleteValue(Name)
@@ -2041,7 +2041,7 @@ Partial Public Module m_Tools
                 '
                 ' Alle Teile der beiden Pfade durchgehen und vergleichen
                 '
-                If (PathArr(i) <> DestArr(i)) Then
+                If (i >= DestArr.Length OrElse PathArr(i) <> DestArr(i)) Then
                     Anfang &= Ende
                     If (Diffstart = -1) Then Diffstart = i
                 End If
@@ -2088,7 +2088,7 @@ Partial Public Module m_Tools
             SelectObject(hdc, hFont)
             PathCompactPath(hdc, buf, Ctrl.ClientSize.Width - 10)
             G.ReleaseHdc(hdc)
-            DeleteObject(hdc)
+            DeleteObject(hFont)
         Catch errObj As Exception
             MsgBox(errObj.ToString)
         Finally
@@ -2262,11 +2262,13 @@ Partial Public Module m_Tools
                 For Each Subkey As String In oReg.GetSubKeyNames
                     Key = "SYSTEM\CurrentControlSet\Control\Network\" _
                     & "{4D36E972-E325-11CE-BFC1-08002BE10318}\" & Subkey & "\Connection"
+                    If Not IsNothing(oReg) Then oReg.Close()
                     oReg = Registry.LocalMachine.OpenSubKey(Key)
                     If Not IsNothing(oReg) Then
                         If LCase(CType(oReg.GetValue("Name", Nothing), String)) = LCase(AdapterName) Then
                             Key = "SYSTEM\CurrentControlSet\Services\" & Subkey _
                             & "\Parameters\Tcpip"
+                            If Not IsNothing(oReg) Then oReg.Close()
                             oReg = Registry.LocalMachine.OpenSubKey(Key)
                             If Not IsNothing(oReg) Then
                                 If CBool(oReg.GetValue("EnableDHCP")) = True Then
@@ -2491,7 +2493,9 @@ Partial Public Module m_Tools
             Dim R As Byte = CByte(fr * (1.0 - frac) + tr * frac)
             Dim G As Byte = CByte(fg * (1.0 - frac) + tg * frac)
             Dim B As Byte = CByte(fb * (1.0 - frac) + tb * frac)
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(R, G, B)), CSng(posx), CSng(posy), CSng(wid), CSng(hgh))
+            Using Brush As New SolidBrush(Color.FromArgb(R, G, B))
+                e.Graphics.FillRectangle(Brush, CSng(posx), CSng(posy), CSng(wid), CSng(hgh))
+            End Using
             posx += xstep
             wid -= xstep * 2
             posy += ystep
@@ -3062,7 +3066,7 @@ Partial Public Module m_Tools
         End Try
         Dim ports As String() = IO.Ports.SerialPort.GetPortNames()
         For Each port As String In ports
-            If Array.IndexOf(ports, port) < 0 Then
+            If ComList.IndexOf(port) < 0 Then
                 ComList.Add(port)
             End If
         Next
