@@ -111,23 +111,27 @@ Partial Module m_Tools
                                 Marshal.GetLastWin32Error))
                 End If
 
-                If LookupPrivilegeValue("", privilege, id) = 0 Then
-                    Throw New PrivilegeException(
-                        FormatError(Marshal.GetLastWin32Error))
-                End If
+                Try
+                    If LookupPrivilegeValue("", privilege, id) = 0 Then
+                        Throw New PrivilegeException(
+                            FormatError(Marshal.GetLastWin32Error))
+                    End If
 
-                curr.PrivilegeCount = 1
-                curr.Privileges.Attributes = SE_PRIVILEGE_ENABLED
-                curr.Privileges.pLuid = id
-                If AdjustTokenPrivileges(
-                        token, 0,
-                        curr,
-                        4 + (12 * curr.PrivilegeCount),
-                        prev,
-                        4 + (12 * prev.PrivilegeCount)) = 0 Then
-                    Throw New PrivilegeException(
-                        FormatError(Marshal.GetLastWin32Error))
-                End If
+                    curr.PrivilegeCount = 1
+                    curr.Privileges.Attributes = SE_PRIVILEGE_ENABLED
+                    curr.Privileges.pLuid = id
+                    If AdjustTokenPrivileges(
+                            token, 0,
+                            curr,
+                            4 + (12 * curr.PrivilegeCount),
+                            prev,
+                            4 + (12 * prev.PrivilegeCount)) = 0 Then
+                        Throw New PrivilegeException(
+                            FormatError(Marshal.GetLastWin32Error))
+                    End If
+                Finally
+                    CloseHandle(token)
+                End Try
             End If
         End Sub
 
@@ -140,9 +144,15 @@ Partial Module m_Tools
                     "The SetSuspendState method is not supported on this system!")
             End If
 
-            SetSuspendState(
+            EnableToken("SeShutdownPrivilege")
+
+            If SetSuspendState(
                     IIf(Of Integer)(hibernate, 1, 0),
-                    IIf(Of Integer)(force, 1, 0), 0)
+                    IIf(Of Integer)(force, 1, 0), 0) = 0 Then
+                Throw New PrivilegeException(
+                        FormatError(
+                            Marshal.GetLastWin32Error()))
+            End If
         End Sub
 
         Protected Shared Function CheckEntryPoint(
@@ -186,6 +196,8 @@ Partial Module m_Tools
         Private Declare Function LoadLibrary Lib "kernel32" Alias "LoadLibraryA" (ByVal lpLibFileName As String) As IntPtr
 
         Private Declare Function FreeLibrary Lib "kernel32" Alias "FreeLibrary" (ByVal hLibModule As IntPtr) As Integer
+
+        Private Declare Function CloseHandle Lib "kernel32" Alias "CloseHandle" (ByVal hObject As IntPtr) As Integer
 
         Private Declare Function GetProcAddress Lib "kernel32" Alias "GetProcAddress" (ByVal hModule As IntPtr,
                                                                                        ByVal lpProcName As String) As IntPtr
