@@ -47,10 +47,9 @@ Module m_UserImpersonate
             newWindowsPrincipal = New WindowsPrincipal(tempWindowsIdentity)
             ' Impersonation applies to the calling thread until LogoffUser calls Undo.
             impersonatedUser = tempWindowsIdentity.Impersonate()
+            Return True
 
         Catch ex As Exception
-        Finally
-            Console.ReadLine()
         End Try
 
     End Function
