@@ -187,15 +187,17 @@ Public Class th_AutoUpload
     Public Shared Sub Add(ByVal value As TAutoupload)
         If value IsNot Nothing Then
             If value.ID > 0 Then
-                'find old jobs and remove them
-                For i = _UploadQueue.Count - 1 To 0 Step -1
-                    If _UploadQueue(i).ID = value.ID AndAlso value.UploadTarget = _UploadQueue(i).UploadTarget Then
-                        _UploadQueue.RemoveAt(i)
-                        Exit For
-                    End If
-                Next
+                SyncLock _UploadQueue
+                    'find old jobs and remove them
+                    For i = _UploadQueue.Count - 1 To 0 Step -1
+                        If _UploadQueue(i).ID = value.ID AndAlso value.UploadTarget = _UploadQueue(i).UploadTarget AndAlso _UploadQueue(i).UploadState <> eUploadState.processing Then
+                            _UploadQueue.RemoveAt(i)
+                            Exit For
+                        End If
+                    Next
 
-                _UploadQueue.Add(value)
+                    _UploadQueue.Add(value)
+                End SyncLock
                 RaiseEvent CountChanged(_UploadQueue.Count)
                 StartThread()
             End If
@@ -208,9 +210,11 @@ Public Class th_AutoUpload
 
     Private Shared Function GetFirst() As TAutoupload
         Dim ret As TAutoupload = Nothing
-        If _UploadQueue.Count > 0 Then
-            ret = _UploadQueue.Item(0)
-        End If
+        SyncLock _UploadQueue
+            If _UploadQueue.Count > 0 Then
+                ret = _UploadQueue.Item(0)
+            End If
+        End SyncLock
         Return ret
     End Function
 
@@ -220,11 +224,13 @@ Public Class th_AutoUpload
     Public Shared ReadOnly Property Count() As Integer
         Get
             Dim ret As Integer = 0
-            For Each item In _UploadQueue
-                If item.UploadState = eUploadState.waiting Then
-                    ret += 1
-                End If
-            Next
+            SyncLock _UploadQueue
+                For Each item In _UploadQueue
+                    If item.UploadState = eUploadState.waiting Then
+                        ret += 1
+                    End If
+                Next
+            End SyncLock
             Return ret
         End Get
     End Property
@@ -277,7 +283,10 @@ Public Class th_AutoUpload
                                 If DeleteLockFile(obj) = True Then
                                     obj.UploadState = eUploadState.finished
                                     RaiseEvent UploadStateChanged(obj, eUploadState.finished)
-                                    _UploadQueue.Remove(obj)
+                                    _Locked = False
+                                    SyncLock _UploadQueue
+                                        _UploadQueue.Remove(obj)
+                                    End SyncLock
                                     RaiseEvent CountChanged(_UploadQueue.Count)
                                     obj = Nothing
                                 Else
@@ -292,22 +301,23 @@ Public Class th_AutoUpload
                             'write lock
                             _Locked = WriteLockFile(obj)
                         End If
-                        ' This runs for every outcome. A finished job was set to Nothing above,
-                        ' and SetUploadState ignores Nothing.
-                        SetUploadState(obj, eUploadState.waiting)
-                        If _Locked = False Then
+                        ' A job still processing waits again. A finished job was set to Nothing above,
+                        ' and one removed during a pause keeps its state.
+                        If obj IsNot Nothing AndAlso obj.UploadState = eUploadState.processing Then SetUploadState(obj, eUploadState.waiting)
+                        If _Locked = False AndAlso obj IsNot Nothing Then
                             Pause()
                         End If
                     Else
                         obj.UploadState = eUploadState.remove
                         RaiseEvent UploadStateChanged(obj, eUploadState.remove)
-                        _UploadQueue.Remove(obj)
+                        SyncLock _UploadQueue
+                            _UploadQueue.Remove(obj)
+                        End SyncLock
                         RaiseEvent CountChanged(_UploadQueue.Count)
                         obj = Nothing
                     End If
                 Else
-                    ' _Locked survives finished jobs and is cleared only when the queue is empty,
-                    ' so queued jobs that follow skip writing their own lock.
+                    ' _Locked is cleared after each finished job and also when the queue is empty.
                     If _Locked = True Then
                         _Locked = False
                     End If
@@ -360,14 +370,13 @@ Public Class th_AutoUpload
 
     Private Shared Function UploadFiles(obj As TAutoupload) As Boolean
         ' ret starts True, so a target with no branch below, such as email, counts as uploaded. A
-        ' caught exception returns ret as it stands.
+        ' caught exception returns False.
         Dim ret As Boolean = True
         Try
             If obj.UploadTarget = eUploadTarget.CustomFTP OrElse obj.UploadTarget = eUploadTarget.TripConFTP Then
                 Dim tftp As New TFTPConnectionInfo(True)
-                ' The FTP server follows the global setting, not the job's target, while the lock
-                ' file goes by the target.
-                If LiveReportStuff.SendToCustomFTP = True Then
+                ' The FTP server follows the job's target, as the lock file does.
+                If obj.UploadTarget = eUploadTarget.CustomFTP Then
                     tftp = New TFTPConnectionInfo(False)
                 End If
                 Dim fs As TUploadFile
@@ -393,6 +402,7 @@ Public Class th_AutoUpload
                     End If
                 Next
             ElseIf obj.UploadTarget = eUploadTarget.Facebook Then
+                ret = False
                 Dim bytes As Long = 0
                 bytes = FacebookStuff.PostEntry(obj.Logevent, obj.Description, obj.GetFiles())
                 If bytes > 0 Then
@@ -407,6 +417,7 @@ Public Class th_AutoUpload
                     End If
                 End If
             ElseIf obj.UploadTarget = eUploadTarget.Twitter Then
+                ret = False
                 Dim imgStreams = obj.getImages
                 If TwitterStuff.PostEntry(obj.Description, imgStreams) Then
                     ret = True
@@ -418,6 +429,7 @@ Public Class th_AutoUpload
             End If
         Catch ex As Exception
             LogInfo("[th_AutoUpload.UploadFiles]: " & ex.ToString, eLogInfoType.error, 0)
+            ret = False
         End Try
 
         Return ret
