@@ -26,14 +26,14 @@ Public Class tsStrings
         If Not String.IsNullOrEmpty(Text) Then
             Dim i As Integer
             Dim len As Integer
-            Text = Text.Replace("__", "\t")
+            Text = Text.Replace("__", vbNullChar)
             i = Text.IndexOf("_")
             len = Text.IndexOf("_", i + 1) - i - 1
             ret.linkArea.Start = IIf(i < 0, 0, i)
             ' With fewer than two underscores the length is 0.
             ret.linkArea.Length = IIf(len < 0, 0, len)
             Text = Text.Replace("_", "")
-            Text = Text.Replace("\t", "_")
+            Text = Text.Replace(vbNullChar, "_")
             ret.Text = Text
         End If
         Return ret
