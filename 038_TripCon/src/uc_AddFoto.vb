@@ -114,6 +114,7 @@ Public Class uc_AddFoto
                     RaiseEvent NoPicInClipboard(Me, New System.EventArgs)
                 Else
                     Me.pPictureBinDat = m_Tools.ShrinkImage(CType(bmp, Drawing.Bitmap), -1)
+                    bmp.Dispose()
                     ShowFoto()
                 End If
             Else
@@ -135,7 +136,6 @@ Public Class uc_AddFoto
         dateiSuchen.Filter = String.Format("{0}|*.jpg; *.bmp; *.png", m_Translation.TT.GetText(eLabelID.Picture))
         dateiSuchen.InitialDirectory = m_Tools.LastPicturePath
         If dateiSuchen.ShowDialog(owner) = System.Windows.Forms.DialogResult.OK Then
-            m_Tools.LastPicturePath = dateiSuchen.FileName
             Dim tFileInfo As FileInfo = New FileInfo(dateiSuchen.FileName)
 
             If Not IsNothing(tFileInfo) Then
@@ -148,6 +148,7 @@ Public Class uc_AddFoto
             End If
             strDateiname = dateiSuchen.FileName
         End If
+        dateiSuchen.Dispose()
         dateiSuchen = Nothing
         Return (strDateiname)
 
@@ -226,7 +227,9 @@ Public Class uc_AddFoto
 
     Private Sub pic_Foto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_Foto.Click
         If Not IsNothing(Me.pic_Foto.Image) Then
-            Dim strTempName As String = m_Tools.ChangeFileExt(My.Computer.FileSystem.GetTempFileName(), $".{TT.GetText(eLabelID.JPEG)}")
+            Dim strLeereDatei As String = My.Computer.FileSystem.GetTempFileName()
+            Dim strTempName As String = m_Tools.ChangeFileExt(strLeereDatei, $".{TT.GetText(eLabelID.JPEG)}")
+            File.Delete(strLeereDatei)
             Me.pic_Foto.Image.Save(strTempName)
             Dim Fotoviewer As Process = Process.Start(strTempName)
             ' Process.Start may return Nothing, for example when an already running viewer opens
