@@ -784,6 +784,7 @@ Public Class fbTacho
             nvalue = Math.Round((nvalue / CDbl(pLargeChange))) * CDbl(pLargeChange)
         End If
         Value = nvalue
+        MyBase.OnMouseDown(e)
     End Sub
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
