@@ -251,7 +251,9 @@ Public Class fbCheckListBox
             ElseIf (e.State And DrawItemState.Selected) = DrawItemState.Selected _
                 Or (e.State And DrawItemState.Focus) = DrawItemState.Focus And Not Focused Then
 
-                g.FillRectangle(New SolidBrush(BackColor), rText)
+                Using backBrush As New SolidBrush(BackColor)
+                    g.FillRectangle(backBrush, rText)
+                End Using
                 mybrush = New SolidBrush(ForeColor)
                 ControlPaint.DrawFocusRectangle(g, rText)
                 If GetItemChecked(e.Index) Then
@@ -260,7 +262,9 @@ Public Class fbCheckListBox
                     State = CBS_UNCHECKEDHOT
                 End If
             Else
-                g.FillRectangle(New SolidBrush(BackColor), rText)
+                Using backBrush As New SolidBrush(BackColor)
+                    g.FillRectangle(backBrush, rText)
+                End Using
                 mybrush = New SolidBrush(ForeColor)
                 If GetItemChecked(e.Index) Then
                     ' LastIndex is the row pressed last. Only that row shows a pressed state
@@ -288,6 +292,7 @@ Public Class fbCheckListBox
             End If
             MaleItem(g, rImage, State)
             g.DrawString(Items.Item(e.Index).ToString, e.Font, mybrush, rText.X, rText.Y)
+            mybrush.Dispose()
         End If
     End Sub
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
