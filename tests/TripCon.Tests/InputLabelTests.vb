@@ -40,4 +40,18 @@ Public Class InputLabelTests
             Thread.CurrentThread.CurrentCulture = culture
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DigitsTypedIntoAnUnsetLatitudeBecomeTheValue()
+        Using form As New Form()
+            Dim label As New InputLabel With {.TempValueArt = InputLabel.TTempValueArt.Latitude, .MaxValue = 5400, .SmallChange = 0.5D}
+            form.Controls.Add(label)
+            form.CreateControl()
+            For Each c As Char In "5230500"
+                Raise(label, "OnKeyPress", New KeyPressEventArgs(c))
+            Next
+            Raise(label, "OnLeave", EventArgs.Empty)
+            Assert.Equal(3150.5, label.Value.Value)
+        End Using
+    End Sub
 End Class
