@@ -111,9 +111,9 @@ Public Class frm_Tabellenbericht
         Dim triplog_vorher As Double = 0, triplog_vorher_null As Double = Double.PositiveInfinity
 
         For Each i As TTriplogInfo In d
-            ' The lowest reading taken, zero included, is the trip's starting offset. A zero
-            ' reading makes the offset zero, so the final correction changes nothing.
-            If i.triplog.HasValue Then triplog_vorher_null = Math.Min(triplog_vorher_null, i.triplog.Value)
+            ' The lowest positive reading is the trip's starting offset; zero readings count as
+            ' missing, as below.
+            If i.triplog.HasValue AndAlso i.triplog.Value > 0 Then triplog_vorher_null = Math.Min(triplog_vorher_null, i.triplog.Value)
             ' Runs only until the first entry with a reading. It records which status bucket that
             ' first jump from 0 will be credited to.
             If Double.IsPositiveInfinity(triplog_vorher_null) Then

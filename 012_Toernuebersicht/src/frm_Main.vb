@@ -92,7 +92,7 @@ Public Class frm_Main
         Dim last_TripLogValue As Double = 0
         Dim min_TripLogValue As Double = Double.PositiveInfinity
         For Each t In ll
-            If t.triplog.HasValue Then
+            If t.triplog.HasValue AndAlso t.triplog.Value > 0 Then
                 min_TripLogValue = Math.Min(min_TripLogValue, t.triplog.Value)
             End If
 

@@ -1213,7 +1213,7 @@ Module mStart
         Dim MotorFirstEntry As Double = Double.PositiveInfinity
 
         For Each TriplogInfo As TTriplogInfo In lstTriplogInfo
-            If Not TriplogInfo.triplog Is Nothing Then
+            If Not TriplogInfo.triplog Is Nothing AndAlso TriplogInfo.triplog.Value > 0 Then
                 MotorFirstEntry = Math.Min(MotorFirstEntry, TriplogInfo.triplog.Value)
             End If
 
@@ -1228,8 +1228,7 @@ Module mStart
 
             End If
 
-            ' Readings of zero or less add nothing. A zero still becomes the smallest reading,
-            ' though, so nothing is subtracted afterwards.
+            ' Readings of zero or less add nothing and do not count as the smallest reading.
             If Not TriplogInfo.triplog Is Nothing AndAlso TriplogInfo.triplog.Value > 0 Then
                 Select Case MotorStatus
                     Case eMotorStatus.OFF

@@ -415,7 +415,7 @@ Module mStart
         For Each m As TTriplogInfo In LstTriplogInfo
 
             'Merke den kleinsten Triplogwert der Etappe --> Wird in der Summenabfrage berücksichtig
-            If m.triplog.HasValue Then
+            If m.triplog.HasValue AndAlso m.triplog.Value > 0 Then
                 triplogStart = Math.Min(triplogStart, m.triplog.Value)
             End If
 

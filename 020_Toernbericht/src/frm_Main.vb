@@ -311,7 +311,7 @@ Public Class frm_Main
 
         For Each row In lst
 
-            If row.triplog.HasValue Then
+            If row.triplog.HasValue AndAlso row.triplog.Value > 0 Then
                 MaxTriplog = Math.Min(MaxTriplog, row.triplog.Value)
             End If
 

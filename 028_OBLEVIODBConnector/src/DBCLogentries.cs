@@ -501,7 +501,7 @@ ORDER BY l.TripDZ, l.ID";
             bool motorOn = false;
             foreach (TTriplogInfo info in getTriplogInfo(tripId))
             {
-                if (info.triplog.HasValue)
+                if (info.triplog.HasValue && info.triplog.Value > 0)
                 {
                     if (last.HasValue && info.triplog.Value > last.Value)
                     {
