@@ -364,10 +364,13 @@ Public Class frm_Tabellenbericht
             Dim t As DV_TripDetails = db.Trips.GetTripDetails(_TripID)
             ' The file goes to the temp folder. The time stamp in the name keeps repeated runs for
             ' the same trip from reusing one file.
-            Dim FileName As String = String.Format("TabEtappe_{0}_{1}_{2:yyyyMMdd_hhmmss}.{3}", t.FromLocation, t.ToLocation, Now, extension)
+            Dim FileName As String = String.Format("TabEtappe_{0}_{1}_{2:yyyyMMdd_HHmmss}.{3}", t.FromLocation, t.ToLocation, Now, extension)
+            For Each ch As Char In IO.Path.GetInvalidFileNameChars()
+                FileName = FileName.Replace(ch, "_"c)
+            Next
             FileName = IO.Path.Combine(Tempdir, FileName)
             Dim FileInfo As New System.IO.FileInfo(FileName)
-            Dim fs As System.IO.FileStream = FileInfo.OpenWrite
+            Dim fs As System.IO.FileStream = FileInfo.Create
             fs.Write(bytes, 0, bytes.Length)
             fs.Close()
             fs.Dispose()

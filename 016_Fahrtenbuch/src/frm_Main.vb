@@ -542,13 +542,15 @@ Public Class frm_Main
                 Else
                     settings.GetConfig(eSettingsSections.Pathnames, eSettingsParameter.DirDiashow, DirExportHostDiashow)
                 End If
-                ' The name is built from the decoded owner and the current time, with hh on the
-                ' 12-hour clock. Characters in the owner that are invalid in file names make the
-                ' path invalid.
-                Dim full_filename As String = String.Format("Fahrtenbuch_{0}_{1:yyyyMMdd_hhmmss}.{2}", NormalizeString(_Inhaber), Now, extension)
+                ' The name is built from the decoded owner and the current time. Characters in the
+                ' owner that are invalid in file names become "_".
+                Dim full_filename As String = String.Format("Fahrtenbuch_{0}_{1:yyyyMMdd_HHmmss}.{2}", NormalizeString(_Inhaber), Now, extension)
+                For Each ch As Char In IO.Path.GetInvalidFileNameChars()
+                    full_filename = full_filename.Replace(ch, "_"c)
+                Next
                 full_filename = System.IO.Path.Combine(DirExportHostDiashow, full_filename)
                 Dim fi As New IO.FileInfo(full_filename)
-                Dim myFile As IO.FileStream = fi.OpenWrite
+                Dim myFile As IO.FileStream = fi.Create
                 myFile.Write(renderedBytes, 0, renderedBytes.Length)
                 myFile.Close()
                 myFile.Dispose()

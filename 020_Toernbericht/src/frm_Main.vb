@@ -1117,7 +1117,7 @@ Public Class frm_Main
 
                 Dim FileInfo As New IO.FileInfo(FilePath)
 
-                Dim s As IO.FileStream = FileInfo.OpenWrite()
+                Dim s As IO.FileStream = FileInfo.Create()
                 s.Write(ByteArr, 0, ByteArr.Length)
                 s.Close()
                 s.Dispose()
@@ -1165,7 +1165,7 @@ Public Class frm_Main
 
             logstr.AppendLine("Senden Sie diesen Fehlerbericht bitte an support@logbook.example")
 
-            Dim logFile As String = IO.Path.Combine(IO.Path.GetTempPath, String.Format("TripCon-Fehlerbericht_{0:yyyyMMdd_hhmmss}.txt", Date.Now))
+            Dim logFile As String = IO.Path.Combine(IO.Path.GetTempPath, String.Format("TripCon-Fehlerbericht_{0:yyyyMMdd_HHmmss}.txt", Date.Now))
 
             Using sw As New IO.StreamWriter(logFile)
                 sw.WriteLine(logstr.ToString)

@@ -125,12 +125,10 @@ namespace FuelReport
 
             if ((bytes != null) && (bytes.Length > 0))
             {
-                // hh is the 12-hour clock, so a morning and an evening run in the same minute
-                // produce the same name, and the later file overwrites the earlier.
-                string reportname = string.Format("CrewReport_{0:yyyyMMdd_hhmmss}.{1}", DateTime.Now, fileNameExtension);
+                string reportname = string.Format("CrewReport_{0:yyyyMMdd_HHmmss}.{1}", DateTime.Now, fileNameExtension);
                 reportname = Path.Combine(Path.GetTempPath(), reportname);
                 FileInfo fi = new FileInfo(reportname);
-                FileStream fs = fi.OpenWrite();
+                FileStream fs = fi.Create();
                 fs.Write(bytes, 0, bytes.Length);
                 fs.Close();
                 fs.Dispose();
