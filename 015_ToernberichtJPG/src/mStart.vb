@@ -993,7 +993,8 @@ Module mStart
                 Try
                     .SetParameters(params)
                 Catch ex As Exception
-                    MsgBox(ex.InnerException.Message)
+                    MsgBox(If(ex.InnerException, ex).Message)
+                    Throw
                 End Try
             End With
 
