@@ -803,6 +803,9 @@ Module mStart
                 ' The folder name is the local time to the second plus the decoded trip name. Two
                 ' runs within one second write into the same folder.
                 Dim outPath As String = String.Format("{0:yyyyMMdd_HHmmss}_{1}", Now, NormalizeString(_Toern))
+                For Each c As Char In GetInvalidFileNameChars()
+                    outPath = outPath.Replace(c, "_"c)
+                Next
                 outPath = Combine(_TargetPath, outPath)
 
                 If (Not Directory.Exists(outPath)) Then
