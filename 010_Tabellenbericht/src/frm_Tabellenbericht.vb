@@ -402,6 +402,7 @@ Public Class frm_Tabellenbericht
         Dim doc As New Xml.XmlDocument()
         Dim manifestResourceStream As Stream = asm.GetManifestResourceStream(rdlc)
         doc.Load(manifestResourceStream)
+        manifestResourceStream.Dispose()
 
         Dim node As Xml.XmlNode
         Dim nsmgr As New Xml.XmlNamespaceManager(doc.NameTable)

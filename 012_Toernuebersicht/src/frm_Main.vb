@@ -643,6 +643,7 @@ Public Class frm_Main
         Dim doc As New Xml.XmlDocument
         Dim stream As IO.Stream = asm.GetManifestResourceStream(rdlc)
         doc.Load(stream)
+        stream.Dispose()
 
         Dim nsmgr As New Xml.XmlNamespaceManager(doc.NameTable)
         nsmgr.AddNamespace("dns", "http://schemas.microsoft.com/sqlserver/reporting/2008/01/reportdefinition")

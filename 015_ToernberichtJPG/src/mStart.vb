@@ -1097,6 +1097,7 @@ Module mStart
         ' resource exactly, including the Toernbericht_JPG prefix, and loading then fails.
         Dim streamReport = asm.GetManifestResourceStream(rdlc)
         doc.Load(streamReport)
+        streamReport.Dispose()
 
 
         Dim node As XmlNode

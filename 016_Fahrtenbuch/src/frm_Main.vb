@@ -575,6 +575,7 @@ Public Class frm_Main
         ' stream, and doc.Load then fails.
         Dim manifestResourceStream As Stream = asm.GetManifestResourceStream(rdlc)
         doc.Load(manifestResourceStream)
+        manifestResourceStream.Dispose()
         Dim nsmgr As New XmlNamespaceManager(doc.NameTable)
         ' Every XPath below uses this 2016/01 namespace. A definition in another schema matches no
         ' node, and SetNodeValue then silently changes nothing.

@@ -639,6 +639,7 @@ Module mStart
         Dim doc As New Xml.XmlDocument
         Dim fs As Stream = asm.GetManifestResourceStream(rdlc)
         doc.Load(fs)
+        fs.Dispose()
 
 
         Dim node As Xml.XmlNode

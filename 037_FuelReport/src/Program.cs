@@ -160,6 +160,7 @@ namespace FuelReport
 
             s = asm.GetManifestResourceStream(rdlc);
             doc.Load(s);
+            s.Dispose();
 
             nsmgr = new XmlNamespaceManager(doc.NameTable);
             // XPath needs a prefix bound to the report's default namespace. Without it, no query
