@@ -101,10 +101,11 @@ Public Class frm_GoogleEtappenbericht
         Next
         If Not IsNothing(Me._TripID) AndAlso _TripID.Count > 0 Then
             Me.Cursor = Cursors.WaitCursor
+            Dim kml As GoogleEarth.GoogleEarth = Nothing
             Try
                 m_Tools.ExportGoogleImages(ExportPathTemp)
                 Dim KMLFileName As String = IO.Path.Combine(ExportPathTemp, m_Tools.KMLFileName)
-                Dim kml As New GoogleEarth.GoogleEarth(KMLFileName)
+                kml = New GoogleEarth.GoogleEarth(KMLFileName)
                 InitStyles(kml)
                 Dim FirstTripID As Integer = _TripID(0)
                 Dim LastTripID As Integer = _TripID(_TripID.Count - 1)
@@ -192,6 +193,7 @@ Public Class frm_GoogleEtappenbericht
                 Next 'Trip
 
                 kml.close()
+                kml = Nothing
                 Dim fi As New System.IO.FileInfo(KMLFileName)
                 ' An empty file means nothing was written, and the report is then neither opened
                 ' nor moved.
@@ -224,6 +226,9 @@ Public Class frm_GoogleEtappenbericht
                 ' Restores the cursor and enables the form even when an exception leaves this
                 ' method (e.g. the saved folder can't be opened), so the form can be closed. The
                 ' exception itself is not caught here.
+                If kml IsNot Nothing Then
+                    kml.close()
+                End If
                 Me.Cursor = Cursors.Default
                 Me.Enabled = True
             End Try

@@ -180,13 +180,14 @@ Public Class frm_GoogleToernbericht
         Dim Log As List(Of DC_GoogleLog) = db.DK_Log.GetListeGoogleLog(KMLInfo.VonDZ, KMLInfo.BisDZ, KMLInfo.Autolog)
         If Log.Count > 0 Then
             Me.Cursor = Cursors.WaitCursor
+            Dim kml As TripCon.GoogleEarth.GoogleEarth = Nothing
             Try
                 'Bilder speichern
                 m_Tools.ExportGoogleImages(ExportPathTemp)
 
                 Dim kmlFilename As String = System.IO.Path.Combine(ExportPathTemp, m_Tools.KMLFileName)
 
-                Dim kml As New TripCon.GoogleEarth.GoogleEarth(kmlFilename)
+                kml = New TripCon.GoogleEarth.GoogleEarth(kmlFilename)
                 InitStyles(kml)
                 Dim fTripID As Integer = Log.Item(0).TripID
                 Dim lTripID As Integer = Log.Item(Log.Count - 1).TripID
@@ -273,6 +274,7 @@ Public Class frm_GoogleToernbericht
                 AddNextEntry = False
 
                 kml.close()
+                kml = Nothing
                 Dim fi As New FileInfo(kmlFilename)
                 ' An empty file means nothing was written, and neither opening nor saving happens.
                 If fi.Length > 0 Then   'Eine KML-Datei ist nicht leer.
@@ -301,6 +303,9 @@ Public Class frm_GoogleToernbericht
                     End If
                 End If
             Finally
+                If kml IsNot Nothing Then
+                    kml.close()
+                End If
                 Me.Cursor = Cursors.Default
             End Try
         End If
