@@ -138,6 +138,10 @@ Public Class frm_QuestRptToernbericht_JPG
         End If
     End Sub
 
+    Private Sub Handle_TextLeave(sender As Object, e As System.EventArgs) Handles edt_Toern.Leave
+        FocusedObject = Nothing
+    End Sub
+
     Private Sub TranslateGUI()
         btn_CreateBericht.Text = TT.GetText(eLabelID.eLang_Button_Print)
         chk_ViewAutolog.Text = TT.GetText(eLabelID.eLang_Report_ShowAutologEntrys)
