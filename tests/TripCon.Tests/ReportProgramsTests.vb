@@ -118,11 +118,11 @@ Public Class ReportProgramsTests
         Return d.ToString("yyyyMMddHHmmss")
     End Function
 
-    ''' <summary>Runs the program under Mono with its own temp folder; returns the files it wrote there.</summary>
-    Private Function Run(exe As String, arguments As String, pattern As String) As String()
+    ''' <summary>Runs the program under Mono with its own temp folder (on the given database, else the shared one); returns the files it wrote there.</summary>
+    Private Function Run(exe As String, arguments As String, pattern As String, Optional database As String = Nothing) As String()
         Dim temp As String = Path.Combine(fx.Folder, Path.GetFileNameWithoutExtension(exe) & "-" & Path.GetRandomFileName())
         Directory.CreateDirectory(temp)
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(ProgramFolder(), exe) & """ " & String.Format(arguments, temp, Hex(temp)) & " -db """ & fx.File & """") With {
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(ProgramFolder(), exe) & """ " & String.Format(arguments, temp, Hex(temp)) & " -db """ & If(database, fx.File) & """") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .RedirectStandardInput = True}
         psi.EnvironmentVariables("TMPDIR") = temp
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
@@ -186,6 +186,32 @@ Public Class ReportProgramsTests
         Dim t As String = Text(Run("Fahrtenbuch.exe", String.Format("-Inhaber {0} -Verein {1} -Sender 0 -ViewWetter 1 -OpenPDF 1 {2} -LangID 1 -Enterprise 0", Hex("Eva Meier"), Hex("SC Kiel"), Span), "Fahrtenbuch_*.pdf")(0))
         Assert.Contains("Eva Meier", t)
         Assert.Contains("Hansen", t)
+    End Sub
+
+    <Fact>
+    Public Sub TripOverviewTotalsCountEachTripOnce()
+        ' Each trip logs 10, 20 and 30 with the motor on from the first entry to the second: 10
+        ' sailed and 10 motored, so the two trips make 40 in all.
+        Dim t As String = Text(Run("Toernuebersicht.exe", String.Format("-Toern {0} {1} -Sender 0 -Type Small -OpenPDF 1 -LangID 1  -Enterprise 0 -seb 1", Hex("Ostsee"), Span), "T*bersicht_*.pdf")(0))
+        Assert.Contains("(40 nm)", t)
+        Assert.DoesNotContain("(80 nm)", t)
+    End Sub
+
+    <Fact>
+    Public Sub LogbookSkipsALogReadingOfZero()
+        ' A first entry of the first trip whose log reads 0 counts as no reading: the trip stays at
+        ' 10 sailed and 10 motored instead of taking the whole log of 20 as sailed.
+        Dim copy As String = Path.Combine(fx.Folder, Path.GetRandomFileName() & ".tcdb")
+        IO.File.Copy(fx.File, copy)
+        Dim db As New DatabaseConnectorBase(copy)
+        Dim first As DV_Log = db.Logentries.GetListeLogentry(fx.Trip1.ID)(0)
+        Dim log As New DV_Log() With {.Trip = fx.Trip1, .TripDZ = fx.From1.AddMinutes(30), .MotorStatus = eMotorStatus.off, .LogWriter = first.LogWriter,
+            .LogEvent = first.LogEvent, .TripLog = New DC_VTriplog() With {.Value = 0}, .Position = New DC_VPosition() With {.Latitude = 3240, .Longitude = 600}}
+        Assert.True(db.Logentries.Insert(log, False, True) > 0)
+        db.Commit()
+        db.CloseConnection()
+        Dim t As String = Text(Run("Fahrtenbuch.exe", String.Format("-Inhaber {0} -Verein {1} -Sender 0 -ViewWetter 1 -OpenPDF 1 {2} -LangID 1 -Enterprise 0", Hex("Eva Meier"), Hex("SC Kiel"), Span), "Fahrtenbuch_*.pdf", copy)(0))
+        Assert.DoesNotContain("(30 nm)", t)
     End Sub
 
     <Fact>
