@@ -223,8 +223,9 @@ Public Class frm_DataSource
             End If
         Next
         For Each conn As ITCPConnection In tcp
-            If conn.ID > 0 AndAlso FindListener(eSourceType.TCP, conn.ID) Is Nothing Then
-                nmea.addTcpListener(conn.ID, IPAddress.Parse(conn.IPAddress), conn.Port, conn.Description)
+            Dim addr As IPAddress = Nothing
+            If conn.ID > 0 AndAlso FindListener(eSourceType.TCP, conn.ID) Is Nothing AndAlso IPAddress.TryParse(conn.IPAddress, addr) Then
+                nmea.addTcpListener(conn.ID, addr, conn.Port, conn.Description)
             End If
         Next
         For Each conn As IUDPConnection In udp
