@@ -67,6 +67,8 @@ Partial Public Class frmMain
                                 ' GDI handle is not released by dropping the reference.
                                 DisposeObject(clive.pic_Image.Image)
                                 clive.pic_Image.Image = bmp
+                            Else
+                                DisposeObject(bmp)
                             End If
                         End If
                     End If
@@ -94,7 +96,9 @@ Partial Public Class frmMain
                         End If
                     End If
                 Case eCameraType.GoFree
-                    Image = ShrinkImage(ax_GoFree.getSnapshot(), DBMaxSize_kb)
+                    Using snap As Bitmap = ax_GoFree.getSnapshot()
+                        Image = ShrinkImage(snap, DBMaxSize_kb)
+                    End Using
                     If ShowImage Then
                         DisposeObject(clive.pic_Image.Image)
                         ' GoFree and RTSP show the image decoded from the shrunk stream, so the
@@ -102,7 +106,9 @@ Partial Public Class frmMain
                         clive.pic_Image.Image = GetImageFromStream(Image)
                     End If
                 Case eCameraType.RTSP
-                    Image = ShrinkImage(ax_RTSP.getSnapshot(), DBMaxSize_kb)
+                    Using snap As Bitmap = ax_RTSP.getSnapshot()
+                        Image = ShrinkImage(snap, DBMaxSize_kb)
+                    End Using
                     If ShowImage Then
                         DisposeObject(clive.pic_Image.Image)
                         clive.pic_Image.Image = GetImageFromStream(Image)
