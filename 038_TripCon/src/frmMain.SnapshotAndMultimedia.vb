@@ -116,6 +116,9 @@ Partial Public Class frmMain
                 Case Else
                     bReturn = False
             End Select
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            bReturn = False
         Catch ex As Exception
             bReturn = False
         Finally
