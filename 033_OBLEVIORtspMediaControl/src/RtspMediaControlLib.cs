@@ -604,7 +604,10 @@ namespace OBLEVIO.RtspMediaControl
                 // frame has arrived yet or if the conversion fails.
                 if (!IntPtr.Zero.Equals(this.lastImageHandle))
                 {
-                    return this.m_Graph.getRescaledImage(Image.FromHbitmap(this.lastImageHandle));
+                    Bitmap frame = Image.FromHbitmap(this.lastImageHandle);
+                    Bitmap snapshot = this.m_Graph.getRescaledImage(frame);
+                    if (snapshot != frame) frame.Dispose();
+                    return snapshot;
                 }
             }
             catch
