@@ -498,6 +498,33 @@ Public Class MasterDataTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Cameras_AMistypedIpAddressIsRefusedAndTheDialogStaysForTheCorrection()
+        Dim refused As DialogResult = DialogResult.None
+        Dim listed As New List(Of String)
+        Open("btn_ConfigCameras", Acts(Of TripCon.frmConfig)(Sub(c)
+                                                                 c.it_CameraAdd.PerformClick()
+                                                                 listed.AddRange(c.lv_Camera.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                                 c.lv_Camera.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "127.0.0.8").Selected = True
+                                                                 c.it_CameraRemove.PerformClick()
+                                                                 Hit(c.btn_Close)
+                                                             End Sub),
+             Acts(Of TripCon.frm_AddCamera)(Sub(a)
+                                                a.rbtn_Mobotix.Checked = True
+                                                a.edt_IPAddress.Text = "127.0.0."
+                                                Hit(a.btn_Save)
+                                                refused = a.DialogResult
+                                                a.edt_IPAddress.Text = "127.0.0.8"
+                                                Hit(a.btn_Save)
+                                            End Sub),
+             TripConHarness.Result(1))
+        ' the error is shown and the dialog stays open with the input, which is saved once corrected
+        Assert.Equal(DialogResult.None, refused)
+        Dim err As String = TC.Run(Function() TripCon.m_Translation.TT.GetText(eLabelID.ERR_INVALID_IP))
+        Assert.Contains(TC.Seen, Function(s) s.StartsWith("DialogBox") AndAlso s.Contains(err))
+        Assert.Contains("127.0.0.8", listed)
+    End Sub
+
     Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

@@ -196,3 +196,30 @@ Public Class NMEALiveDataTests
     End Sub
 
 End Class
+
+''' <summary>
+''' 038 TripCon started with a stored TCP source whose address does not parse before a UDP source.
+''' </summary>
+<Collection("CommonAppData")>
+Public Class NMEAStoredSourcesTests
+
+    <Fact>
+    Public Sub ATcpSourceWhoseAddressDoesNotParseLeavesTheStartAndTheUdpSourceListening()
+        Using TC As New TripConHarness()
+            Dim port As Integer = NMEAFixture.FreeUdpPort()
+            Dim dbc As New OBLEVIO.DBConnector.DatabaseConnectorBase(TC.Database)
+            dbc.NmeaTcpConnections.Insert("", 10110)
+            dbc.NmeaUdpConnections.Insert(port)
+            dbc.CloseConnection()
+            TC.Start()
+            Dim udp = TC.Run(Function() TripCon.NMEA_Stuff.nmea.getListeners().Where(Function(l) l.Name = "UDP (" & port & ")").ToList())
+            Try
+                Assert.Single(udp)
+                Assert.True(udp(0).IsOpen)
+            Finally
+                TC.Run(Sub() udp.ForEach(AddressOf TripCon.NMEA_Stuff.nmea.removeListener))
+            End Try
+        End Using
+    End Sub
+
+End Class
