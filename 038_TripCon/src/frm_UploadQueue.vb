@@ -136,24 +136,26 @@ Public Class frm_UploadQueue
     Private Sub FillListe()
         ' The list is rebuilt from scratch on every call, so the current selection is lost.
         lv.Items.Clear()
-        For Each Entry As th_AutoUpload.TAutoupload In th_AutoUpload.UploadQueue
-            Dim lvi As New ListViewItem(Entry.TripDZ.ToString())
-            lvi.Tag = Entry
-            lvi.SubItems.Add(Entry.Logevent)
-            lvi.SubItems.Add(String.Format("{0:#,##0.00} KB", Entry.SumFileSize / 1024))
-            Select Case Entry.UploadState
-                Case th_AutoUpload.eUploadState.processing
-                    lvi.SubItems.Add(processing)
-                Case Else
-                    lvi.SubItems.Add(waiting)
-            End Select
-            lvi.SubItems.Add(Entry.UploadTarget.ToString())
-            ' Only processing and waiting entries are listed. Entries in any other state stay in
-            ' UploadQueue but are not shown.
-            If (Entry.UploadState = th_AutoUpload.eUploadState.processing) Or (Entry.UploadState = th_AutoUpload.eUploadState.waiting) Then
-                lv.Items.Add(lvi)
-            End If
-        Next
+        SyncLock th_AutoUpload.UploadQueue
+            For Each Entry As th_AutoUpload.TAutoupload In th_AutoUpload.UploadQueue
+                Dim lvi As New ListViewItem(Entry.TripDZ.ToString())
+                lvi.Tag = Entry
+                lvi.SubItems.Add(Entry.Logevent)
+                lvi.SubItems.Add(String.Format("{0:#,##0.00} KB", Entry.SumFileSize / 1024))
+                Select Case Entry.UploadState
+                    Case th_AutoUpload.eUploadState.processing
+                        lvi.SubItems.Add(processing)
+                    Case Else
+                        lvi.SubItems.Add(waiting)
+                End Select
+                lvi.SubItems.Add(Entry.UploadTarget.ToString())
+                ' Only processing and waiting entries are listed. Entries in any other state stay in
+                ' UploadQueue but are not shown.
+                If (Entry.UploadState = th_AutoUpload.eUploadState.processing) Or (Entry.UploadState = th_AutoUpload.eUploadState.waiting) Then
+                    lv.Items.Add(lvi)
+                End If
+            Next
+        End SyncLock
         ' The main form's queue counter is refreshed after every rebuild, including after
         ' removals.
         m_Tools.MainForm.RefreshCountUploadQueue()
