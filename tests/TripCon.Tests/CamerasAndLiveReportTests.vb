@@ -329,6 +329,37 @@ Public Class CamerasAndLiveReportTests
         File.Delete(upload)
     End Sub
 
+    ''' <summary>
+    ''' A Twitter post that fails (Twitter's address refuses) is not counted as posted: its entry stays in the queue and
+    ''' waits for the next try, unless it is removed.
+    ''' </summary>
+    <Fact>
+    Public Sub AFailedTwitterPostStaysQueuedForTheNextTry()
+        Dim job As New TripCon.th_AutoUpload.TAutoupload(3, Now, "Unposted", "Text", TripCon.th_AutoUpload.eUploadTarget.Twitter)
+        Dim keys As Action(Of String) = Sub(v As String)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessToken", v)
+                                            TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, TripCon.m_Tools.OBLEVIORegPath, "TwitterAccessTokenSecret", v)
+                                        End Sub
+        Environment.SetEnvironmentVariable("TWITTER_API_BASE", "http://127.0.0.1:1/")
+        Try
+            TC.Run(Sub()
+                       keys("key")
+                       TripCon.th_AutoUpload.Add(job)
+                   End Sub)
+            Assert.True(TC.WaitFor(Function() TripCon.th_AutoUpload.WaitingForNextTry AndAlso TripCon.th_AutoUpload.UploadQueue.Contains(job), 30))
+            ' Removed as the upload queue window removes it, during the pause, it leaves the queue at the next try.
+            TC.Run(Sub()
+                       job.UploadState = TripCon.th_AutoUpload.eUploadState.ignore
+                       TripCon.th_AutoUpload.StartThread()
+                   End Sub)
+            Assert.True(TC.WaitFor(Function() Not TripCon.th_AutoUpload.UploadQueue.Contains(job), 30))
+        Finally
+            TC.Run(Sub() keys(String.Empty))
+            Environment.SetEnvironmentVariable("TWITTER_API_BASE", Nothing)
+        End Try
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
     <Fact>
     Public Sub SnapshotNowFromAGoFreeVideoStreamComesThroughTheRtspControl()
         Assert.Contains("MFD Video", SourceMenu())
