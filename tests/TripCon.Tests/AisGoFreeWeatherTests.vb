@@ -331,6 +331,30 @@ Public Class AisGoFreeWeatherTests
     End Sub
 
     <Fact>
+    Public Sub SavingAReportOfAnImportSubfolderDeletesItsSourceFile()
+        ' A report in a folder of its own under the import folder, saved (licensed) with "delete source" ticked.
+        Dim source As String = Path.Combine(TripConHarness.DataDir, "Import", "Weather", "Ostsee", "Fehmarnbelt.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(source))
+        File.WriteAllText(source, "Fehmarnbelt: Nordwest 6.")
+        Dim list As ListBox = TC.Find(Of ListBox)("lst_WEWeather")
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Weather)
+        TC.Run(Sub() TC.Main.btn_WERefresh.PerformClick())
+        TC.Run(Sub()
+                   list.ClearSelected()
+                   list.SelectedIndex = list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).ToList().FindIndex(Function(i) CType(i.Item, DC_Weather).Filename = "Fehmarnbelt.txt")
+                   TC.Main.chk_WEDeleteSource.Checked = True
+               End Sub)
+        Try
+            Licensed(Sub() TC.Run(Sub() TC.Main.btn_WESave.PerformClick()))
+        Finally
+            TC.Run(Sub() TC.Main.chk_WEDeleteSource.Checked = False)
+        End Try
+        Assert.Equal(1, TC.Run(Function() TripCon.db.DK_Weather.GetListeWeather().Where(Function(w) w.Filename = "Fehmarnbelt.txt").Count()))
+        Assert.False(File.Exists(source))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
     Public Sub BarometerBoxPressureBarographAndReportsArrive()
         ' The box's memory (read by its driver's stand-in): a WIB reading 1005.4 hPa, its barograph of 48 hours
         ' by minute (2881 elements, as the box keeps them) and a weather report.
