@@ -408,6 +408,23 @@ Public Class ReportsAndExportsTests
         fx.Search(fx.Data.From1.AddDays(-21))
         Assert.Equal({"Fehmarn", "Eckernförde", "Kiel", "Laboe"}, TC.Run(Function() TC.Main.lv_FoundTrips.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DV_TripDetails).FromLocation).Reverse().ToArray()))
     End Sub
+
+    <Fact>
+    Public Sub AFailedDatabaseImportLeavesTheMainWindowSetUp()
+        ' an export folder whose data file is damaged
+        Dim folder As String = Path.Combine(fx.Data.Folder, "damaged export")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "TripConData.xml.gz"), "damaged")
+        Assert.True(TC.Run(Function() TC.Main.tmr_GetNMEA.Enabled))
+        TC.Answer(Sub(f As Form)
+                      CType(f.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), FolderBrowserDialog).SelectedPath = folder
+                      f.DialogResult = DialogResult.OK
+                  End Sub)
+        TC.Click("btn_DBImport")
+        Assert.Empty(TC.Unanswered)
+        ' the window is set up again as before the import, its NMEA timer running
+        Assert.True(TC.Run(Function() TC.Main.tmr_GetNMEA.Enabled))
+    End Sub
 #End Region
 
 #Region "fuel report"
