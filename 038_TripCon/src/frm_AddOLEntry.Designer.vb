@@ -374,6 +374,7 @@ Partial Class frm_AddOLEntry
     Me.Controls.Add(Me.lbl_Latitude)
     Me.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+    Me.KeyPreview = True
     Me.MaximizeBox = False
     Me.MinimizeBox = False
     Me.Name = "frm_AddOLEntry"

@@ -67,6 +67,7 @@ Partial Class frm_BackupReminder
         Me.Controls.Add(Me.lbl_Info)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.KeyPreview = True
         Me.Margin = New System.Windows.Forms.Padding(4)
         Me.Name = "frm_BackupReminder"
         Me.Text = "Erinnerung"
