@@ -121,7 +121,7 @@ Public Class frm_Main
             ' 10 pixels of the control width are kept free as margin.
             PathCompactPath(hdc, sb, Ctrl.ClientSize.Width - 10)
             g.ReleaseHdc(hdc)
-            DeleteObject(hdc)
+            DeleteObject(hfont)
             g.Dispose()
         Catch ex As Exception
             MsgBox(ex.ToString())

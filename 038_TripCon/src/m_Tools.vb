@@ -2596,7 +2596,9 @@ Partial Public Module m_Tools
             Dim R As Byte = CByte(fr * (1.0 - frac) + tr * frac)
             Dim G As Byte = CByte(fg * (1.0 - frac) + tg * frac)
             Dim B As Byte = CByte(fb * (1.0 - frac) + tb * frac)
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(R, G, B)), CSng(posx), CSng(posy), CSng(wid), CSng(hgh))
+            Using Brush As New SolidBrush(Color.FromArgb(R, G, B))
+                e.Graphics.FillRectangle(Brush, CSng(posx), CSng(posy), CSng(wid), CSng(hgh))
+            End Using
             posx += xstep
             wid -= xstep * 2
             posy += ystep
