@@ -298,6 +298,15 @@ Public Class CamerasAndLiveReportTests
         Return trip
     End Function
 
+    ''' <summary>Switching Twitter on for Live Report first deletes the stored verifier from the registry.</summary>
+    <Fact>
+    Public Sub TheStoredTwitterVerifierIsDeleted()
+        Dim key As String = TripCon.m_Tools.OBLEVIORegPath
+        TC.Run(Sub() TripCon.m_Tools.SetRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, key, "TwitterAccessVerifier", "1234"))
+        Assert.True(TC.Run(Function() TripCon.m_Tools.DeleteRegistryValue(TripCon.m_Tools.eRootKey.HKEY_CURRENT_USER, key, "TwitterAccessVerifier")))
+        Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(key).GetValue("TwitterAccessVerifier"))
+    End Sub
+
     ''' <summary>
     ''' The upload queue from the main window: an entry whose target can't be reached waits for its next try; removed
     ''' after the question, it leaves the list, and "retry now" wakes the thread, which drops it from the queue.

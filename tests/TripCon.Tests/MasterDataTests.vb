@@ -380,6 +380,12 @@ Public Class MasterDataTests
         Assert.Contains(TC.Run(Function() TripCon.db.DK_Engine.GetListeEngine()), Function(x) x.Comment = "Volvo D1-30" AndAlso x.RevCounter.Maxi = 3600)
     End Sub
 
+    ''' <summary>A selection list's parameter looked up by a name no parameter has (as an import may bring) is none, not the last one listed.</summary>
+    <Fact>
+    Public Sub SelectionLists_AnUnknownParameterNameFindsNoParameter()
+        Assert.Null(TC.Run(Function() TripCon.m_Tools.GetParameter("Unbekannt").PName))
+    End Sub
+
     <Fact>
     Public Sub Refuelling_TwoFullTanksGiveTheAverageAndOneIsDeleted()
         AddShip("Tankwart", "D-2222")
