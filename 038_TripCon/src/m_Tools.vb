@@ -3054,7 +3054,7 @@ Partial Public Module m_Tools
 
             If key2 IsNot Nothing Then
                 For Each ValueName As String In key2.GetValueNames
-                    Dim Val As String = GetRegistryValue(eRootKey.HKEY_LOCAL_MACHINE, "HARDWARE\\DEVICEMAP\\SERIALCOMM", ValueName)
+                    Dim Val As String = GetRegistryValue(eRootKey.HKEY_LOCAL_MACHINE, "HARDWARE\DEVICEMAP\SERIALCOMM", ValueName)
                     ComList.Add(Val)
                 Next
             End If
@@ -3103,7 +3103,7 @@ Partial Public Module m_Tools
     Private Function GetRegistryValue(ByVal RootKey As eRootKey, ByVal SubkeyName As String, Optional ByVal ValueName As String = "") As String
         Dim subKeyHandle As Integer = Nothing
         Dim valueType As Integer = Nothing
-        Dim valueLength As Integer = 5
+        Dim valueLength As Integer = 0
         Dim result As String = String.Empty
 
         If RegOpenKeyEx(RootKey, SubkeyName, 0, KEY_QUERY_VALUE, subKeyHandle) = ERROR_SUCCESS Then
