@@ -196,7 +196,7 @@ Public Class frm_AISInfo
     Else
       If m_Tools.MainForm.clive.ILLatitude.Value.HasValue Then
         If m_Tools.MainForm.clive.ILLongitude.Value.HasValue Then
-          ownPosition = New OSMLibrary.LatLon(m_Tools.MainForm.clive.ILLatitude.Value.Value / 60, m_Tools.MainForm.clive.ILLongitude.Value.Value / 60)
+          ownPosition = New OSMLibrary.LatLon(m_Tools.MainForm.clive.ILLatitude.Value.Value / 60 * If(m_Tools.MainForm.it_PosLat_S.Checked, -1, 1), m_Tools.MainForm.clive.ILLongitude.Value.Value / 60 * If(m_Tools.MainForm.it_PosLon_W.Checked, -1, 1))
         End If
       End If
     End If
