@@ -107,6 +107,7 @@ Partial Class frm_ImportMagicplex
         Me.Controls.Add(Me.btn_Cancel)
         Me.Controls.Add(Me.btn_OK)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.KeyPreview = True
         Me.Name = "frm_ImportMagicplex"
         Me.Text = "frm_ImportMagicplex"
         Me.ResumeLayout(False)

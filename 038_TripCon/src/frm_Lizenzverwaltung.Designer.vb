@@ -250,6 +250,7 @@ Partial Class frm_Lizenzverwaltung
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
+        Me.KeyPreview = True
         Me.Name = "frm_Lizenzverwaltung"
         Me.Text = "Lizenzverwaltung"
         Me.Panel1.ResumeLayout(False)

@@ -156,6 +156,7 @@ Partial Class frm_Snapshot
         Me.Controls.Add(Me.btn_CapturePic)
         Me.Controls.Add(Me.pnl_LifePic)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
         Me.Name = "frm_Snapshot"
         Me.Text = "Von Kamera aufnehmen"
         CType(Me.pic_Snapshot, System.ComponentModel.ISupportInitialize).EndInit()

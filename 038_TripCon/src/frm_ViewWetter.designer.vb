@@ -223,6 +223,7 @@ Partial Class frm_ViewWetter
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
+        Me.KeyPreview = True
         Me.Name = "frm_ViewWetter"
         Me.Text = "Wetter"
         Me.pnl_WEWeather.ResumeLayout(False)
