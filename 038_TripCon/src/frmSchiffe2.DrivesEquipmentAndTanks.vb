@@ -256,21 +256,23 @@ Partial Public Class frmSchiffe2
 
             ' The catalogue holds only active equipment names of the chosen equipment type.
             ' Entries already in lst_Equipment are greyed out by ID.
-            For Each x As DV_ParamValue In db.DK_ParamValue.GetListeParamValue(eActive.True, TParameter.ShipEquipName, l_equipType.ID)
-                Dim y As New fbListBox.TImageItem
-                y.Item = x
-                y.Enabled = True
+            If l_equipType IsNot Nothing Then
+                For Each x As DV_ParamValue In db.DK_ParamValue.GetListeParamValue(eActive.True, TParameter.ShipEquipName, l_equipType.ID)
+                    Dim y As New fbListBox.TImageItem
+                    y.Item = x
+                    y.Enabled = True
 
-                For j As Integer = 0 To lst_Equipment.Items.Count - 1
-                    ' Every entry in lst_Equipment is expected to wrap a DV_ShipConfig.
-                    Dim z As DV_ShipConfig = CType(CType(lst_Equipment.Items.Item(j), fbListBox.TImageItem).Item, DV_ShipConfig)
-                    If z.Equipment.ID = x.ID Then
-                        y.Enabled = False
-                    End If
+                    For j As Integer = 0 To lst_Equipment.Items.Count - 1
+                        ' Every entry in lst_Equipment is expected to wrap a DV_ShipConfig.
+                        Dim z As DV_ShipConfig = CType(CType(lst_Equipment.Items.Item(j), fbListBox.TImageItem).Item, DV_ShipConfig)
+                        If z.Equipment.ID = x.ID Then
+                            y.Enabled = False
+                        End If
+                    Next
+
+                    lst_AddEquip.Items.Add(y)
                 Next
-
-                lst_AddEquip.Items.Add(y)
-            Next
+            End If
         Finally
             lst_AddEquip.EndUpdate()
         End Try
