@@ -173,7 +173,7 @@ Namespace Classes
         Public Overloads Sub Dispose()
             Me.Dispose(True)
         End Sub
-        Protected Overloads Sub Dispose(disposing As Boolean)
+        Protected Overrides Sub Dispose(disposing As Boolean)
             If Not Me.disposedValue Then
                 If disposing Then
                     While Controls.Count > 0
