@@ -109,4 +109,7 @@ Public Class frm_AddNewEngine
       End If
     End If
   End Sub
+  Private Sub Handle_TextLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles edt_Bezeichnung.Leave
+    FocusedObject = Nothing
+  End Sub
 End Class

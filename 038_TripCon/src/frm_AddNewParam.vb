@@ -118,5 +118,8 @@ Public Class frm_AddNewParam
             FocusedObject = sender
         End If
     End Sub
+    Private Sub Handle_TextLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles edt_Bezeichnung.Leave
+        FocusedObject = Nothing
+    End Sub
 
 End Class
