@@ -269,7 +269,7 @@ Public Class MasterDataTests
         TC.Run(Sub() TripCon.db.DK_Crew.Insert(New DV_Crew With {.Person = haken, .TripID = 1}))
 
         Dim certs As New List(Of String), langs As New List(Of String)
-        Dim shown As New List(Of String), skippersBefore As List(Of String) = Nothing, skippersAfter As List(Of String) = Nothing
+        Dim shown As New List(Of String), skippersBefore As List(Of String) = Nothing, skippersAfter As List(Of String) = Nothing, skippersLeft As List(Of String) = Nothing
         Open("btn_EdtPersons", Acts(Of TripCon.frmPersons)(Sub(p)
                                                                Dim l = p.UcPersonListe1
                                                                PersonRow(p, "Kante").Selected = True
@@ -284,6 +284,7 @@ Public Class MasterDataTests
                                                                    Hit(l.btn_RemovePerson)
                                                                Next
                                                                shown.AddRange(l.lv_Persons.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                               skippersLeft = p.lst_Skipper.Items.Cast(Of DC_Person).Select(Function(x) x.LastName).ToList()
                                                                p.Close()
                                                            End Sub),
              Acts(Of TripCon.frm_AddPerson)(Sub(a)
@@ -301,6 +302,10 @@ Public Class MasterDataTests
         ' unticked, Kante is no longer offered as skipper
         Assert.Contains("Kante", skippersBefore)
         Assert.DoesNotContain("Kante", skippersAfter)
+        ' deleted, Haken and Leer are no longer offered as skipper either
+        Assert.Contains("Haken", skippersBefore)
+        Assert.DoesNotContain("Haken", skippersLeft)
+        Assert.DoesNotContain("Leer", skippersLeft)
 
         ' Kante: edited and inactive; Haken, in use, keeps his row marked deleted; Leer is gone
         Dim kante As DC_Person = Persons(eActive.inactive).Single(Function(x) x.LastName = "Kante")
