@@ -56,7 +56,7 @@ Module db
             sError = String.Format("Sender: {0}{1}{2}{1}", sender, vbNewLine, ex.ToString)
         End If
         If sError.Length > 512 Then
-            sError = Mid(sError, 1, 600) & " ..." & vbNewLine
+            sError = Mid(sError, 1, 512) & " ..." & vbNewLine
         End If
         Return sError
     End Function
