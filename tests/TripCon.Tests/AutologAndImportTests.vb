@@ -386,4 +386,11 @@ Public Class AutologAndImportTests
         Assert.Equal(6.5, point.Speed.Value, 1)
     End Sub
 
+    <Fact>
+    Public Sub ARemotePhotosXmlGivesItsCommentAndEventInEitherOrder()
+        Dim entry As TripCon.TXMLEntry = TripCon.XMLImporter.ParseXML("<entry><comment>Delfine</comment><logevent>Foto von Bord</logevent></entry>")
+        Assert.Equal("Foto von Bord", entry.Logevent)
+        Assert.Equal("Delfine", entry.Comment)
+    End Sub
+
 End Class
