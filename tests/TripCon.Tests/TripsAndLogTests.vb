@@ -561,6 +561,53 @@ Public Class TripsAndLogTests
                                     End Function), 6)
         Tab("tab_Console")
     End Sub
+
+    <Fact>
+    Public Sub EndingATripOffersNoEndHoursForAnEngineThatDidNotRun()
+        EnsureClosed()
+        ' a trip of a ship with two engines, the first of which ran from 08:00 to 10:00, the second not at all
+        Dim t0 As New Date(2020, 5, 1, 8, 0, 0, DateTimeKind.Utc)
+        Dim engines As List(Of DC_Engine) = TC.Run(Function() TripCon.db.DK_Engine.GetListeEngine().Take(2).ToList())
+        Dim trip As New DV_Trip
+        TC.Run(Sub()
+                   Dim ship As New DC_Ship With {.ShipName = "Zwilling", .Number = "GER 2", .Active = eActive.Active, .TypeOfDrive = eAntriebsArt.Motorschiff}
+                   For Each e As DC_Engine In engines
+                       ship.Engines.Add(New DV_ShipEngine With {.Active = eActive.Active, .Engine = e})
+                   Next
+                   TripCon.db.DK_Ships.Insert(ship)
+                   trip = New DV_Trip With {.Ship = ship, .Skipper = TripCon.db.DK_Persons.GetListePersons(eActive.Active).First(),
+                       .Status = eStatus.Manuell, .Territory = TripCon.db.DK_ParamValue.GetListeParamValue(eActive.Active, TParameter.Seerevier)(0),
+                       .FromLocation = "Kiel", .ToLocation = "Laboe", .FromDZ = t0, .ToDZ = t0}
+                   For Each e As DC_Engine In engines
+                       trip.HoursOfMotoring.Add(New DC_HoursOfMotoring With {.Engine = e, .HoursOfMotoring = e.MotorHours, .CreateDZ = t0})
+                   Next
+                   TripCon.db.DK_Trips.Insert(trip)
+                   For Each run As KeyValuePair(Of Date, eMotorStatus) In {New KeyValuePair(Of Date, eMotorStatus)(t0, eMotorStatus.Start), New KeyValuePair(Of Date, eMotorStatus)(t0.AddHours(2), eMotorStatus.Aus)}
+                       TripCon.db.DK_Log.Insert(New DV_Log With {.Trip = trip, .TripDZ = run.Key, .LogWriter = trip.Skipper,
+                           .EngineState = New List(Of DC_EngineState) From {New DC_EngineState With {.Engine = engines(0), .Power = run.Value}}})
+                   Next
+                   TripCon.db.Commit()
+               End Sub)
+
+        ' the end dialog of that trip as the open one
+        Dim shown As List(Of DC_Engine) = TC.Run(Function()
+                                                     Dim open As DV_Config = TripCon.db.DK_Config.GetConfig(TConfig.OpenTrip)
+                                                     open.I = trip.ID
+                                                     TripCon.db.DK_Config.Update(open)
+                                                     Try
+                                                         Using f As New TripCon.frm_TripConclude
+                                                             f.Show()
+                                                             Return f.pnl_Tanks.Controls.OfType(Of TripCon.Classes.LSTankVol)().Single().GetMotorstunden()
+                                                         End Using
+                                                     Finally
+                                                         open.I = 0
+                                                         TripCon.db.DK_Config.Update(open)
+                                                         TripCon.db.DK_Trips.Delete(trip.ID)
+                                                         TripCon.db.Commit()
+                                                     End Try
+                                                 End Function)
+        Assert.Equal({engines(0).MotorHours + 2D, engines(1).MotorHours}, engines.Select(Function(e) shown.Single(Function(s) s.ID = e.ID).MotorHours).ToArray())
+    End Sub
 #End Region
 
 #Region "steps"
