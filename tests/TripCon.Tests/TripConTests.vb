@@ -68,6 +68,21 @@ Public Class TripConTests
     End Sub
 
     <Fact>
+    Public Sub SystemTabRestoreOfAFileThatIsNoDatabaseLeavesTheMainWindowRunning()
+        TC.Start()
+        Dim backup As String = Path.Combine(TripConHarness.DataDir, "Backup", "TripCon_bad.tcdb")
+        File.WriteAllText(backup, "kein TripCon")
+
+        TC.Answer(TripConHarness.Result(1), TripConHarness.FileName(backup), TripConHarness.Close(DialogResult.OK))
+        TC.Click("btn_RestoreFromBackup")
+
+        ' after the message that the database could not be updated the window reads its instruments again
+        Assert.Contains(TC.Seen, Function(s) s.Contains("Die Datenbank konnte nicht aktualisiert werden"))
+        Assert.True(TC.Run(Function() TC.Main.tmr_GetNMEA.Enabled))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    <Fact>
     Public Sub SystemTabCreatesTheInitialDatabaseAfterItsQuestion()
         TC.Start()
         SetBackupOnClose(7)
