@@ -563,6 +563,28 @@ Public Class TripsAndLogTests
     End Sub
 
     <Fact>
+    Public Sub WritesAnEntryWithApparentWindAndNoCourse()
+        EnsureOpen()
+        Dim trip As Integer = OpenTrip()
+        Dim before As Integer = Logs(trip).Count
+        ' the wind menu set to apparent wind: speed and apparent wind typed in, no course
+        TC.Run(Sub() TC.Main.it_WindSchein_Click(Nothing, EventArgs.Empty))
+        Try
+            TC.Run(Sub()
+                       Live.fbKompassCourse.Angle = Nothing
+                       Live.ILSpeed.Value = 5.5
+                       Live.ILWindspeed.Value = 12
+                       Live.fbKompassWind.Angle = 40
+                       Press(Live.btn_LiveWriteLogentry)
+                   End Sub)
+        Finally
+            TC.Run(Sub() TC.Main.GetType().GetMethod("it_WindWahr_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TC.Main, {Nothing, EventArgs.Empty}))
+        End Try
+        Assert.Equal(before + 1, Logs(trip).Count)
+        Assert.Equal(12, Logs(trip).Last().ApparentWind.Speed)
+    End Sub
+
+    <Fact>
     Public Sub EndingATripOffersNoEndHoursForAnEngineThatDidNotRun()
         EnsureClosed()
         ' a trip of a ship with two engines, the first of which ran from 08:00 to 10:00, the second not at all
