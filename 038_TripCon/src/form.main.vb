@@ -724,6 +724,7 @@ Partial Public Class frmMain
                 Try
                     httpReq.GetResponse().Close()
                 Catch ex As Net.WebException
+                    If ex.Response IsNot Nothing Then ex.Response.Close()
                 Catch ex As Exception
                     m_Tools.LogInfo(ex.Message, m_Tools.eLogInfoType.error, 0)
                 End Try
@@ -744,6 +745,7 @@ Partial Public Class frmMain
                     Try
                         httpReq.GetResponse().Close()
                     Catch ex As Net.WebException
+                        If ex.Response IsNot Nothing Then ex.Response.Close()
                     Catch ex As Exception
                         m_Tools.LogInfo(ex.Message, m_Tools.eLogInfoType.error, 0)
                     End Try
