@@ -763,7 +763,7 @@ Friend Class LiveReportStuff
                 Dim Key As String = String.Format("{0}|{1}", _logentry.TripID, _logentry.ID)
                 If Not UploadedEntries.ContainsKey(Key) Then
                     For Each entry As DC_Database.DC_GoogleLog In db.DK_Log.GetListeGoogleLog(_logentry.TripID, True)
-                        UploadedEntries.Add(String.Format("{0}|{1}", entry.TripID, entry.LogID), entry)
+                        UploadedEntries(String.Format("{0}|{1}", entry.TripID, entry.LogID)) = entry
                     Next
                 End If
                 ' If the ID is not found, it is replaced by the getLegacyEntryId result and the
@@ -811,7 +811,7 @@ Friend Class LiveReportStuff
                 Dim Key As String = String.Format("{0}|{1}", _logentry.TripID, _logentry.ID)
                 If Not UploadedEntries.ContainsKey(Key) Then
                     For Each entry As DC_Database.DC_GoogleLog In db.DK_Log.GetListeGoogleLog(_logentry.TripID, True)
-                        UploadedEntries.Add(String.Format("{0}|{1}", entry.TripID, entry.LogID), entry)
+                        UploadedEntries(String.Format("{0}|{1}", entry.TripID, entry.LogID)) = entry
                     Next
                 End If
                 If Not UploadedEntries.ContainsKey(Key) Then
@@ -848,7 +848,7 @@ Friend Class LiveReportStuff
                 Dim Key As String = String.Format("{0}|{1}", _logentry.TripID, _logentry.ID)
                 If Not UploadedEntries.ContainsKey(Key) Then
                     For Each entry As DC_Database.DC_GoogleLog In db.DK_Log.GetListeGoogleLog(_logentry.TripID, True)
-                        UploadedEntries.Add(String.Format("{0}|{1}", entry.TripID, entry.LogID), entry)
+                        UploadedEntries(String.Format("{0}|{1}", entry.TripID, entry.LogID)) = entry
                     Next
                 End If
                 If Not UploadedEntries.ContainsKey(Key) Then
