@@ -468,6 +468,7 @@ Partial Public Class frmMain
 
 
                 img.Save(_ManuellSnapshot, System.Drawing.Imaging.ImageFormat.Bmp)
+                img.Dispose()
                 clive.pic_Image.Image = m_Tools.GetImageFromStream(_ManuellSnapshot)
 
 
