@@ -96,6 +96,7 @@ Public Class frm_Main
                 result &= "\"
             End If
         End If
+        fld.Dispose()
         Return result
     End Function
 

@@ -947,6 +947,7 @@ Public Class Form1
             lst_PathConfig.Item(AktPathConfig) = New TPathConfig(lst_PathConfig.Item(AktPathConfig).SettingKey, fld.SelectedPath)
             lbl_Path.Text = fld.SelectedPath
         End If
+        fld.Dispose()
 
     End Sub
 

@@ -377,6 +377,7 @@ Partial Module m_main1
             If UserImportFiles.ShowDialog = DialogResult.OK Then
                 ImportFile(New List(Of String)(UserImportFiles.FileNames), False)
             End If
+            UserImportFiles.Dispose()
         End If
     End Sub
 
