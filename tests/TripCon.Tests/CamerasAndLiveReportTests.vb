@@ -645,6 +645,54 @@ Public Class CamerasAndLiveReportTests
     End Sub
 
     ''' <summary>
+    ''' The web report by custom e-mail of all the trip's entries, two of them written with no position (licensed): the
+    ''' mail goes out with the entries that have one.
+    ''' </summary>
+    <Fact>
+    Public Sub WebReportMailsTheChosenEntriesWhenTwoOfThemHaveNoPosition()
+        Dim outbox As String = Path.Combine(Path.GetTempPath(), "tcmail-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
+        Dim recipients As String() = TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray())
+        Try
+            OpenTrip()
+            Licensed(Sub()
+                         TC.Run(Sub()
+                                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                    For i As Integer = 1 To 2
+                                        TC.Main.clive.ILLatitude.Value = Nothing
+                                        TC.Main.clive.ILLongitude.Value = Nothing
+                                        Press(TC.Main.clive.btn_LiveWriteLogentry)
+                                    Next
+                                End Sub)
+                         Evaluate()
+                     End Sub)
+            Dim entry As DC_LogDetails = TC.Run(Function()
+                                                    TripCon.LiveReportStuff.SendToCustomFTP = False
+                                                    TripCon.LiveReportStuff.EMailRecipients.Clear()
+                                                    TripCon.LiveReportStuff.EMailRecipients.Add("crew@example.org")
+                                                    TripCon.LiveReportStuff.LiveReportSendToCustomEmail = True
+                                                    For Each item As ListViewItem In TC.Main.lv_Logentries.Items
+                                                        item.Selected = True
+                                                    Next
+                                                    Return CType(TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Tag, DC_LogDetails)
+                                                End Function)
+            Licensed(Sub() TC.Click("btn_WebReport"))
+            Dim mail As MimeKit.MimeMessage = MimeKit.MimeMessage.Load(Directory.GetFiles(outbox).Single())
+            Assert.Contains(entry.LogEvent, mail.TextBody)
+            Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
+            Assert.Empty(TC.Unanswered)
+        Finally
+            TC.Run(Sub()
+                       TripCon.LiveReportStuff.LiveReportSendToCustomEmail = False
+                       TripCon.LiveReportStuff.EMailRecipients.Clear()
+                       TripCon.LiveReportStuff.EMailRecipients.AddRange(recipients)
+                   End Sub)
+            Environment.SetEnvironmentVariable("MAPI_OUTBOX", Nothing)
+            If Directory.Exists(outbox) Then Directory.Delete(outbox, True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The evaluation tab with the open trip found (a log entry with a position written from the console first) and
     ''' the web report chosen in the report list (the entry that enables its button).
     ''' </summary>
