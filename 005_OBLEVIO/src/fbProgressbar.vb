@@ -47,34 +47,25 @@ Public Class fbProgressBar
         ReDim pBrush(4)     '0 ist wird deklariert als User defined oder so       (siehe eProgressLayout)
         ' Resource names are the type's namespace plus the file name. If one is missing, the
         ' stream is Nothing and the Bitmap constructor throws.
-        Dim thisAssembly As Assembly = Assembly.GetExecutingAssembly()
-        Dim BM As Bitmap
-
         'Resources importieren (Embedded files)                                 (siehe eProgressLayout)
-        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".lava01.jpg")
-            BM = New Bitmap(s) 'eProgressLayout.Lava
-            pBrush(eProgressLayout.Lava) = New TextureBrush(BM)
-            BM.Dispose()
-        End Using
-        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".orn01.bmp")
-            BM = New Bitmap(s) 'eProgressLayout.Ornament
-            pBrush(eProgressLayout.Ornament) = New TextureBrush(BM)
-            BM.Dispose()
-        End Using
-        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water01.jpg")
-            BM = New Bitmap(s) 'eProgressLayout.Water1
-            pBrush(eProgressLayout.Water1) = New TextureBrush(BM)
-            BM.Dispose()
-        End Using
-        Using s As System.IO.Stream = thisAssembly.GetManifestResourceStream(Me.GetType().Namespace + ".water02.jpg")
-            BM = New Bitmap(s) 'eProgressLayout.Water2
-            pBrush(eProgressLayout.Water2) = New TextureBrush(BM)
-            BM.Dispose()
-        End Using
+        pBrush(eProgressLayout.Lava) = ResourceBrush("lava01.jpg")
+        pBrush(eProgressLayout.Ornament) = ResourceBrush("orn01.bmp")
+        pBrush(eProgressLayout.Water1) = ResourceBrush("water01.jpg")
+        pBrush(eProgressLayout.Water2) = ResourceBrush("water02.jpg")
 
         ' Lets the control take focus, so it can receive the keyboard input handled below.
         SetStyle(ControlStyles.Selectable, True) '"Can focus"
     End Sub
+
+    ''' <summary>
+    ''' A texture brush of an embedded picture. The brush keeps its own copy, so the stream and the
+    ''' bitmap are released at once.
+    ''' </summary>
+    Private Function ResourceBrush(ByVal FileName As String) As TextureBrush
+        Using s As System.IO.Stream = Assembly.GetExecutingAssembly().GetManifestResourceStream(Me.GetType().Namespace + "." + FileName), BM As New Bitmap(s)
+            Return New TextureBrush(BM)
+        End Using
+    End Function
 
     Private pBrush() As System.Drawing.TextureBrush 'Als Array abspeichern um Mehrfachinstanzen zu ermöglichen
     Private pMinimum As Integer = 0
