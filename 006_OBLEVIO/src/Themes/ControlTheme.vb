@@ -59,15 +59,6 @@ Namespace Themes
         End Function
         <DllImport("uxtheme.dll")>
         Public Shared Function GetThemeColor(
-            ByVal hTheme As Int32,
-            ByVal Part As Int32,
-            ByVal State As Int32,
-            ByVal iColorID As Int32,
-            ByRef ColorRef As Int32
-        ) As Int32
-        End Function
-        <DllImport("uxtheme.dll")>
-        Public Shared Function GetThemeColor(
             ByVal hTheme As IntPtr,
             ByVal Part As Int32,
             ByVal State As Int32,
