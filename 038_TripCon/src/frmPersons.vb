@@ -34,15 +34,7 @@ Public Class frmPersons
 
             ' entferne aus aktueller Übersicht
             Me.UcPersonListe1.removePerson(person)
-            For i As Integer = 0 To lst_Skipper.Items.Count - 1
-                If CType(lst_Skipper.Items(i), DC_Person).ID = person.ID Then
-                    lst_Skipper.Items.RemoveAt(i)
-                    Exit For
-                End If
-            Next
-            If lst_Skipper.SelectedItem Is Nothing AndAlso lst_Skipper.Items.Count > 0 Then
-                lst_Skipper.SelectedIndex = 0
-            End If
+            RemoveSkipper(person)
         End If
 
     End Sub
@@ -283,22 +275,26 @@ Public Class frmPersons
         UcPersonListe1.initItems(list, selectList)
     End Sub
 
+    Private Sub RemoveSkipper(ByVal person As DC_Person)
+        For i As Integer = 0 To lst_Skipper.Items.Count - 1
+            If CType(lst_Skipper.Items(i), DC_Person).ID = person.ID Then
+                lst_Skipper.Items.RemoveAt(i)
+                Exit For
+            End If
+        Next
+        ' Removing the selected skipper leaves no selection, so the first remaining one is
+        ' taken.
+        If lst_Skipper.SelectedItem Is Nothing AndAlso lst_Skipper.Items.Count > 0 Then
+            lst_Skipper.SelectedIndex = 0
+        End If
+    End Sub
+
     Private Sub SelectUnselectPerson(ByVal person As DC_Person)
         ' Both tick and untick events land here, so the person's current Active state decides the
         ' direction, and the skipper list follows the active persons.
         If person.Active = eActive.isActive Then
             person.Active = eActive.isInactive
-            For i As Integer = 0 To lst_Skipper.Items.Count - 1
-                If CType(lst_Skipper.Items(i), DC_Person).ID = person.ID Then
-                    lst_Skipper.Items.RemoveAt(i)
-                    Exit For
-                End If
-            Next
-            ' Removing the selected skipper leaves no selection, so the first remaining one is
-            ' taken.
-            If lst_Skipper.SelectedItem Is Nothing AndAlso lst_Skipper.Items.Count > 0 Then
-                lst_Skipper.SelectedIndex = 0
-            End If
+            RemoveSkipper(person)
         Else
             person.Active = eActive.isActive
             lst_Skipper.Items.Add(person)
