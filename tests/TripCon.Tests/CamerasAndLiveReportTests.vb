@@ -607,41 +607,23 @@ Public Class CamerasAndLiveReportTests
     ''' </summary>
     <Fact>
     Public Sub WebReportMailsTheChosenEntryToTheCustomRecipient()
-        Dim outbox As String = Path.Combine(Path.GetTempPath(), "tcmail-" & Guid.NewGuid().ToString("N"))
-        Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
-        Dim recipients As String() = TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray())
-        Try
-            ' The trip is opened as the other tests open it (unlicensed); the entry is written licensed, with its snapshot.
-            OpenTrip()
-            Assert.True(SnapshotFrom("Webcam"))
-            Licensed(Sub() Evaluate())
-            Dim entry As DC_LogDetails = TC.Run(Function()
-                                                    TripCon.LiveReportStuff.SendToCustomFTP = False
-                                                    TripCon.LiveReportStuff.EMailRecipients.Clear()
-                                                    TripCon.LiveReportStuff.EMailRecipients.Add("crew@example.org")
-                                                    TripCon.LiveReportStuff.LiveReportSendToCustomEmail = True
-                                                    Dim item As ListViewItem = TC.Main.lv_Logentries.Items.Cast(Of ListViewItem).Last(Function(i) CType(i.Tag, DC_LogDetails).Bilder > 0)
-                                                    item.Selected = True
-                                                    Return CType(item.Tag, DC_LogDetails)
-                                                End Function)
-            Licensed(Sub() TC.Click("btn_WebReport"))
-            Dim mail As MimeKit.MimeMessage = MimeKit.MimeMessage.Load(Directory.GetFiles(outbox).Single())
-            Assert.Equal("crew@example.org", mail.To.ToString())
-            Assert.Equal(TripCon.m_Translation.TT.GetText(72558), mail.Subject)
-            Assert.Contains("Albatros", mail.TextBody)
-            Assert.Contains(entry.LogEvent, mail.TextBody)
-            Assert.Equal(entry.TripDZ.ToString("yyyyMMddHHmmss") & "-1.jpg", mail.Attachments.Single().ContentDisposition.FileName)
-            Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
-            Assert.Empty(TC.Unanswered)
-        Finally
-            TC.Run(Sub()
-                       TripCon.LiveReportStuff.LiveReportSendToCustomEmail = False
-                       TripCon.LiveReportStuff.EMailRecipients.Clear()
-                       TripCon.LiveReportStuff.EMailRecipients.AddRange(recipients)
-                   End Sub)
-            Environment.SetEnvironmentVariable("MAPI_OUTBOX", Nothing)
-            If Directory.Exists(outbox) Then Directory.Delete(outbox, True)
-        End Try
+        ' The trip is opened as the other tests open it (unlicensed); the entry is written licensed, with its snapshot.
+        OpenTrip()
+        Assert.True(SnapshotFrom("Webcam"))
+        Licensed(Sub() Evaluate())
+        Dim entry As DC_LogDetails = Nothing
+        Dim mail As MimeKit.MimeMessage = MailWebReport(Function()
+                                                            Dim item As ListViewItem = TC.Main.lv_Logentries.Items.Cast(Of ListViewItem).Last(Function(i) CType(i.Tag, DC_LogDetails).Bilder > 0)
+                                                            item.Selected = True
+                                                            Return CType(item.Tag, DC_LogDetails)
+                                                        End Function, entry)
+        Assert.Equal("crew@example.org", mail.To.ToString())
+        Assert.Equal(TripCon.m_Translation.TT.GetText(72558), mail.Subject)
+        Assert.Contains("Albatros", mail.TextBody)
+        Assert.Contains(entry.LogEvent, mail.TextBody)
+        Assert.Equal(entry.TripDZ.ToString("yyyyMMddHHmmss") & "-1.jpg", mail.Attachments.Single().ContentDisposition.FileName)
+        Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
+        Assert.Empty(TC.Unanswered)
     End Sub
 
     ''' <summary>
@@ -650,37 +632,49 @@ Public Class CamerasAndLiveReportTests
     ''' </summary>
     <Fact>
     Public Sub WebReportMailsTheChosenEntriesWhenTwoOfThemHaveNoPosition()
+        OpenTrip()
+        Licensed(Sub()
+                     TC.Run(Sub()
+                                TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
+                                For i As Integer = 1 To 2
+                                    TC.Main.clive.ILLatitude.Value = Nothing
+                                    TC.Main.clive.ILLongitude.Value = Nothing
+                                    Press(TC.Main.clive.btn_LiveWriteLogentry)
+                                Next
+                            End Sub)
+                     Evaluate()
+                 End Sub)
+        Dim entry As DC_LogDetails = Nothing
+        Dim mail As MimeKit.MimeMessage = MailWebReport(Function()
+                                                            For Each item As ListViewItem In TC.Main.lv_Logentries.Items
+                                                                item.Selected = True
+                                                            Next
+                                                            Return CType(TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Tag, DC_LogDetails)
+                                                        End Function, entry)
+        Assert.Contains(entry.LogEvent, mail.TextBody)
+        Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
+        Assert.Empty(TC.Unanswered)
+    End Sub
+
+    ''' <summary>
+    ''' Sends the web report of the entries that Choose selects (on the UI thread) by custom e-mail only, to
+    ''' crew@example.org, and returns the mail that the MAPI stand-in kept in its outbox; entry is the one Choose
+    ''' returns. The recipients and the e-mail target are put back afterwards.
+    ''' </summary>
+    Private Function MailWebReport(Choose As Func(Of DC_LogDetails), ByRef entry As DC_LogDetails) As MimeKit.MimeMessage
         Dim outbox As String = Path.Combine(Path.GetTempPath(), "tcmail-" & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
         Dim recipients As String() = TC.Run(Function() TripCon.LiveReportStuff.EMailRecipients.ToArray())
         Try
-            OpenTrip()
-            Licensed(Sub()
-                         TC.Run(Sub()
-                                    TC.Main.TabControl1.SelectedTab = TC.Main.tab_Console
-                                    For i As Integer = 1 To 2
-                                        TC.Main.clive.ILLatitude.Value = Nothing
-                                        TC.Main.clive.ILLongitude.Value = Nothing
-                                        Press(TC.Main.clive.btn_LiveWriteLogentry)
-                                    Next
-                                End Sub)
-                         Evaluate()
-                     End Sub)
-            Dim entry As DC_LogDetails = TC.Run(Function()
-                                                    TripCon.LiveReportStuff.SendToCustomFTP = False
-                                                    TripCon.LiveReportStuff.EMailRecipients.Clear()
-                                                    TripCon.LiveReportStuff.EMailRecipients.Add("crew@example.org")
-                                                    TripCon.LiveReportStuff.LiveReportSendToCustomEmail = True
-                                                    For Each item As ListViewItem In TC.Main.lv_Logentries.Items
-                                                        item.Selected = True
-                                                    Next
-                                                    Return CType(TC.Main.lv_Logentries.Items(TC.Main.lv_Logentries.Items.Count - 1).Tag, DC_LogDetails)
-                                                End Function)
+            entry = TC.Run(Function()
+                               TripCon.LiveReportStuff.SendToCustomFTP = False
+                               TripCon.LiveReportStuff.EMailRecipients.Clear()
+                               TripCon.LiveReportStuff.EMailRecipients.Add("crew@example.org")
+                               TripCon.LiveReportStuff.LiveReportSendToCustomEmail = True
+                               Return Choose()
+                           End Function)
             Licensed(Sub() TC.Click("btn_WebReport"))
-            Dim mail As MimeKit.MimeMessage = MimeKit.MimeMessage.Load(Directory.GetFiles(outbox).Single())
-            Assert.Contains(entry.LogEvent, mail.TextBody)
-            Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
-            Assert.Empty(TC.Unanswered)
+            Return MimeKit.MimeMessage.Load(Directory.GetFiles(outbox).Single())
         Finally
             TC.Run(Sub()
                        TripCon.LiveReportStuff.LiveReportSendToCustomEmail = False
@@ -690,7 +684,7 @@ Public Class CamerasAndLiveReportTests
             Environment.SetEnvironmentVariable("MAPI_OUTBOX", Nothing)
             If Directory.Exists(outbox) Then Directory.Delete(outbox, True)
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' The evaluation tab with the open trip found (a log entry with a position written from the console first) and
