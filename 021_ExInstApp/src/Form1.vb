@@ -319,8 +319,8 @@ Public Class Form1
                     Next
                 End If
 
-                'Löschen des gesamten Verzeichnisses C:\Users\<User>\AppData\Local\OBLEVIO
-                My.Computer.FileSystem.DeleteDirectory(currentUserDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                'Löschen des gesamten Verzeichnisses C:\Users\<User>\AppData\Local\TripCon
+                My.Computer.FileSystem.DeleteDirectory(oldDataDir, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
             'C:\Programme\TripCon
@@ -433,7 +433,7 @@ Public Class Form1
         Try
             'Rechner/TripCon 
             Dim p As New Process
-            Dim AdminGroup As String = New SecurityIdentifier(WellKnownSidType.WorldSid, Nothing).Translate(GetType(NTAccount)).Value
+            Dim AdminGroup As String = New SecurityIdentifier(WellKnownSidType.BuiltinAdministratorsSid, Nothing).Translate(GetType(NTAccount)).Value
 
             If folder IsNot Nothing Then folder = folder.Replace("""", String.Empty)
 

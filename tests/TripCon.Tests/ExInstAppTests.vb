@@ -110,6 +110,7 @@ Public Class ExInstAppTests
         Assert.Contains("<value name=""Distributor""" & vbLf & "type=""int"">42</value>", File.ReadAllText(Path.Combine(Root, "reg", "LocalMachine", "software", "oblevio gmbh", "tripcon", "values.xml")))
         Assert.Equal("manual-de", File.ReadAllText(Path.Combine(Inst, "manual.pdf")))
         Assert.Equal("TripCon=" & RemoteFoto, File.ReadAllText(Path.Combine(Inst, "net-shares.txt")).Trim())
+        Assert.Contains("/GRANT:BUILTIN\Administrators,FULL", File.ReadAllText(Path.Combine(Inst, "TripCon.log")))
     End Sub
 
     <Fact>
@@ -136,7 +137,6 @@ Public Class ExInstAppTests
     Public Sub Upgrade4MovesOldLicencesAndDatabasesAndCopiesOnlyMissingFiles()
         Dim oldData As String = Path.Combine(Root, "local", "TripCon")
         Directory.CreateDirectory(oldData)
-        Directory.CreateDirectory(Path.Combine(Root, "local", "OBLEVIO GmbH"))
         File.WriteAllText(Path.Combine(oldData, "old.tcr"), "old licence")
         Directory.CreateDirectory(Path.Combine(Inst, "Data"))
         File.WriteAllText(Path.Combine(Inst, "Data", "old.tcdb"), "old database")
@@ -149,7 +149,7 @@ Public Class ExInstAppTests
         Assert.True(App.WaitForExit(60000))
 
         Assert.Equal("old licence", File.ReadAllText(Path.Combine(DataDir, "old.tcr")))
-        Assert.False(Directory.Exists(Path.Combine(Root, "local", "OBLEVIO GmbH")))
+        Assert.False(Directory.Exists(oldData))
         Assert.Equal("old database", File.ReadAllText(Path.Combine(DataDir, "old.tcdb")))
         Assert.Equal("tcr", File.ReadAllText(Path.Combine(DataDir, "TripCon.tcr")))
         Assert.Contains(remote, File.ReadAllText(Path.Combine(DataDir, "Settings.xml")))
