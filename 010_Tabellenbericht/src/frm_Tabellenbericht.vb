@@ -539,10 +539,12 @@ Public Class frm_Tabellenbericht
     Public Sub Handle_SubReportProcessing(ByVal sender As Object, ByVal e As SubreportProcessingEventArgs)
         Select Case e.ReportPath
             Case "LogDetails1"
-                Dim ds As New ReportDataSource
-                ds.Name = "ds_Logdetails"
-                ds.Value = ds_logdetails_Current.Tables(0)
-                e.DataSources.Add(ds)
+                If Not ds_logdetails_Current Is Nothing Then
+                    Dim ds As New ReportDataSource
+                    ds.Name = "ds_Logdetails"
+                    ds.Value = ds_logdetails_Current.Tables(0)
+                    e.DataSources.Add(ds)
+                End If
 
             Case "LogDetails2"
                 If Not ds_logdetails_changed Is Nothing Then

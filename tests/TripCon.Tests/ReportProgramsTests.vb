@@ -156,6 +156,18 @@ Public Class ReportProgramsTests
     End Sub
 
     <Fact>
+    Public Sub TableLegReportOfATripWithNoEntries()
+        Dim copy As String = Path.Combine(fx.Folder, Path.GetRandomFileName() & ".tcdb")
+        IO.File.Copy(fx.File, copy)
+        Dim db As New DatabaseConnectorBase(copy)
+        Dim trip As New DV_Trip() With {.FromLocation = "Laboe", .FromDZ = fx.From1.AddDays(3), .ToLocation = "Kiel", .ToDZ = fx.From1.AddDays(3).AddHours(2),
+            .Ship = fx.Trip1.Ship, .Skipper = fx.Trip1.Skipper, .Territory = fx.Trip1.Territory, .Status = eStatus.Manuell}
+        Assert.True(db.Trips.Insert(trip, True) > 0)
+        db.CloseConnection()
+        Text(Run("Tabellenbericht.exe", String.Format("-TripID {0} -ViewAutolog 1 -Sender 0 -ViewWetter 1 -LockComment 0 -Enterprise 0 -Revision 0", trip.ID), "TabEtappe_*.pdf", copy)(0))
+    End Sub
+
+    <Fact>
     Public Sub TripOverview()
         Dim t As String = Text(Run("Toernuebersicht.exe", String.Format("-Toern {0} {1} -Sender 0 -Type Full -OpenPDF 1 -LangID 1  -Enterprise 0 -seb 1", Hex("Ostsee"), Span), "T*bersicht_*.pdf")(0))
         Assert.Contains("Albatros", t)
