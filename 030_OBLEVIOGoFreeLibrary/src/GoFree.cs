@@ -329,16 +329,16 @@ namespace OBLEVIO.GoFreeLibrary
 			_connectionError = string.Empty;
 			if (!string.IsNullOrEmpty(ipaddress) && ipaddress != "0.0.0.0")
 			{
-				MulticastOption optionValue = new MulticastOption(IPAddress.Parse("239.2.1.1"), IPAddress.Parse(ipaddress));
 				UdpClient udpClient = new UdpClient();
 				udpClient.Client.ReceiveTimeout = timeout;
-				// Bound to every interface on the fixed port, while membership is joined only
-				// through the given adapter's address.
 				IPEndPoint localEP = new IPEndPoint(IPAddress.Any, 2052);
-				udpClient.Client.Bind(localEP);
 				int num = 0;
 				try
 				{
+					MulticastOption optionValue = new MulticastOption(IPAddress.Parse("239.2.1.1"), IPAddress.Parse(ipaddress));
+					// Bound to every interface on the fixed port, while membership is joined only
+					// through the given adapter's address.
+					udpClient.Client.Bind(localEP);
 					udpClient.Client.SetSocketOption(SocketOptionLevel.IP, SocketOptionName.AddMembership, optionValue);
 					List<string> list = new List<string>();
 					MFD mfd = null;
