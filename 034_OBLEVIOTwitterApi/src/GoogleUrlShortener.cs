@@ -64,15 +64,14 @@ namespace OBLEVIO.TwitterApi
         }
 
         /// <summary>
-        /// Any answer that is not a WebException counts as valid; an error status or an unreachable
-        /// host returns false.
+        /// Any answer that is not a WebException counts as valid; an error status, an unreachable
+        /// host or a text that is no http address returns false.
         /// </summary>
         public static Boolean isUrlIsValid(string url)
         {
-            var request = (HttpWebRequest)WebRequest.Create(url);
-
             try
             {
+                var request = (HttpWebRequest)WebRequest.Create(url);
                 // The response is opened only to prove the link answers and is disposed at once to
                 // release the connection.
                 using (var rsp = (HttpWebResponse)request.GetResponse())
@@ -81,7 +80,7 @@ namespace OBLEVIO.TwitterApi
                 }
                 return true;
             }
-            catch(WebException)
+            catch(Exception ex) when (ex is WebException || ex is UriFormatException || ex is NotSupportedException || ex is InvalidCastException)
             {
                 return false;
             }

@@ -76,5 +76,12 @@ namespace OBLEVIO.Tests
                 finally { Environment.SetEnvironmentVariable("TWITTER_API_BASE", null); }
             }
         }
+
+        [Fact]
+        public void ALinkThatIsNoHttpAddressIsNotValid()
+        {
+            Assert.False(OBLEVIO.TwitterApi.GoogleUrlShortener.isUrlIsValid("livetoern/main.php"));
+            Assert.False(OBLEVIO.TwitterApi.GoogleUrlShortener.isUrlIsValid("ftp://127.0.0.1/main.php"));
+        }
     }
 }
