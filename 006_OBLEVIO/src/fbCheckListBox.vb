@@ -106,8 +106,9 @@ Public Class fbCheckListBox
         'Alle Komponenten besitzen die Eigenschaft ClientRectangle.
         'Diese enthält die Abmessungen des Bereichs, in dem die Steuerung ihr Bild entwickeln kann.
         Dim MyRectangle As New Rectangle(FocusWidth \ 2, FocusWidth \ 2, ClientRectangle.Width - ((FocusWidth * 2) \ 2), ClientRectangle.Height - ((FocusWidth * 2) \ 2))
-        Dim focusPen As Pen = New Pen(PenColor, CSng(FocusWidth))
-        g.DrawRectangle(focusPen, MyRectangle)
+        Using focusPen As Pen = New Pen(PenColor, CSng(FocusWidth))
+            g.DrawRectangle(focusPen, MyRectangle)
+        End Using
     End Sub
     ''' <summary>
     ''' If themed drawing throws, for example when no theme handle is returned, an 11x11 box is
