@@ -36,7 +36,7 @@ namespace OBLEVIO.NMEA0183.AIS
         /// </summary>
         protected int countOfFragments;                // Total number of fragments (1-5) the complete message will occupy sent as sentences of ≤82 chars 
         protected int fragmentNumber;                  // # of this fragment (1-5) 
-        protected int sequentialMessageId;             // Sequential message ID for multi-sentence messages (0-9); else null 
+        protected int sequentialMessageId = -1;        // Sequential message ID for multi-sentence messages (0-9); else -1 
         protected int requiredFillBits;                // Number of pad bits at end of payload 0-5 (2-5 if 0 length payload) 
         private int messageType;
         protected uint repeat;
@@ -167,7 +167,7 @@ namespace OBLEVIO.NMEA0183.AIS
         }
 
         /// <summary>
-        /// A payload split across several fragments needs a positive sequence id to be tied
+        /// A payload split across several fragments needs a sequence id (0-9) to be tied
         /// together. A single fragment needs none.
         /// </summary>
         public bool isValid
@@ -177,7 +177,7 @@ namespace OBLEVIO.NMEA0183.AIS
                 return
                     ((CountOfFragments > 0) &&
                         (FragmentNumber > 0) &&
-                            (((CountOfFragments > 1) && (SequentialMessageId > 0)) || (CountOfFragments == 1)) &&
+                            (((CountOfFragments > 1) && (SequentialMessageId >= 0)) || (CountOfFragments == 1)) &&
                          !string.IsNullOrEmpty(dataPayload));
             }
         }
