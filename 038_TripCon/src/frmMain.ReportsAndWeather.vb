@@ -389,7 +389,7 @@ Partial Public Class frmMain
 
 
       ' Counts the clipboard entries: 1 for the text entry, 2 once a clipboard image is cached. A
-      ' barograph found later is moved to this list index.
+      ' barograph found later is moved to this list index, or to the end of a shorter list.
       Dim ListIndex As Integer = 1
 
       ' The clipboard image is cached, so it stays listed after the clipboard changes or is
@@ -499,7 +499,7 @@ Partial Public Class frmMain
       If BarographItem IsNot Nothing Then
         lst_WEWeather.Items.Remove(BarographItem)
 
-        lst_WEWeather.Items.Insert(ListIndex, BarographItem)
+        lst_WEWeather.Items.Insert(Math.Min(ListIndex, lst_WEWeather.Items.Count), BarographItem)
       End If
 
       If lst_WEWeather.Items.Count > 0 Then
