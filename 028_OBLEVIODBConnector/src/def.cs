@@ -72,7 +72,7 @@ namespace OBLEVIO.DBConnector
             SMVX,
             // Names TripCon (038) uses
             NotFound = Unknown,
-            BarogrammGet,
+            BarogrammGet = SMVX + 1,
         }
 
         public enum eWeatherValueType

@@ -331,6 +331,26 @@ Public Class AisGoFreeWeatherTests
     End Sub
 
     <Fact>
+    Public Sub OtherSourcesListNoReportWithADwdCode()
+        Dim importDir As String = Path.Combine(TripConHarness.DataDir, "Import", "Weather")
+        Directory.CreateDirectory(importDir)
+        File.WriteAllText(Path.Combine(importDir, "FQEN55.txt"), "Deutsche Bucht: Nord 4.")
+        File.WriteAllText(Path.Combine(importDir, "Hafenmeister.txt"), "Regen.")
+        Dim list As ListBox = TC.Find(Of ListBox)("lst_WEWeather")
+        TC.Run(Sub() TC.Main.TabControl1.SelectedTab = TC.Main.tab_Weather)
+        Try
+            TC.Run(Sub() TC.Main.rbtn_WESonstQuellen.Checked = True)
+            Dim names As String() = TC.Run(Function() list.Items.Cast(Of OBLEVIO.fbListBox.TImageItem).Select(Function(i) CType(i.Item, DC_Weather).Filename).ToArray())
+            Assert.Contains("Hafenmeister.txt", names)
+            Assert.DoesNotContain("FQEN55.txt", names)
+        Finally
+            TC.Run(Sub() TC.Main.rbtn_WESonstQuellen.Checked = False)
+            File.Delete(Path.Combine(importDir, "FQEN55.txt"))
+            File.Delete(Path.Combine(importDir, "Hafenmeister.txt"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SavingAReportOfAnImportSubfolderDeletesItsSourceFile()
         ' A report in a folder of its own under the import folder, saved (licensed) with "delete source" ticked.
         Dim source As String = Path.Combine(TripConHarness.DataDir, "Import", "Weather", "Ostsee", "Fehmarnbelt.txt")
