@@ -300,8 +300,6 @@ Public Class Form1
         Dim newDataPath As String = String.Empty
 
         Try
-            currentUserDir = Path.Combine(currentUserDir, Manufacturer)
-
             'C:\Users\<User>\AppData\Local\TripCon
             If Directory.Exists(oldDataDir) Then
                 Dim files() As String = Directory.GetFiles(oldDataDir, "*.tcr", SearchOption.TopDirectoryOnly)
