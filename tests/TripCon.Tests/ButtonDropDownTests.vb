@@ -4,15 +4,21 @@ Imports Xunit
 
 <Collection("WinForms")>
 Public Class ButtonDropDownTests
+    ''' <summary>A button of 100 x 30 with a one-item menu, shown on the form.</summary>
+    Private Shared Function ShowButton(form As Form, menu As ContextMenuStrip) As ButtonDropDown
+        Dim button As New ButtonDropDown With {.Size = New Size(100, 30)}
+        menu.Items.Add("Audio")
+        button.ContextMenuStrip = menu
+        form.Controls.Add(button)
+        form.Show()
+        Return button
+    End Function
+
     <Fact>
     Public Sub ArrowAreaOpensTheDropDownAndTheButtonAreaClicks()
         Using form As New Form()
-            Dim button As New ButtonDropDown With {.Size = New Size(100, 30)}
             Dim menu As New ContextMenuStrip()
-            menu.Items.Add("Audio")
-            button.ContextMenuStrip = menu
-            form.Controls.Add(button)
-            form.Show()
+            Dim button As ButtonDropDown = ShowButton(form, menu)
             Dim clicks As Integer = 0
             AddHandler button.ButtonClick, Sub(s, e) clicks += 1
             Paint(button).Dispose()
@@ -40,12 +46,8 @@ Public Class ButtonDropDownTests
     <Fact>
     Public Sub APressOnTheOpenMenuIsLeftToTheMenu()
         Using form As New Form()
-            Dim button As New ButtonDropDown With {.Size = New Size(100, 30)}
             Dim menu As New ContextMenuStrip()
-            menu.Items.Add("Audio")
-            button.ContextMenuStrip = menu
-            form.Controls.Add(button)
-            form.Show()
+            Dim button As ButtonDropDown = ShowButton(form, menu)
             Paint(button).Dispose()
             Click(button, 90, 15)
             Assert.True(menu.Visible)
