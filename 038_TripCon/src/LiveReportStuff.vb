@@ -567,6 +567,7 @@ Friend Class LiveReportStuff
         Dim AutoUpload As th_AutoUpload.TAutoupload = Nothing
         Dim picFilesToUpload As List(Of String)
         Dim shipList As New List(Of String)
+        Dim skipped As New List(Of DC_Database.DC_LogDetails)
         For Each _logentry As DC_Database.DC_LogDetails In LogEntries
             ' One upload object collects the files of all entries. Its ID, TripDZ and event come
             ' from the first entry, and its description is Nothing.
@@ -583,8 +584,9 @@ Friend Class LiveReportStuff
                     UploadedEntries(String.Format("{0}|{1}", entry.TripID, entry.LogID)) = entry
                 Next
             End If
-            ' A failure for one entry, such as a key that is still missing, skips only that entry.
-            ' Text, pictures and log data of the other entries are still collected.
+            ' A failure for one entry, such as a key that is still missing, skips only that entry,
+            ' which is then taken out of LogEntries, so that it is not marked as uploaded. Text,
+            ' pictures and log data of the other entries are still collected.
             Try
                 Dim le As DC_Database.DC_GoogleLog = UploadedEntries(Key)
                 Dim ship As String = String.Empty
@@ -600,9 +602,10 @@ Friend Class LiveReportStuff
                     AutoUpload.AddFile(pic)
                 Next
             Catch ex As Exception
-
+                skipped.Add(_logentry)
             End Try
         Next
+        LogEntries.RemoveAll(AddressOf skipped.Contains)
 
 
         ' Date.MinValue falls under the before-1970 rule, so the combined log file is named only
@@ -1002,7 +1005,9 @@ Friend Class LiveReportStuff
         Try
             Dim Plaintext As String = String.Empty
             Dim ships As String = String.Empty
-            Dim uploads As List(Of th_AutoUpload.TAutoupload) = CreateFilesToUpload(_LogEntries, Plaintext, ships, LiveReportImageFilterEmail, th_AutoUpload.eUploadTarget.CustomEmail)
+            ' The entries that the mail holds; the chosen list stays as it is for the other targets.
+            Dim mailed As New List(Of DC_Database.DC_LogDetails)(_LogEntries)
+            Dim uploads As List(Of th_AutoUpload.TAutoupload) = CreateFilesToUpload(mailed, Plaintext, ships, LiveReportImageFilterEmail, th_AutoUpload.eUploadTarget.CustomEmail)
             Dim attachments As New List(Of String)
             For Each upload As th_AutoUpload.TAutoupload In uploads
                 For Each uploadFile As th_AutoUpload.TUploadFile In upload.GetFiles()
@@ -1023,7 +1028,7 @@ Friend Class LiveReportStuff
             End If
             ' Entries are marked as uploaded only when the mail call reports success.
             If success Then
-                FinishFileUpload(_LogEntries)
+                FinishFileUpload(mailed)
             End If
         Finally
             frm.Close()

@@ -628,7 +628,7 @@ Public Class CamerasAndLiveReportTests
 
     ''' <summary>
     ''' The web report by custom e-mail of all the trip's entries, two of them written with no position (licensed): the
-    ''' mail goes out with the entries that have one.
+    ''' mail goes out with the entries that have one, and only these are marked uploaded.
     ''' </summary>
     <Fact>
     Public Sub WebReportMailsTheChosenEntriesWhenTwoOfThemHaveNoPosition()
@@ -653,6 +653,9 @@ Public Class CamerasAndLiveReportTests
                                                         End Function, entry)
         Assert.Contains(entry.LogEvent, mail.TextBody)
         Assert.True(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(entry.TripID, entry.ID).Uploaded))
+        Dim unplaced As List(Of DC_LogDetails) = TC.Run(Function() TC.Main.lv_Logentries.Items.Cast(Of ListViewItem).Select(Function(i) CType(i.Tag, DC_LogDetails)).Where(Function(l) Not l.Latitude.HasValue).ToList())
+        Assert.True(unplaced.Count >= 2)
+        Assert.All(unplaced, Sub(l) Assert.False(TC.Run(Function() TripCon.db.DK_Log.GetLogDetails(l.TripID, l.ID).Uploaded)))
         Assert.Empty(TC.Unanswered)
     End Sub
 
