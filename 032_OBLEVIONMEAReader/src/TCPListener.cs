@@ -50,6 +50,11 @@ namespace OBLEVIO.NMEAReader
 			if (disposing) return false;
 			try
 			{
+				// The socket and timer of an earlier open are released first, and the timeout
+				// count starts anew, also after a timeout has stopped it.
+				Close();
+				interval = 50;
+				ms = 0;
 				Sock = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp);
 				IPEndPoint LocalPort = new IPEndPoint(this._address, this._port);
 				Sock.Connect(LocalPort);
@@ -210,6 +215,7 @@ namespace OBLEVIO.NMEAReader
 						Sock.Shutdown(SocketShutdown.Both);
 						Sock.Disconnect(false);
 					}
+					Sock.Close();
 					Sock = null; // force release
 				}
 			}

@@ -93,5 +93,36 @@ namespace OBLEVIO.Tests
             }
             server.Stop();
         }
+
+        [Fact]
+        public void TcpListenerReportsSilenceAgainAfterAReopenAndClosesTheConnectionItReplaces()
+        {
+            var server = new TcpListener(IPAddress.Loopback, 0);
+            server.Start();
+            var timeouts = new SemaphoreSlim(0);
+            using (var reader = new TCPListener(IPAddress.Loopback, ((IPEndPoint)server.LocalEndpoint).Port, "NMEA TCP"))
+            {
+                reader.OnTimeout += (s, e) => timeouts.Release();
+                Assert.True(reader.Open());
+                using (TcpClient peer = server.AcceptTcpClient())
+                {
+                    Assert.True(timeouts.Wait(7000), "no timeout");
+                }
+                // the silent peer has closed; the listener opens anew and reports the new silence
+                Thread.Sleep(500);
+                Assert.True(reader.ReopenIfNeeded());
+                Assert.True(SpinWait.SpinUntil(server.Pending, 5000), "not connected anew");
+                using (TcpClient peer = server.AcceptTcpClient())
+                {
+                    Assert.True(timeouts.Wait(7000), "no timeout after the reopen");
+                    // opened once more: the connection it had is closed
+                    Assert.True(reader.Open());
+                    peer.ReceiveTimeout = 2000;
+                    Assert.Equal(0, peer.GetStream().Read(new byte[16], 0, 16));
+                    server.AcceptTcpClient().Close();
+                }
+            }
+            server.Stop();
+        }
     }
 }
