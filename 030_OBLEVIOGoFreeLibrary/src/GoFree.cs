@@ -464,6 +464,8 @@ namespace OBLEVIO.GoFreeLibrary
 				Devices.Add(mfd);
 				mfd.openJsonConnection();
 				mfd.InitializeScreenMirrorProtocol();
+				// A display found by the search is joined already; it is joined only once.
+				mfd.MirrorConnectionStatusChanged -= Handle_MirrorConnectionStatusChanged;
 				mfd.MirrorConnectionStatusChanged += Handle_MirrorConnectionStatusChanged;
 				OnAddInfo("addDevice(MFD)", $"add device: '{mfd.ToString()}'", isExtendedInfo: true);
 				OnDeviceAdded(mfd);

@@ -226,7 +226,7 @@ namespace OBLEVIO.GoFreeLibrary
 		public MirrorProtocol getMFDStream()
 		{
 			// Builds a new stream when none exists or the current one has dropped; the old one is
-			// not closed first.
+			// closed first.
 			if (_mfdStream == null || !_mfdStream.isConnected())
 			{
 				InitializeScreenMirrorProtocol();
@@ -253,6 +253,8 @@ namespace OBLEVIO.GoFreeLibrary
 				if (num > 0)
 				{
 					OnAddInfo("InitializeScreenMirrorProtocol()", $"connect service 'navico_mfd_remote_protocol' on {IP}:{num}");
+					// A stream of an earlier call is closed, so repeated calls keep one per display.
+					closeMfdStream();
 					_mfdStream = new MirrorProtocol(IP, num, MacAddressData);
 					_mfdStream.AddInfo += Handle_AddInfo;
 					_mfdStream.MirrorConnectionStatusChanged += Handle_MirrorConnectionStatusChanged;
