@@ -464,10 +464,9 @@ namespace DBAccess
                         for (int columnindex = 0; columnindex < _DataReader.FieldCount; columnindex++)
                         {
                             string colname = _DataReader.GetName(columnindex);
-                            // Dictionary.Add throws ArgumentException when a result set has two
-                            // columns with the same name, for example a join that selects two "id"
-                            // columns without aliases.
-                            row.Add(colname, Field(columnindex, colname));
+                            // When a result set has two columns with the same name, for example a
+                            // join that selects two "id" columns without aliases, the first is kept.
+                            if (!row.ContainsKey(colname)) row.Add(colname, Field(columnindex, colname));
                         }
                         resultset.Add(row);
                     }

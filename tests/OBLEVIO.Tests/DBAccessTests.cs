@@ -35,6 +35,11 @@ namespace OBLEVIO.Tests
                 Assert.Equal("Bert", r.Field("Name").AsString);
                 Assert.Equal(2.5, r.Field("F").AsDouble);
                 Assert.False(r.getNext());
+
+                // a join with two columns of one name: the first one is read
+                r = q.getReader("SELECT a.Name, b.Name FROM T a JOIN T b ON (b.ID = a.ID + 1)");
+                Assert.True(r.getNext());
+                Assert.Equal("Anna", r.Field("Name").AsString);
             }
             File.Delete(file);
         }
