@@ -54,6 +54,11 @@ namespace OBLEVIO {
         /// </summary>
         public int AddButton(OfficeButton Btn) {
             if (!base.Controls.Contains((Control)Btn)) {
+                // A button handed in directly joins the collection first, which brings it back here.
+                if (Btn is LockedOfficeButton locked && !((System.Collections.IList)this.Buttons).Contains(locked)) {
+                    this.Buttons.Add(locked);
+                    return this.Buttons.Count;
+                }
                 Btn.ButtonStyle = OfficeButton.eStyle.RadioButton;
                 base.Controls.Add((Control)Btn);
                 // Hiding or showing a button re-shares the space among the visible buttons.

@@ -60,6 +60,14 @@ namespace OBLEVIO.Tests
                 Assert.False(start.Pressed);
                 Assert.Equal(1, zielPressed);
                 Assert.Equal(new Point(start.Width - 1, 0), ziel.Location);
+
+                // a button handed in through AddButton joins a list and its layout
+                var other = new OfficeButtonList { ListLayout = OfficeButtonList.eListLayout.horz_scroll, Size = new Size(200, 23) };
+                other.Buttons.Add(new LockedOfficeButton());
+                var dritt = new LockedOfficeButton();
+                Assert.Equal(2, other.AddButton(dritt));
+                Assert.Same(dritt, other.Buttons[1]);
+                Assert.Equal(new Point(other.Buttons[0].Width - 1, 0), dritt.Location);
             }
         }
 
