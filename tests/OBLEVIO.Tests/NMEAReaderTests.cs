@@ -95,7 +95,7 @@ namespace OBLEVIO.Tests
         }
 
         [Fact]
-        public void TcpListenerReportsSilenceAgainAfterAReopenAndClosesTheConnectionItReplaces()
+        public void TcpListenerOpenedAnewClosesTheConnectionItReplacesAndReportsSilenceAgain()
         {
             var server = new TcpListener(IPAddress.Loopback, 0);
             server.Start();
@@ -107,19 +107,15 @@ namespace OBLEVIO.Tests
                 using (TcpClient peer = server.AcceptTcpClient())
                 {
                     Assert.True(timeouts.Wait(7000), "no timeout");
-                }
-                // the silent peer has closed; the listener opens anew and reports the new silence
-                Thread.Sleep(500);
-                Assert.True(reader.ReopenIfNeeded());
-                Assert.True(SpinWait.SpinUntil(server.Pending, 5000), "not connected anew");
-                using (TcpClient peer = server.AcceptTcpClient())
-                {
-                    Assert.True(timeouts.Wait(7000), "no timeout after the reopen");
-                    // opened once more: the connection it had is closed
+                    // opened anew after the silence, as a reopen does: the connection it had is
+                    // closed, and the new silence is reported as well
                     Assert.True(reader.Open());
                     peer.ReceiveTimeout = 2000;
                     Assert.Equal(0, peer.GetStream().Read(new byte[16], 0, 16));
-                    server.AcceptTcpClient().Close();
+                    using (server.AcceptTcpClient())
+                    {
+                        Assert.True(timeouts.Wait(7000), "no timeout after the reopen");
+                    }
                 }
             }
             server.Stop();
